@@ -1,0 +1,20 @@
+Imports System.Data.SqlClient
+
+Public Module [return_users]
+    Function return_user()
+        Dim my_connection As SqlConnection = New SqlConnection(ConnectionString)
+        Dim param_out_data As SqlParameter
+        Dim my_command As SqlCommand = New SqlCommand
+        Dim msql As String
+        my_command.Connection = my_connection
+        msql = "exec return_user @p1 output"
+        my_command.CommandText = msql
+        ' Size 20 caps the length of the user name the procedure can hand back.
+        param_out_data = my_command.Parameters.Add("@p1", SqlDbType.NVarChar, 20)
+        param_out_data.Direction = ParameterDirection.Output
+        my_connection.Open()
+        my_command.ExecuteNonQuery()
+        ' If the procedure leaves the output NULL, the result is DBNull rather than a string.
+        return_user = param_out_data.Value
+    End Function
+End Module

@@ -1,0 +1,70 @@
+Imports altaNo
+
+Partial Class contir_chron_40_sdelka
+    Inherits System.Web.UI.Page
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If IsPostBack = False Then
+            Dim str As Object = Request.QueryString.ToString
+            TextBox_Kontragent.Text = Mid(str, 99)
+        End If
+        SqlDataSource1.ConnectionString = auto_sub.ConnectionString
+        Me.Title = auto_sub.f_my_name
+    End Sub
+
+    Protected Sub GridView1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridView1.SelectedIndexChanged
+
+
+        Dim row As GridViewRow = GridView1.SelectedRow
+        Dim debit As Object
+        Dim kredit As Object
+
+        Dim ostatok As Object
+        Dim debit_minor As Object
+        Dim kredit_minor As Object
+        Dim ostatok_minor As Object
+
+        debit = CType(row.FindControl("label_debit"), Label).Text
+        kredit = CType(row.FindControl("label_kredit"), Label).Text
+        ostatok = CType(row.FindControl("label_ostatak"), Label).Text
+
+        debit_minor = CType(row.FindControl("label_debitm"), Label).Text
+        kredit_minor = CType(row.FindControl("label_kreditm"), Label).Text
+        ostatok_minor = CType(row.FindControl("label_ostatakm"), Label).Text
+
+        If ostatok > 0 Then
+            kredit = ostatok
+            kredit_minor = ostatok_minor
+            debit = 0
+            debit_minor = 0
+        Else
+            debit = ostatok
+            debit_minor = ostatok_minor
+            kredit = 0
+            kredit_minor = 0
+        End If
+
+        Dim gu_id As New Guid
+        Dim str As Object
+        gu_id = GridView1.DataKeys.Item(GridView1.SelectedIndex).Value
+
+        Dim ext_obj As New Guid
+
+        Dim uniq_obj As Object
+        Dim uniq_chron As Object
+
+        str = Request.QueryString.ToString
+        uniq_obj = Mid(str, 13, 36)
+        uniq_chron = Mid(str, 62, 36)
+
+        ext_obj = System.ComponentModel.TypeDescriptor.GetConverter(ext_obj).ConvertFrom(uniq_obj)
+
+        Dim chr_id As New Guid
+        chr_id = System.ComponentModel.TypeDescriptor.GetConverter(chr_id).ConvertFrom(uniq_chron)
+
+        Dim moyDB As New ChronsDB
+        str = moyDB.UpdateChron(debit, kredit, debit_minor, kredit_minor, False, ext_obj, gu_id, chr_id)
+
+        Server.Transfer("contir_form_new.aspx?uniq_cont=" + Session("uniq_cont"))
+    End Sub
+End Class

@@ -1,0 +1,54 @@
+Partial Public Class contir_tertip
+    Inherits System.Web.UI.Page
+
+    Protected Sub Button_copy_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_copy.Click
+
+        Dim uniq_cont_old As Object
+        Dim uniq_cont_new As Object
+        Dim qstr As String
+        Dim note As Object
+        Dim val_id As Object
+        Dim order_id As Object
+        Dim papka_id As Object
+        Dim tax_number As Object
+        Dim main_row As GridViewRow
+
+        main_row = GridViewDoc_filter.Rows(TextBox_current.Text)
+        uniq_cont_old = (CType(main_row.FindControl("label_uniq_cont"), Label)).Text
+        uniq_cont_new = Session("uniq_cont")
+
+        tax_number = (CType(main_row.FindControl("label_tax_number"), Label)).Text
+        papka_id = (CType(main_row.FindControl("label_papka_id"), Label)).Text
+        order_id = (CType(main_row.FindControl("label_order_id"), Label)).Text
+        note = (CType(main_row.FindControl("label_note"), Label)).Text
+        val_id = (CType(main_row.FindControl("label_val_id"), Label)).Text
+
+
+        qstr = "exec chron_copy_to_empty '" & Replace(CStr(uniq_cont_old), "'", "''") & "','" & Replace(CStr(uniq_cont_new), "'", "''") & "'"
+        Dim SqlConnector As sql.SQLClass = New sql.SQLClass
+        SqlConnector.ConnStr = altaNo.auto_sub.ConnectionString
+        SqlConnector.RunSql(qstr)
+        If SqlConnector.SQL <> Nothing Then
+            Dim x1 As Object = SqlConnector.SQL
+        End If
+
+
+        Server.Transfer("contir_form_new.aspx?uniq_cont=" + Session("uniq_cont"))
+
+
+    End Sub
+
+
+    Protected Sub GridViewDoc_filter_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles GridViewDoc_filter.SelectedIndexChanged
+        Dim myRow As GridViewRow = GridViewDoc_filter.SelectedRow
+        TextBox_current.Text = myRow.RowIndex
+    End Sub
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+
+
+        SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString
+        SqlDataSource2.ConnectionString = altaNo.auto_sub.ConnectionString
+
+    End Sub
+End Class

@@ -1,0 +1,30 @@
+Imports altaNo
+
+Partial Class Nomenkalturi_doctype
+    Inherits System.Web.UI.Page
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        SqlDataSource1.ConnectionString = auto_sub.ConnectionString
+        ' The folder source is set too, since both sources bind after Load.
+        SqlDataSourcePapki.ConnectionString = auto_sub.ConnectionString
+        Me.Title = auto_sub.f_my_name
+
+    End Sub
+
+    Protected Sub InsertButton_Click(ByVal sender As Object, ByVal e As EventArgs)
+        FormView1.Visible = False
+    End Sub
+
+    Protected Sub InsertCancelButton_Click(ByVal sender As Object, ByVal e As EventArgs)
+        FormView1.Visible = False
+    End Sub
+
+
+    ''' <summary>
+    ''' Shows the insert form; Insert and Cancel hide it again.
+    ''' </summary>
+    Protected Sub NewButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles NewButton.Click
+        FormView1.Visible = True
+    End Sub
+
+End Class

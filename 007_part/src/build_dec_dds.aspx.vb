@@ -1,0 +1,48 @@
+Imports System.Data.SqlClient
+Imports System.Globalization
+Imports System.Threading
+
+Partial Class Reports_build_dec_dds
+    Inherits System.Web.UI.Page
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Dim con
+        con = "exec contir_dds_stored_decl @p1,@p2,@p3"
+        If SqlDataSource1.SelectParameters("p3") Is Nothing Then
+            SqlDataSource1.SelectParameters.Add("p3", Session("l_73").ToString)
+        Else
+            SqlDataSource1.SelectParameters("p3").DefaultValue = Session("l_73").ToString
+        End If
+        SqlDataSource1.SelectCommand = con
+        Me.SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString()
+
+        If Not IsPostBack Then
+            Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture("bg-BG")
+            '' смяна на десетичен разделител от запетая на точка
+            Thread.CurrentThread.CurrentCulture.NumberFormat.NumberDecimalSeparator = "."
+            Thread.CurrentThread.CurrentCulture.NumberFormat.CurrencyDecimalSeparator = "."
+            Thread.CurrentThread.CurrentCulture.NumberFormat.NumberGroupSeparator = ""
+            Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
+            Thread.CurrentThread.CurrentCulture.DateTimeFormat.DateSeparator = "."
+
+            Session("l_name") = altaNo.auto_sub.f_my_name
+            Session("l_city") = altaNo.auto_sub.f_my_city
+            Session("l_address") = altaNo.auto_sub.f_my_street
+            Session("l_klon") = 0
+            Session("l_vat") = altaNo.auto_sub.f_my_vat_number
+            Session("l_bulstat") = altaNo.auto_sub.f_my_bulstat
+            Session("l_shef") = altaNo.auto_sub.f_my_shef
+            Session("l_dlaz") = altaNo.auto_sub.f_my_shef_dlaz
+
+            data1.Text = altaNo.utility.compose_date("01", Session("m_month"), Session("m_year"))
+
+            Dim data22
+            Dim d As Object = CType(data1.Text, Date)
+            data22 = DateAdd("m", 1, d)
+            data22 = DateAdd("d", -1, data22)
+            data2.Text = data22
+
+        End If
+
+    End Sub
+End Class
