@@ -179,7 +179,7 @@ Public Module cont_checkbox
                     mef_sum_dds_min = 0
                     mef_sum_dds_max = 0
 
-                    For Each dcrow In crac_all.j.Rows
+                    For Each dcrow In crac_all.chron_account1.Rows
 
                         ' And binds tighter than Or, so this rejects a debit amount on a flag_dk 0
                         ' row or a credit amount on a flag_dk 1 row. From here on, flag_dk 1 rows

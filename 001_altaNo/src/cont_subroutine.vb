@@ -156,7 +156,7 @@ Public Function con_cont_611(ByVal mef_doc_id, ByVal mef_doc_nom, ByVal mef_doc_
 
 
   Call open_chron_account(mef_uniq_cont)
-  For Each d_row In crac_all.j.Rows
+  For Each d_row In crac_all.chron_account1.Rows
     ' Only debits on accounts 601 to 610 are moved; both bounds are exclusive.
     If d_row("account") > 600 And d_row("account") < 611 Then
       If d_row("flag_dk") = 1 Then

@@ -9,7 +9,7 @@ Partial Class _Default
 
         If Not Page.IsPostBack Then
 
-            link = Request.QueryString.ToString()
+            link = Request.ServerVariables("QUERY_STRING")
 
 
         End If

@@ -11,7 +11,7 @@ Partial Public Class File_connection
         Dim qstr(10) As String
         If Not Page.IsPostBack Then
             Dim qstr_or As String
-            qstr_or = Request.QueryString.ToString()
+            qstr_or = Request.ServerVariables("QUERY_STRING")
 
             If qstr_or <> "" Then
                 qstr = qstr_or.Split("&")

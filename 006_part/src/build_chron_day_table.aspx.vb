@@ -3,6 +3,7 @@ Imports System.Web.UI.WebControls
 Imports Microsoft.VisualBasic.CallType
 Imports System.Math
 Imports altaNo
+Imports Convert = System.Convert
 
 
 Partial Class Reports_build_chron_day_table

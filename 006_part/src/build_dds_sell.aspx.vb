@@ -5,6 +5,7 @@ Imports System.Globalization
 Imports System.Threading
 Imports System.Math
 Imports altaNo
+Imports Convert = System.Convert
 
 Partial Class Reports_build_dds_sell
     Inherits System.Web.UI.Page

@@ -115,7 +115,7 @@ Public Class DocumentsDB
    ByVal dds_base As [Double], ByVal dds_basep As [Double], ByVal dds_suma As [Double], ByVal dds_akciz As [Double], _
     ByVal flag_of As Boolean, ByVal flag_ck As Boolean, ByVal create_date As DateTime, ByVal anul_date As DateTime, _
      ByVal s_note As [String], ByVal hostname As [String], ByVal susername As [String], ByVal flag_dk As [Boolean], ByVal a_account As Guid, ByVal dma_part As Guid, _
-       ByVal flag_tertip As Boolean, ByVal dds_date As DateTime, ByVal i_chain As [Integer], ByVal flag_auto As Integer) As Integer
+       ByVal flag_tertip As Boolean, ByVal dds_date As DateTime, ByVal i_chain As Integer, ByVal flag_auto As Integer) As Integer
 
 
         Dim con As IDbConnection = New  _

@@ -1,0 +1,25 @@
+Imports Xunit
+
+Public Class StartTests
+    <Fact>
+    Public Sub DefaultHandsTheQueryToFileConnection()
+        Dim s As New Site()
+        s.GetPage("Default.aspx?127.0.0.1&14330&sa&acc")
+        Assert.EndsWith("/File_connection.aspx?127.0.0.1&14330&sa&acc", s.Url.ToString)
+        Assert.Equal("127.0.0.1,14330", Site.Attr(Text.RegularExpressions.Regex.Match(s.Html, "<input[^>]*id=""t_server""[^>]*>").Value, "value"))
+        Assert.Contains("value=""acc"" name=""t_database""", s.Html)
+    End Sub
+
+    <Fact>
+    Public Sub MobileBrowserGoesToTheMobileLogin()
+        Dim s As New Site("Mozilla/5.0 (iPhone; CPU iPhone OS 16_0 like Mac OS X) AppleWebKit/605.1.15 Mobile/15E148")
+        s.GetPage("Default.aspx?127.0.0.1&14330&sa&acc")
+        Assert.Contains("/mobile/Mobile_File_connection.aspx", s.Url.ToString)
+    End Sub
+
+    <Fact>
+    Public Sub ConnectingGoesToDesktopDefault()
+        Dim s = Site.LoggedIn()
+        Assert.EndsWith("/DesktopDefault.aspx", s.Url.AbsolutePath)
+    End Sub
+End Class
