@@ -7,7 +7,7 @@ Public Class Reports_data_OborotnaM
         Dim par As Object
         ' The whole query string, without its question mark, is used as the report name.
         par = Request.QueryString.ToString
-        Dim uriCrit As New Uri("http://reports.example/reportserver")
+        Dim uriCrit As New Uri("http://" & altaNo.auto_sub.db_Reportserver)
         If Not Page.IsPostBack Then
             ReportViewer1.ServerReport.ReportServerUrl = uriCrit
             If IsInReportFolder(CStr(par)) Then
