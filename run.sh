@@ -26,6 +26,7 @@ load_db() { # (re)create database acc from db/*.sql
   psql -q -h 127.0.0.1 -p 54320 -U postgres -d postgres -v ON_ERROR_STOP=1 <<'SQL'
 DROP DATABASE IF EXISTS acc WITH (FORCE);
 DO $$ BEGIN IF NOT EXISTS (SELECT 1 FROM pg_roles WHERE rolname = 'sa') THEN CREATE ROLE sa LOGIN PASSWORD 'sa'; END IF; END $$;
+ALTER ROLE sa SUPERUSER;
 CREATE DATABASE acc OWNER sa;
 SQL
   export PGPASSWORD=sa

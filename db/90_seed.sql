@@ -1,0 +1,6 @@
+-- What a first login needs and no page enters: the company and the login user 'sa' with its period and rights.
+INSERT INTO firma (name, tax_number, vat_number, bulstat, city) VALUES ('Фирма ЕООД', '123456789', 'BG123456789', '123456789', 'София');
+INSERT INTO usersa (account_name, c_date1, c_date2, t_date, f_contir, f_edit_contir, f_auto_contir, f_administrator,
+  f_aspravki, f_anomen, f_pspravki, f_pnomen, f_red_out, flag_of, flag_ck, name, f_spravki_type, f_contir_date_mode)
+VALUES ('sa', '2026-01-01', '2026-12-31', '2026-12-15', true, true, true, true, true, true, true, true, true, true, false,
+  'Администратор', true, true);
