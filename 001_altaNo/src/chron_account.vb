@@ -14,7 +14,7 @@ Public Class chron_account
             .Add("uniq_cont", GetType(Guid))
             .Add("uniq_part", GetType(Guid))
             .Add("uniq_cor", GetType(Guid))
-            .Add("flag_dk", GetType(Boolean))
+            .Add("flag_dk", GetType(Byte))
             .Add("debit", GetType(Decimal))
             .Add("kredit", GetType(Decimal))
             .Add("debit_mat", GetType(Decimal))
