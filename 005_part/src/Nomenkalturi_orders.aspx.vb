@@ -6,6 +6,7 @@ Partial Class Nomenkalturi_orders
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Set on every request, because inserts and binding run after Load.
         SqlDataSource1.ConnectionString = auto_sub.ConnectionString
+        SqlDataSourceCompany.ConnectionString = auto_sub.ConnectionString
         Me.Title = auto_sub.f_my_name
 
     End Sub

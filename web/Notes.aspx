@@ -1,0 +1,55 @@
+<%@ Page Language="C#" Inherits="notes" %>
+<html>
+<head runat="server"><title>Бележки</title></head>
+<body>
+<form id="form1" runat="server">
+  <asp:Menu ID="Menu1" runat="server" Orientation="Horizontal">
+    <Items>
+      <asp:MenuItem Text="Начало" NavigateUrl="~/DesktopDefault.aspx" />
+      <asp:MenuItem Text="Документи" NavigateUrl="~/contir_filter_new.aspx">
+        <asp:MenuItem Text="Нов документ" NavigateUrl="~/contir_form_new.aspx" />
+        <asp:MenuItem Text="Приключване на сделка" NavigateUrl="~/contir_chron_40_sdelka.aspx" />
+      </asp:MenuItem>
+      <asp:MenuItem Text="Номенклатури">
+        <asp:MenuItem Text="Сметки" NavigateUrl="~/Nomenkalturi_accounts.aspx" />
+        <asp:MenuItem Text="Партиди" NavigateUrl="~/Nomenkalturi_accounts_partidi.aspx" />
+        <asp:MenuItem Text="Контрагенти" NavigateUrl="~/Nomenkalturi_company.aspx" />
+        <asp:MenuItem Text="Видове документи" NavigateUrl="~/Nomenkalturi_doctype.aspx" />
+        <asp:MenuItem Text="Поръчки" NavigateUrl="~/Nomenkalturi_orders.aspx" />
+        <asp:MenuItem Text="Бележки" NavigateUrl="~/Notes.aspx" />
+        <asp:MenuItem Text="Аналитичност" NavigateUrl="~/dyn_anal.aspx" />
+        <asp:MenuItem Text="Мерки" NavigateUrl="~/measure.aspx" />
+        <asp:MenuItem Text="Папки" NavigateUrl="~/papki.aspx" />
+        <asp:MenuItem Text="Видове плащане" NavigateUrl="~/payment.aspx" />
+      </asp:MenuItem>
+      <asp:MenuItem Text="Дневник" NavigateUrl="~/spr_chron_day.aspx" />
+      <asp:MenuItem Text="ДДС" NavigateUrl="~/dds.aspx" />
+      <asp:MenuItem Text="Справки" NavigateUrl="~/spr_reports.aspx">
+        <asp:MenuItem Text="Оборотна ведомост" NavigateUrl="~/Form1.aspx" />
+        <asp:MenuItem Text="Справка по име" NavigateUrl="~/Reports_data/OborotnaM.aspx" />
+        <asp:MenuItem Text="Справки по филтър" NavigateUrl="~/spr_reports.aspx" />
+      </asp:MenuItem>
+    </Items>
+  </asp:Menu>
+  <asp:GridView ID="GridView1" runat="server" DataSourceID="SqlDataSource1" DataKeyNames="note_id" AutoGenerateColumns="False">
+    <Columns>
+      <asp:CommandField ShowEditButton="True" ShowDeleteButton="True" EditText="Редакция" DeleteText="Изтриване" UpdateText="Запис" CancelText="Отказ" />
+      <asp:BoundField DataField="des" HeaderText="Бележка" />
+    </Columns>
+  </asp:GridView>
+  <asp:LinkButton ID="NewButton" runat="server" Text="Нова бележка" />
+  <asp:FormView ID="FormView1" runat="server" DataSourceID="SqlDataSource1" DefaultMode="Insert" Visible="False">
+    <InsertItemTemplate>
+      Бележка <asp:TextBox ID="desTextBox" runat="server" Text='<%# Bind("des") %>' /><br />
+      <asp:LinkButton ID="InsertButton" runat="server" CommandName="Insert" Text="Запис" OnClick="InsertButton_Click" />
+      <asp:LinkButton ID="InsertCancelButton" runat="server" CommandName="Cancel" Text="Отказ" OnClick="InsertCancelButton_Click" />
+    </InsertItemTemplate>
+  </asp:FormView>
+  <asp:SqlDataSource ID="SqlDataSource1" runat="server" ProviderName="System.Data.SqlClient" OldValuesParameterFormatString="original_{0}"
+    SelectCommand="SELECT note_id, des FROM notes ORDER BY des"
+    InsertCommand="INSERT INTO notes (des) VALUES (@des)"
+    UpdateCommand="UPDATE notes SET des = @des WHERE note_id = @original_note_id"
+    DeleteCommand="DELETE FROM notes WHERE note_id = @original_note_id" />
+</form>
+</body>
+</html>

@@ -1,0 +1,57 @@
+<%@ Page Language="C#" Inherits="dyn_anal" %>
+<html>
+<head runat="server"><title>Аналитичност</title></head>
+<body>
+<form id="form1" runat="server">
+  <asp:Menu ID="Menu1" runat="server" Orientation="Horizontal">
+    <Items>
+      <asp:MenuItem Text="Начало" NavigateUrl="~/DesktopDefault.aspx" />
+      <asp:MenuItem Text="Документи" NavigateUrl="~/contir_filter_new.aspx">
+        <asp:MenuItem Text="Нов документ" NavigateUrl="~/contir_form_new.aspx" />
+        <asp:MenuItem Text="Приключване на сделка" NavigateUrl="~/contir_chron_40_sdelka.aspx" />
+      </asp:MenuItem>
+      <asp:MenuItem Text="Номенклатури">
+        <asp:MenuItem Text="Сметки" NavigateUrl="~/Nomenkalturi_accounts.aspx" />
+        <asp:MenuItem Text="Партиди" NavigateUrl="~/Nomenkalturi_accounts_partidi.aspx" />
+        <asp:MenuItem Text="Контрагенти" NavigateUrl="~/Nomenkalturi_company.aspx" />
+        <asp:MenuItem Text="Видове документи" NavigateUrl="~/Nomenkalturi_doctype.aspx" />
+        <asp:MenuItem Text="Поръчки" NavigateUrl="~/Nomenkalturi_orders.aspx" />
+        <asp:MenuItem Text="Бележки" NavigateUrl="~/Notes.aspx" />
+        <asp:MenuItem Text="Аналитичност" NavigateUrl="~/dyn_anal.aspx" />
+        <asp:MenuItem Text="Мерки" NavigateUrl="~/measure.aspx" />
+        <asp:MenuItem Text="Папки" NavigateUrl="~/papki.aspx" />
+        <asp:MenuItem Text="Видове плащане" NavigateUrl="~/payment.aspx" />
+      </asp:MenuItem>
+      <asp:MenuItem Text="Дневник" NavigateUrl="~/spr_chron_day.aspx" />
+      <asp:MenuItem Text="ДДС" NavigateUrl="~/dds.aspx" />
+      <asp:MenuItem Text="Справки" NavigateUrl="~/spr_reports.aspx">
+        <asp:MenuItem Text="Оборотна ведомост" NavigateUrl="~/Form1.aspx" />
+        <asp:MenuItem Text="Справка по име" NavigateUrl="~/Reports_data/OborotnaM.aspx" />
+        <asp:MenuItem Text="Справки по филтър" NavigateUrl="~/spr_reports.aspx" />
+      </asp:MenuItem>
+    </Items>
+  </asp:Menu>
+  <asp:GridView ID="GridView1" runat="server" DataSourceID="SqlDataSource1" DataKeyNames="anal_id" AutoGenerateColumns="False">
+    <Columns>
+      <asp:CommandField ShowEditButton="True" ShowDeleteButton="True" EditText="Редакция" DeleteText="Изтриване" UpdateText="Запис" CancelText="Отказ" />
+      <asp:BoundField DataField="anal_id" HeaderText="Код" ReadOnly="True" />
+      <asp:BoundField DataField="des" HeaderText="Наименование" />
+    </Columns>
+  </asp:GridView>
+  <asp:LinkButton ID="NewButton" runat="server" Text="Нов код" />
+  <asp:FormView ID="FormView1" runat="server" DataSourceID="SqlDataSource1" DefaultMode="Insert" Visible="False">
+    <InsertItemTemplate>
+      Код <asp:TextBox ID="anal_idTextBox" runat="server" Text='<%# Bind("anal_id") %>' /><br />
+      Наименование <asp:TextBox ID="desTextBox" runat="server" Text='<%# Bind("des") %>' /><br />
+      <asp:LinkButton ID="InsertButton" runat="server" CommandName="Insert" Text="Запис" OnClick="InsertButton_Click" />
+      <asp:LinkButton ID="InsertCancelButton" runat="server" CommandName="Cancel" Text="Отказ" OnClick="InsertCancelButton_Click" />
+    </InsertItemTemplate>
+  </asp:FormView>
+  <asp:SqlDataSource ID="SqlDataSource1" runat="server" ProviderName="System.Data.SqlClient" OldValuesParameterFormatString="original_{0}"
+    SelectCommand="SELECT anal_id, des FROM dyn_anal ORDER BY anal_id"
+    InsertCommand="INSERT INTO dyn_anal (anal_id, des) VALUES (@anal_id, @des)"
+    UpdateCommand="UPDATE dyn_anal SET des = @des WHERE anal_id = @original_anal_id"
+    DeleteCommand="DELETE FROM dyn_anal WHERE anal_id = @original_anal_id" />
+</form>
+</body>
+</html>
