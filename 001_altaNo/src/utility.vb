@@ -13,7 +13,7 @@ Public Module [utility]
         ' Rounding first keeps the whole part and the two-digit fraction consistent with each
         ' other.
         num = Math.Round(num, 2)
-        aMill(1, 1) = "milion "
+        aMill(1, 1) = "million "
         aMill(1, 2) = "thousand "
         aMill(2, 1) = "милиона "
         aMill(2, 2) = "хиляди "
@@ -53,13 +53,12 @@ Public Module [utility]
                 sMpart = HDE(thousValue, EngBul)
                 ' Thousands are feminine in Bulgarian, so masculine "two" and "one" are swapped
                 ' for the feminine forms. Each pair has equal length, which STRTRAN requires.
-                sMpart = STRTRAN(sMpart, "и два", "и две")
                 mString = mString + sMpart + " " + aMill(EngBul, 2)
                 mString = STRTRAN(mString, "два хиляди", "две хиляди")
                 mString = STRTRAN(mString, "един хиляди", "една хиляди")
             End If
         End If
-        If thousValue <> 0 And restValue <> 0 Then
+        If (thousValue <> 0 Or millValue <> 0) And restValue <> 0 Then
             mString = mString + andString
         End If
         If restValue <> 0 Then
@@ -147,7 +146,7 @@ Public Module [utility]
         ' пет", while English gives "three hundred  forty five".
         If nNum >= 20 Then ' two or more
             If cOnes = 0 Then
-                If cHunds <> 0 Then
+                If cHunds <> 0 And EB = 2 Then
                     nString = nString + " и " + aOnesL(EB, cTens)
                 Else
                     nString = nString + aOnesL(EB, cTens)

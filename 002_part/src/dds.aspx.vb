@@ -61,7 +61,6 @@ Partial Public Class dds_new
     Public s_d, e_d As Date
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        If Not IsPostBack Then
             Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture("bg-BG")
             ' Amounts are written with ToString formats, so the decimal separator must be "." and
             ' the group separator empty. For example, 1234.5 prints as "1234.50", never "1
@@ -73,6 +72,7 @@ Partial Public Class dds_new
             ' out as dd.MM.yyyy.
             Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortDatePattern = "dd/MM/yyyy"
             Thread.CurrentThread.CurrentCulture.DateTimeFormat.DateSeparator = "."
+        If Not IsPostBack Then
 
             ' The month and year default to those of Session("c_date1") on the first load only.
             ' After that, the text boxes keep what the user typed.
@@ -155,6 +155,7 @@ Partial Public Class dds_new
         e_d = DateAdd("d", -1, e_d)
         e_date = CType(e_d, String)
 
+        mef_vat_number = altaNo.auto_sub.f_my_vat_number
         HyperLink4.NavigateUrl = "~/Files/VIES_" + mef_vat_number + ".CSV"
         declar_vies()
     End Sub
@@ -561,7 +562,7 @@ Partial Public Class dds_new
         m_my_sql_comand.Parameters.AddWithValue("@s_date", s_date)
         m_my_sql_comand.Parameters.AddWithValue("@e_date", e_date)
         m_my_connection.Open()
-        reader = m_my_sql_comand.ExecuteReader
+        reader = m_my_sql_comand.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
 
         Dim my_file_name As String
         my_file_name = Server.MapPath("") & "\Files\PRODAGBI_" & mef_vat_number & ".TXT"
@@ -976,9 +977,6 @@ Partial Public Class dds_new
     End Sub
 
     Protected Sub LinkButton2_Click(sender As Object, e As EventArgs) Handles LinkButton2.Click
-        ' Page_Load sets the culture only on the first request. This handler runs on a postback,
-        ' and the date strings below go into the report URL, so the culture is set again before
-        ' they are built.
         Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture("bg-BG")
         Thread.CurrentThread.CurrentCulture.NumberFormat.NumberDecimalSeparator = "."
         Thread.CurrentThread.CurrentCulture.NumberFormat.CurrencyDecimalSeparator = "."

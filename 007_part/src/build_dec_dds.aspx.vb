@@ -14,7 +14,7 @@ Partial Class Reports_build_dec_dds
             SqlDataSource1.SelectParameters("p3").DefaultValue = Session("l_73").ToString
         End If
         SqlDataSource1.SelectCommand = con
-        Me.SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString()
+        Me.SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString
 
         If Not IsPostBack Then
             Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture("bg-BG")
