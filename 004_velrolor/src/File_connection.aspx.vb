@@ -26,7 +26,7 @@ Partial Class Mobile_File_connection
     Protected Sub Form1_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Form1.Activate
         Dim pos(10) As String
         If Page.IsPostBack = False Then
-            Dim strWF As String = Request.QueryString.ToString
+            Dim strWF As String = Request.ServerVariables("QUERY_STRING")
 
             If strWF <> "" Then
                 pos = strWF.Split("&"c)

@@ -231,7 +231,7 @@ Public Class Mobile_form1_dialog
                 arr.Add(New sql.dosie_class("kredit_s", "Н.К-т:" & dr.GetSqlMoney(4).ToString(), "", 1, "", 0))
                 arr.Add(New sql.dosie_class("debit2", "Н.Д-т:" & dr.GetSqlMoney(1).ToString(), "", 1, "", 0))
                 arr.Add(New sql.dosie_class("kredit2", "Н.К-т:" & dr.GetSqlMoney(2).ToString(), "", 1, "", 0))
-                arr.Add(New sql.dosie_class("debit_e", "Н.Д-т:" & dr.GetSqlMoney(4).ToString(), "", 1, "", 0))
+                arr.Add(New sql.dosie_class("debit_e", "Н.Д-т:" & dr.GetSqlMoney(0).ToString(), "", 1, "", 0))
                 arr.Add(New sql.dosie_class("kredit_e", "Н.К-т:" & dr.GetSqlMoney(5).ToString(), "", 1, "", 0))
             End While
 

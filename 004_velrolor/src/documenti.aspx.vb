@@ -144,7 +144,7 @@ Partial Class Mobile_Mobile_documenti
             Dim cont_man As Object
             SQL = "select uniq_cont as uniq,f_hron,doc_id,doc_nom,doc_date,suma,contir_date,note,tax_number,papka_id,order_id,val_id,fixing,suma_val,dds_suma,dds_akciz,dds_basep,dds_base,i_cert from contir where " & cont_where
             Documenti_bind(SQL, 0, 3)
-            altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(altaNo.auto_sub.myguid).ConvertFrom(uniq_cont)
+            altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(uniq_cont)
             Session("uniq_cont_new") = altaNo.auto_sub.myguid
             ObjectList_Spisak.MoreText = " "
             Me.conn_doc_ObjectList.DataSource = Bind_conn_doc_object()
@@ -164,7 +164,7 @@ Partial Class Mobile_Mobile_documenti
             y1 = arr(0).Editable
             f_irn = arr(1).Editable
             l = arr(4).Editable
-            altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(altaNo.auto_sub.myguid).ConvertFrom(uniq_cont)
+            altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(uniq_cont)
             cont_man = altaNo.cont_subroutine.auto_cont(y1, f_irn, l, altaNo.auto_sub.myguid, errormsg1)
             If errormsg1 <> Nothing Then
                 Beep()
@@ -416,7 +416,7 @@ Partial Class Mobile_Mobile_documenti
                         f_flag_400 = Me.Session("f_flag_400")
                         f_flag_order = Me.Session("f_flag_order")
                         f_flag_611 = Me.Session("f_flag_611")
-                        altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(altaNo.auto_sub.myguid).ConvertFrom(key1)
+                        altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(key1)
 
                         agrup = arr(1).Editable
                         aorder_id = arr(2).Editable
@@ -915,7 +915,7 @@ Partial Class Mobile_Mobile_documenti
         Dim SQL, uniq_cont As String
         Dim str_value As String
         uniq_cont = System.Guid.NewGuid.ToString()
-        str_value = " Values('" & Replace(TextBox_doc_id.Text, "'", "''") & "','" & altaNo.auto_sub.t_date & "','" & uniq_cont & "')"
+        str_value = " Values('" & Replace(TextBox_doc_id.Text, "'", "''") & "','" & altaNo.auto_sub.t_date_e & "','" & uniq_cont & "')"
         SQL = "insert into contir (doc_id,contir_date,uniq_cont) "
         SQL &= str_value
         Comp.RunSql(SQL)
@@ -979,7 +979,7 @@ Partial Class Mobile_Mobile_documenti
         Dim dds_sm, doc_p, doc_id, doc_type As String
         Dim account, sub_account, p1, p2, p3, amount, amount_mat, amount_mat_p As Object
         Dim tt_date, ehm_vat_suma, uniq_cont, mysql_code As Object
-        altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(altaNo.auto_sub.myguid).ConvertFrom(Me.Session("uniq_cont"))
+        altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(Me.Session("uniq_cont"))
         Me.Session("uniq_cont_new") = altaNo.auto_sub.myguid
         arr = Me.Session("MyArrayList")
         account = arr(1).Editable
