@@ -31,6 +31,9 @@ Partial Public Class Mobile_MobileDefault
             c_date1 = start_date.Text
             c_date2 = end_date.Text
             t_date = Mid(tdate.Text, 10)
+            Session("c_date1") = c_date1_e
+            Session("c_date2") = c_date2_e
+            Session("t_date") = t_date_e
 
             f_contir = f_rst.GetBoolean(4)
             f_edit_contir = f_rst.GetBoolean(5)
@@ -72,7 +75,7 @@ Partial Public Class Mobile_MobileDefault
                 Session.Item("f_flag_order") = firma_reader.GetBoolean(2)
                 Session.Item("f_flag_611") = firma_reader.GetBoolean(3)
                 Session.Item("f_flag_400") = firma_reader.GetBoolean(4)
-                Session.Item("f_flag_lang") = firma_reader.GetBoolean(5)
+                f_flag_lang = firma_reader.GetBoolean(5)
                 Session.Item("f_flag_order") = firma_reader.GetBoolean(6)
             End While
         End If

@@ -6,7 +6,7 @@ Partial Class Reports_build_contir_chron_dk
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
-        Me.SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString()
+        Me.SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString
         Me.data1.Text = Session("p1")
         Me.data2.Text = Session("p2")
         Me.dokument.Text = Session("p3")
@@ -22,7 +22,7 @@ Partial Class Reports_build_contir_chron_dk
         Select Case e.Row.RowType
             Case DataControlRowType.DataRow
                 sds = CType(e.Row.Cells(0).FindControl("SqlDataSource2"), SqlDataSource)
-                sds.ConnectionString = altaNo.auto_sub.ConnectionString()
+                sds.ConnectionString = altaNo.auto_sub.ConnectionString
 
         End Select
     End Sub

@@ -9,7 +9,7 @@ Partial Class Reports_build_contir_chronshort
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
 
-        Me.SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString()
+        Me.SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString
         Me.data1.Text = Session("p1")
         Me.data2.Text = Session("p2")
         Me.dokument.Text = Session("p3")
