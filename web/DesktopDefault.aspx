@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="DesktopDefault" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="DesktopDefault" %>
 <!DOCTYPE html>
 <html>
 <head runat="server"><meta charset="utf-8" /><title>Начало</title></head>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="File_connection" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="File_connection" %>
 <html>
 <head runat="server"><title>Връзка</title></head>
 <body>

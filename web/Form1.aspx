@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Form1" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="Form1" %>
 <%@ Register Assembly="Microsoft.ReportViewer.WebForms" Namespace="Microsoft.Reporting.WebForms" TagPrefix="rsweb" %>
 <!DOCTYPE html>
 <html>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Nomenkalturi_accounts" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="Nomenkalturi_accounts" %>
 <html>
 <head runat="server"><title>Сметки</title></head>
 <body>

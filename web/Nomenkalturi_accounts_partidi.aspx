@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Nomenkalturi_accounts_partidi" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="Nomenkalturi_accounts_partidi" %>
 <html>
 <head runat="server"><title>Партиди</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Nomenkalturi_company" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="Nomenkalturi_company" %>
 <html>
 <head runat="server"><title>Контрагенти</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Nomenkalturi_doctype" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="Nomenkalturi_doctype" %>
 <html>
 <head runat="server"><title>Видове документи</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Nomenkalturi_orders" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="Nomenkalturi_orders" %>
 <html>
 <head runat="server"><title>Поръчки</title></head>
 <body>

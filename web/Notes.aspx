@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="notes" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="notes" %>
 <html>
 <head runat="server"><title>Бележки</title></head>
 <body>

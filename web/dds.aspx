@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="dds_new" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="dds_new" %>
 <html>
 <head runat="server"><title>ДДС</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="dyn_anal" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="dyn_anal" %>
 <html>
 <head runat="server"><title>Аналитичност</title></head>
 <body>

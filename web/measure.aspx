@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="measure" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="measure" %>
 <html>
 <head runat="server"><title>Мерки</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="papki" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="papki" %>
 <html>
 <head runat="server"><title>Папки</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="payment" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="payment" %>
 <html>
 <head runat="server"><title>Видове плащане</title></head>
 <body>

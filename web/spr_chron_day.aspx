@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="spr_chron_day" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="spr_chron_day" %>
 <html>
 <head runat="server"><title>Дневник</title></head>
 <body>

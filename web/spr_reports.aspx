@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="spr_reports" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="spr_reports" %>
 <!DOCTYPE html>
 <html>
 <head runat="server"><meta charset="utf-8" /><title>Справки</title></head>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Reports_build_chron_day_table" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="Reports_build_chron_day_table" %>
 <html>
 <head runat="server"><title>Хронологичен дневник</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Reports_build_dds_buy" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="Reports_build_dds_buy" %>
 <html>
 <head runat="server"><title>Дневник на покупките</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Reports_build_dec_dds" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="Reports_build_dec_dds" %>
 <html>
 <head runat="server"><title>Справка-декларация по ЗДДС</title></head>
 <body>

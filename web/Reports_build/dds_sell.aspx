@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Reports_build_dds_sell" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="Reports_build_dds_sell" %>
 <html>
 <head runat="server"><title>Дневник на продажбите</title></head>
 <body>

@@ -1,4 +1,4 @@
-<%@ Page Language="C#" Inherits="Reports_data_OborotnaM" %>
+<%@ Page AutoEventWireup="false" Language="C#" Inherits="Reports_data_OborotnaM" %>
 <%@ Register Assembly="Microsoft.ReportViewer.WebForms" Namespace="Microsoft.Reporting.WebForms" TagPrefix="rsweb" %>
 <!DOCTYPE html>
 <html>
