@@ -65,8 +65,6 @@ Public Class Reports_build_Oborotna_anal
         sub_account.Text = Session("p4")
         CheckBox_mat.Checked = Session("p5")
 
-        ' The totals are computed here, so this is the only bind in the page's life.
-        GridView1.DataBind()
 
     End Sub
 

@@ -6,8 +6,8 @@ Partial Class Reports_build_orders_prih
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
 
-        Me.SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString()
-        Me.SqlDataSource2.ConnectionString = altaNo.auto_sub.ConnectionString()
+        Me.SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString
+        Me.SqlDataSource2.ConnectionString = altaNo.auto_sub.ConnectionString
         If Not IsPostBack Then
             Dim s
             s = Request.QueryString.ToString()
