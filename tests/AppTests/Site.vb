@@ -60,7 +60,9 @@ Public Class Site
             fields(pairs(i)) = pairs(i + 1)
         Next
         Dim action = WebUtility.HtmlDecode(Regex.Match(Html, "<form[^>]*action=""([^""]*)""").Groups(1).Value)
-        Return Show(Client.PostAsync(New Uri(Url, action), New FormUrlEncodedContent(fields)).Result)
+        ' Encoded field by field: Mono's FormUrlEncodedContent refuses the long view state of the document pages.
+        Dim body = String.Join("&", fields.Select(Function(f) WebUtility.UrlEncode(f.Key) & "=" & WebUtility.UrlEncode(f.Value)))
+        Return Show(Client.PostAsync(New Uri(Url, action), New StringContent(body, Text.Encoding.UTF8, "application/x-www-form-urlencoded")).Result)
     End Function
 
     Private Function Show(ByVal r As HttpResponseMessage) As String

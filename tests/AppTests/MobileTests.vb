@@ -1,0 +1,176 @@
+Imports System.Net
+Imports System.Text.RegularExpressions
+Imports altaNo
+Imports Xunit
+
+''' <summary>
+''' The mobile pages (issue 11) in a phone's browser on the running site, over rows of their own: a fresh document
+''' type, counterparty, sub-accounts of 411, 501 and 703 with one lot each (first analytic = the tag), and two posted
+''' documents in the user's period: on the day, a sale (411 debit 240, opening a deal / 703 credit 240); the day before,
+''' a payment (501 debit 100 / 411 credit 100 on that deal).
+''' </summary>
+Public Class MobileTests
+    Private Const Phone As String = "Mozilla/5.0 (Linux; Android 13) AppleWebKit/537.36 Mobile Safari/537.36"
+    Private Shared ReadOnly Db As New sql.SQLClass With {.ConnStr = Site.Conn}
+    Private Shared ReadOnly T As String = "M" & Guid.NewGuid().ToString("N").Substring(0, 7)
+    Private Shared ReadOnly Day As New Date(2026, 11, 27)
+    Private Shared DocType, Customer As String, Sub411 As Integer, Lot411 As Guid
+
+    Shared Sub New()
+        auto_sub.ConnectionString = Site.Conn
+        DocType = Scalar("select coalesce(max(doc_id), 0) + 1 from doctype").ToString
+        Run("insert into doctype (doc_id, des) values (" & DocType & ", '" & T & "')")
+        Customer = Scalar("select coalesce(max(tax_number::bigint), 8000000000) + 1 from company where tax_number ~ '^8[0-9]{9}$'").ToString
+        Run("insert into company (tax_number, name) values ('" & Customer & "', '" & T & "')")
+        Sub411 = NewSub(411)
+        Lot411 = NewLot(411, Sub411)
+        Dim sale = NewDoc("S" & T, Day, True, {Lot411, 1, 240D, 0D, True}, {NewLot(703, NewSub(703)), 0, 0D, 240D})
+        NewDoc("P" & T, Day.AddDays(-1), True, {NewLot(501, NewSub(501)), 1, 100D, 0D}, {Lot411, 0, 0D, 100D, sale})
+    End Sub
+
+    Private Shared Sub Run(ByVal text As String)
+        Assert.Null(Db.RunSql(text))
+    End Sub
+
+    Private Shared Function Scalar(ByVal text As String) As Object
+        Db.SQL = text
+        Return Db.Populate_view()(0)(0)
+    End Function
+
+    ''' <summary>A fresh sub-account of account, described as the tag and the account.</summary>
+    Private Shared Function NewSub(ByVal account As Integer) As Integer
+        Run("insert into accounts (account, sub_account, des) select " & account & ", coalesce(greatest(max(sub_account), (select max(sub_account) " &
+            "from account_partidi where account = " & account & ")), 0) + 1, '" & T & account & "' from accounts where account = " & account)
+        Return Scalar("select sub_account from accounts where des = '" & T & account & "'")
+    End Function
+
+    Private Shared Function NewLot(ByVal account As Integer, ByVal subAccount As Integer) As Guid
+        Dim u = Guid.NewGuid()
+        Run(String.Format("insert into account_partidi (uniq_part, account, sub_account, p1_id) values ('{0}', {1}, {2}, '{3}')", u, account, subAccount, T))
+        Return u
+    End Function
+
+    ''' <summary>A document entered as the desktop pages enter it; lines: lot, flag_dk, debit, kredit and
+    ''' optionally the deal: a document, or True to open one on this document.</summary>
+    Private Shared Function NewDoc(ByVal nom As String, ByVal dated As Date, ByVal posted As Boolean, ByVal ParamArray lines()() As Object) As Guid
+        Dim u As Object = Nothing
+        auto_sub.crst = New altaNo.contir
+        auto_sub.add_contir(DBNull.Value, dated, DocType, nom, dated, Customer, nom, posted, "ЛВ.", 1, 0, 0, "0000000000", 1, 0, u)
+        auto_sub.save_contir_add()
+        auto_sub.hrst = New altaNo.chron
+        For Each l In lines
+            auto_sub.add_chron(u, l(0), l(1), l(2), l(3), 0.0, 0.0, If(l.Length < 5, DBNull.Value, If(TypeOf l(4) Is Guid, l(4), u)))
+        Next
+        auto_sub.save_chron()
+        Return u
+    End Function
+
+    ''' <summary>A phone logged in through Mobile_File_connection (password typed), on MobileDefault.</summary>
+    Private Shared Function LoggedIn() As Site
+        Dim s As New Site(Phone)
+        s.GetPage("Default.aspx?127.0.0.1&14330&sa&acc")
+        s.Post("Command1", "t_password", "sa")
+        Return s
+    End Function
+
+    ''' <summary>"$target|argument" of the postback link whose text starts with text; Nothing when none is shown.</summary>
+    Private Shared Function LinkTo(ByVal html As String, ByVal text As String) As String
+        Dim m = Regex.Match(html, "__doPostBack\(&#39;([^&]*)&#39;,&#39;([^&]*)&#39;\)"">" & Regex.Escape(text.Replace(">", "&gt;")))
+        Return If(m.Success, "$" & m.Groups(1).Value & "|" & m.Groups(2).Value, Nothing)
+    End Function
+
+    Private Shared Sub Click(ByVal s As Site, ByVal text As String)
+        Dim link = LinkTo(s.Html, text)
+        Assert.True(link IsNot Nothing, text & " not on the page" & vbLf & s.Html)
+        s.Post(link)
+    End Sub
+
+    ''' <summary>The texts the page shows, one a line.</summary>
+    Private Shared Function Lines(ByVal html As String) As List(Of String)
+        Return Regex.Split(html, "<br />|(?=<a )").Select(Function(l) WebUtility.HtmlDecode(Regex.Replace(l, "<[^>]*>", "")).Trim()).ToList()
+    End Function
+
+    ''' <summary>The lines of a page's text that start with one of the prefixes.</summary>
+    Private Shared Function Starting(ByVal lines As List(Of String), ByVal ParamArray prefixes() As String) As String()
+        Return lines.Where(Function(l) prefixes.Any(Function(p) l.StartsWith(p))).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub LoginShowsTheFirmAndTheUsersPeriod()
+        Dim s = LoggedIn()
+        Assert.EndsWith("/mobile/MobileDefault.aspx", s.Url.AbsolutePath)
+        Db.SQL = "select c_date1, c_date2, t_date from usersa where account_name = 'sa'"
+        Dim u = Db.Populate_view()(0)
+        Dim shown = Lines(s.Html)
+        Assert.Contains("Фирма ЕООД", shown)
+        Assert.Contains(CDate(u(0)).ToString("dd.MM.yy") & "-", shown)
+        Assert.Contains(CDate(u(1)).ToString("dd.MM.yy"), shown)
+        Assert.Contains("Тек.дата:" & CDate(u(2)).ToString("dd.MM.yy"), shown)
+    End Sub
+
+    <Fact>
+    Public Sub DocumentsListsADocumentSavesAFieldAndAddsAPosting()
+        Dim doc = NewDoc("D" & T, Day, False)
+        Dim s = LoggedIn()
+        s.GetPage("mobile/Mobile_documenti.aspx")
+        Do While LinkTo(s.Html, "D" & T) Is Nothing
+            Click(s, ">>")
+        Loop
+        Click(s, "D" & T)
+        Click(s, "Редакция")
+        Click(s, "О-е:D" & T)
+        s.Post("Command_save", "Editable", "E" & T)
+        Assert.Contains("О-е:E" & T, Lines(s.Html))
+        Assert.Equal("E" & T, Scalar("select note from contir where uniq_cont = '" & doc.ToString & "'"))
+
+        Click(s, "Още")
+        Click(s, "Към списъка")
+        Click(s, "Дебит")
+        s.Post("Command_field_add", "TextBox_account", "411", "TextBox_sub_account", Sub411.ToString)
+        Assert.Contains(String.Format("СМЕТКА:411{0:000}", Sub411), Lines(s.Html))
+        Assert.Equal(1, CInt(Scalar("select count(*) from chron where flag_dk and uniq_cont = '" & doc.ToString & "' and uniq_part = '" & Lot411.ToString & "'")))
+    End Sub
+
+    <Fact>
+    Public Sub NomenclaturesEditAndSaveAnEntry()
+        Run("insert into zveno (zveno, zveno_des) values ('" & T & "', 'Z" & T & "')")
+        Dim s = LoggedIn()
+        s.GetPage("mobile/Mobile_ls_nomen.aspx")
+        s.Post("Command_zveno")
+        Click(s, "Описание:Z" & T)
+        s.Post("Command_save", "Editable", "Y" & T)
+        Assert.Contains("Описание:Y" & T, Lines(s.Html))
+        Assert.Equal("Y" & T, Scalar("select zveno_des from zveno where zveno = '" & T & "'"))
+    End Sub
+
+    ''' <summary>Opens report command of Mobile_form1_dialog with the day as the period and the other filter fields
+    ''' given (label shown, value typed), prints it and gives the lines shown.</summary>
+    Private Shared Function Report(ByVal command As String, ByVal ParamArray filter() As String) As List(Of String)
+        Dim s = LoggedIn(), d = Day.ToString("MM.dd.yyyy")
+        s.GetPage("mobile/Mobile_form1_dialog.aspx")
+        s.Post(command)
+        Dim fields = {"Начало:", d, "Край:", d}.Concat(filter).ToArray()
+        For i = 0 To fields.Length - 1 Step 2
+            Click(s, fields(i))
+            Click(s, "Промяна")
+            s.Post("Command_filter", "Editable", fields(i + 1))
+            Click(s, "Обновяване")
+            Assert.Contains(fields(i) & fields(i + 1), Lines(s.Html))
+        Next
+        s.Post("Command1")
+        Return Lines(s.Html)
+    End Function
+
+    <Fact>
+    Public Sub TurnoverReportsShowTheRowsOfTheDocumentsForTheFilterBuilt()
+        Dim r = Report("Command_cint")
+        Dim i = r.IndexOf(T & "411")
+        Assert.Equal({"411" & Sub411, T & "411", "Н.Д-т:0.00", "Н.К-т:100.00", "Н.Д-т:240.00", "Н.К-т:0.00", "Н.Д-т:140.00", "Н.К-т:0.00"}, r.Skip(i - 1).Take(8))
+
+        r = Report("Command_anal", "Сметка:", "411", "Под.с-ка", Sub411.ToString, "АН1:", T)
+        Assert.Equal({"Н.К-т:100.00", "Об.Д-т:240.00", "Об.К-т:0.00", "Кр.Д-т:140.00", "AH1.:" & T}, Starting(r, "Н.К-т:", "Об.Д-т:", "Об.К-т:", "Кр.Д-т:", "AH1.:"))
+
+        r = Report("Command_anal40", "Сметка:", "411", "Под.с-ка", Sub411.ToString, "НДР:", Customer)
+        Assert.Equal({"Н.К-т:100.00", "Об.Д-т:240.00", "Об.К-т:0.00", "Кр.Д-т:140.00", T, "N:S" & T}, Starting(r, "Н.К-т:", "Об.Д-т:", "Об.К-т:", "Кр.Д-т:", T, "N:"))
+    End Sub
+End Class
