@@ -38,9 +38,7 @@ PARTS="001_altaNo/src/altaNo.vbproj 010_sql/src/sql.vbproj 009_part/src/App.vbpr
   007_part/src/App.vbproj 008_part/src/App.vbproj stubs/SqlServer/SqlServer.vbproj stubs/ReportServer/ReportServer.vbproj"
 
 build() {
-  for p in $PARTS; do dotnet build -nologo -v q "$p" | grep -E "error|rror\(s\)" | grep -v " 0 Error" || true; done
-  for p in $PARTS; do [ -f "$(dirname "$p")/obj/project.assets.json" ] || { echo "build failed: $p"; exit 1; }; done
-  mkdir -p web/Files; chmod 777 web/Files
+  for p in $PARTS; do dotnet build -nologo -v q "$p" >"$RUN/build.log" || { grep -E "error" "$RUN/build.log"; exit 1; }; done
 }
 
 bg() { # name command...: start in the background unless its pid is alive
@@ -53,6 +51,8 @@ bg() { # name command...: start in the background unless its pid is alive
 wait_port() { for _ in $(seq 1 120); do (echo >/dev/tcp/127.0.0.1/$1) 2>/dev/null && return; sleep 0.5; done; echo "port $1 did not open"; exit 1; }
 
 start() {
+  [ -f web/bin/velrolor.dll ] && [ -f stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll ] || build
+  mkdir -p web/Files; chmod 777 web/Files
   start_db
   PGPASSWORD=postgres psql -h 127.0.0.1 -p 54320 -U postgres -tAc "select 1 from pg_database where datname='acc'" postgres | grep -q 1 || load_db
   bg sqlserver dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll 14330
