@@ -81,13 +81,10 @@ Partial Class contir_form_new
         e.NewValues("dds_date") = newdate
 
         olddate = DateTime.ParseExact(CStr(e.OldValues("contir_date")), "dd/MM/yyyy", System.Globalization.CultureInfo.CurrentCulture)
-        e.OldValues("contir_date") = olddate
 
         olddate = DateTime.ParseExact(CStr(e.OldValues("doc_date")), "dd/MM/yyyy", System.Globalization.CultureInfo.CurrentCulture)
-        e.OldValues("doc_date") = olddate
 
         olddate = DateTime.ParseExact(CStr(e.OldValues("dds_date")), "dd/MM/yyyy", System.Globalization.CultureInfo.CurrentCulture)
-        e.OldValues("dds_date") = olddate
 
         If (e.NewValues("contir_date") < auto_sub.c_date1) _
         Or (e.NewValues("contir_date") > auto_sub.c_date2) Then

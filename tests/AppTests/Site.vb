@@ -38,7 +38,7 @@ Public Class Site
         Dim fields As New Dictionary(Of String, String)
         For Each m As Match In Regex.Matches(Html, "<input[^>]*>")
             Dim name = Attr(m.Value, "name"), type = Attr(m.Value, "type")
-            If name IsNot Nothing AndAlso type <> "submit" AndAlso type <> "image" AndAlso (type <> "checkbox" OrElse m.Value.Contains("checked")) Then fields(name) = If(Attr(m.Value, "value"), "")
+            If name IsNot Nothing AndAlso type <> "submit" AndAlso type <> "image" AndAlso (type <> "checkbox" OrElse m.Value.Contains("checked")) Then fields(name) = If(Attr(m.Value, "value"), If(type = "checkbox", "on", ""))
         Next
         For Each m As Match In Regex.Matches(Html, "<select[^>]*name=""([^""]+)""[\s\S]*?</select>")
             Dim sel = Regex.Match(m.Value, "<option[^>]*selected[^>]*value=""([^""]*)""|<option[^>]*value=""([^""]*)""[^>]*selected")
