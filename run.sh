@@ -94,6 +94,8 @@ case "${1:-}" in
   db) start_db; load_db ;;
   start) start ;;
   stop) stop ;;
-  test) build; stop; start_db; load_db; start; dotnet test tests/AppTests ;;
+  test) build; stop; start_db; load_db; start
+    set +e; dotnet test tests/AppTests | tee "$RUN/test.log"; rc=${PIPESTATUS[0]}
+    sed -nE 's/.*Failed: +([0-9]+), Passed: +([0-9]+).*/\2 passed, \1 failed/p' "$RUN/test.log"; exit $rc ;;
   *) echo "usage: $0 build|db|start|stop|test"; exit 2 ;;
 esac
