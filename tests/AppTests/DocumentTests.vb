@@ -6,8 +6,7 @@ Imports Xunit
 ''' <summary>The document pages through the running site. Setup by SQL: a counterparty, fresh sub-accounts with their
 ''' lots and three document types with their posting schemes (invoice, bank payment, distribution to group 61).</summary>
 Public Class DocumentTests
-    Private Shared ReadOnly Db As New sql.SQLClass With {.ConnStr = Site.Conn}
-    Private Shared ReadOnly T As String = Guid.NewGuid().ToString("N").Substring(0, 7)
+    Private Shared ReadOnly T As String = Tag(7)
     Private Shared ReadOnly Tax As String = "6" & New Random().Next(100000000, 999999999).ToString()
     Private Shared ReadOnly Day As Date, Note As String = "Бележка " & T
     Private Shared ReadOnly Acc As New Dictionary(Of Integer, String), Invoice, Bank, Distribution As Short
@@ -26,15 +25,6 @@ Public Class DocumentTests
         Bank = DocType(1, 411, 1, 503, 0)
         Distribution = DocType(0, 611, 1)
     End Sub
-
-    Private Shared Sub Run(ByVal text As String)
-        Assert.Null(Db.RunSql(text))
-    End Sub
-
-    Private Shared Function Rows(ByVal text As String) As DataView
-        Db.SQL = text
-        Return Db.Populate_view()
-    End Function
 
     ''' <summary>A document type (doc_type: 1 a VAT ledger) with its scheme as account, flag_dk pairs.</summary>
     Private Shared Function DocType(ByVal ledger As Integer, ByVal ParamArray scheme() As Integer) As Short

@@ -5,39 +5,11 @@ Imports Xunit
 ''' <summary>The libraries altaNo and sql against the SQL Server stand-in and the database, each test on rows of its own
 ''' (fresh sub-accounts, lots and document types; documents dated 2079, the last year a smalldatetime holds).</summary>
 Public Class LibraryTests
-    Private Shared ReadOnly Db As New sql.SQLClass With {.ConnStr = Site.Conn}
     Private Shared ReadOnly Day As New Date(2079, 1, 5)
 
     Shared Sub New()
         auto_sub.ConnectionString = Site.Conn
     End Sub
-
-    Private Shared Sub Run(ByVal text As String)
-        Assert.Null(Db.RunSql(text))
-    End Sub
-
-    Private Shared Function Rows(ByVal text As String) As DataView
-        Db.SQL = text
-        Return Db.Populate_view()
-    End Function
-
-    Private Shared Function Tag() As String
-        Return "L" & Guid.NewGuid().ToString("N").Substring(0, 12)
-    End Function
-
-    ''' <summary>A sub-account of account that no account row or lot uses yet.</summary>
-    Private Shared Function NewSub(ByVal account As Integer, Optional ByVal type As Integer = 0) As Integer
-        Dim t = Tag()
-        Run("insert into accounts (account, sub_account, des, type_id) select " & account & ", greatest(max(sub_account), " &
-            "(select max(sub_account) from account_partidi where account = " & account & "), 0) + 1, '" & t & "', " & type & " from accounts where account = " & account)
-        Return Rows("select sub_account from accounts where des = '" & t & "'")(0)(0)
-    End Function
-
-    Private Shared Function NewLot(ByVal account As Integer, ByVal subAccount As Integer, Optional ByVal p1 As String = "") As Guid
-        Dim u = Guid.NewGuid()
-        Run(String.Format("insert into account_partidi (uniq_part, account, sub_account, p1_id, measure_id) values ('{0}', {1}, {2}, '{3}', 'кг')", u, account, subAccount, p1))
-        Return u
-    End Function
 
     ''' <summary>A document type (doc_kind 1, 2 invoices; VAT rate) with its posting scheme: lot, account, sub-account, flag_dk, proc.</summary>
     Private Shared Function NewDocType(ByVal kind As Integer, ByVal rate As Integer, ByVal ParamArray scheme()() As Object) As Short
@@ -56,18 +28,8 @@ Public Class LibraryTests
         Return {lot, dk, debit, kredit, debitMat, kreditMat, If(cor, DBNull.Value)}
     End Function
 
-    ''' <summary>A document entered as the pages enter it: add_contir/save_contir_add, then add_chron/save_chron.</summary>
     Private Shared Function NewDoc(ByVal docId As Short, ByVal posted As Boolean, ByVal ParamArray lines()() As Object) As Guid
-        Dim u As Object = Nothing
-        auto_sub.crst = New altaNo.contir
-        auto_sub.add_contir(DBNull.Value, Day, docId, "N1", Day, "0000000000", "", posted, "ЛВ.", 1, 0, 1, "0000000000", 1, 0, u)
-        auto_sub.save_contir_add()
-        auto_sub.hrst = New altaNo.chron
-        For Each l In lines
-            auto_sub.add_chron(u, l(0), l(1), l(2), l(3), l(4), l(5), l(6))
-        Next
-        auto_sub.save_chron()
-        Return u
+        Return Data.NewDoc(docId, "N1", Day, "0000000000", "", posted, 0, 1, "0000000000", 1, lines)
     End Function
 
     Private Shared Function Postings(ByVal doc As Guid) As String()

@@ -11,8 +11,7 @@ Imports Xunit
 ''' </summary>
 Public Class MobileTests
     Private Const Phone As String = "Mozilla/5.0 (Linux; Android 13) AppleWebKit/537.36 Mobile Safari/537.36"
-    Private Shared ReadOnly Db As New sql.SQLClass With {.ConnStr = Site.Conn}
-    Private Shared ReadOnly T As String = "M" & Guid.NewGuid().ToString("N").Substring(0, 7)
+    Private Shared ReadOnly T As String = "M" & Tag(7)
     Private Shared ReadOnly Day As New Date(2026, 11, 27)
     Private Shared DocType, Customer As String, Sub411 As Integer, Lot411 As Guid
 
@@ -22,47 +21,14 @@ Public Class MobileTests
         Run("insert into doctype (doc_id, des) values (" & DocType & ", '" & T & "')")
         Customer = Scalar("select coalesce(max(tax_number::bigint), 8000000000) + 1 from company where tax_number ~ '^8[0-9]{9}$'").ToString
         Run("insert into company (tax_number, name) values ('" & Customer & "', '" & T & "')")
-        Sub411 = NewSub(411)
-        Lot411 = NewLot(411, Sub411)
-        Dim sale = NewDoc("S" & T, Day, True, {Lot411, 1, 240D, 0D, True}, {NewLot(703, NewSub(703)), 0, 0D, 240D})
-        NewDoc("P" & T, Day.AddDays(-1), True, {NewLot(501, NewSub(501)), 1, 100D, 0D}, {Lot411, 0, 0D, 100D, sale})
+        Sub411 = NewSub(411, des:=T & 411)
+        Lot411 = NewLot(411, Sub411, T)
+        Dim sale = NewDoc("S" & T, Day, True, {Lot411, 1, 240D, 0D, 0.0, 0.0, True}, {NewLot(703, NewSub(703, des:=T & 703), T), 0, 0D, 240D, 0.0, 0.0})
+        NewDoc("P" & T, Day.AddDays(-1), True, {NewLot(501, NewSub(501, des:=T & 501), T), 1, 100D, 0D, 0.0, 0.0}, {Lot411, 0, 0D, 100D, 0.0, 0.0, sale})
     End Sub
 
-    Private Shared Sub Run(ByVal text As String)
-        Assert.Null(Db.RunSql(text))
-    End Sub
-
-    Private Shared Function Scalar(ByVal text As String) As Object
-        Db.SQL = text
-        Return Db.Populate_view()(0)(0)
-    End Function
-
-    ''' <summary>A fresh sub-account of account, described as the tag and the account.</summary>
-    Private Shared Function NewSub(ByVal account As Integer) As Integer
-        Run("insert into accounts (account, sub_account, des) select " & account & ", coalesce(greatest(max(sub_account), (select max(sub_account) " &
-            "from account_partidi where account = " & account & ")), 0) + 1, '" & T & account & "' from accounts where account = " & account)
-        Return Scalar("select sub_account from accounts where des = '" & T & account & "'")
-    End Function
-
-    Private Shared Function NewLot(ByVal account As Integer, ByVal subAccount As Integer) As Guid
-        Dim u = Guid.NewGuid()
-        Run(String.Format("insert into account_partidi (uniq_part, account, sub_account, p1_id) values ('{0}', {1}, {2}, '{3}')", u, account, subAccount, T))
-        Return u
-    End Function
-
-    ''' <summary>A document entered as the desktop pages enter it; lines: lot, flag_dk, debit, kredit and
-    ''' optionally the deal: a document, or True to open one on this document.</summary>
     Private Shared Function NewDoc(ByVal nom As String, ByVal dated As Date, ByVal posted As Boolean, ByVal ParamArray lines()() As Object) As Guid
-        Dim u As Object = Nothing
-        auto_sub.crst = New altaNo.contir
-        auto_sub.add_contir(DBNull.Value, dated, DocType, nom, dated, Customer, nom, posted, "ЛВ.", 1, 0, 0, "0000000000", 1, 0, u)
-        auto_sub.save_contir_add()
-        auto_sub.hrst = New altaNo.chron
-        For Each l In lines
-            auto_sub.add_chron(u, l(0), l(1), l(2), l(3), 0.0, 0.0, If(l.Length < 5, DBNull.Value, If(TypeOf l(4) Is Guid, l(4), u)))
-        Next
-        auto_sub.save_chron()
-        Return u
+        Return Data.NewDoc(DocType, nom, dated, Customer, nom, posted, 0, 0, "0000000000", 1, lines)
     End Function
 
     ''' <summary>A phone logged in through Mobile_File_connection (password typed), on MobileDefault.</summary>
@@ -99,8 +65,7 @@ Public Class MobileTests
     Public Sub LoginShowsTheFirmAndTheUsersPeriod()
         Dim s = LoggedIn()
         Assert.EndsWith("/mobile/MobileDefault.aspx", s.Url.AbsolutePath)
-        Db.SQL = "select c_date1, c_date2, t_date from usersa where account_name = 'sa'"
-        Dim u = Db.Populate_view()(0)
+        Dim u = Rows("select c_date1, c_date2, t_date from usersa where account_name = 'sa'")(0)
         Dim shown = Lines(s.Html)
         Assert.Contains("Фирма ЕООД", shown)
         Assert.Contains(CDate(u(0)).ToString("dd.MM.yy") & "-", shown)

@@ -11,13 +11,12 @@ Imports Xunit
 ''' Filters go through spr_reports as a user types them.
 ''' </summary>
 Public Class ReportTests
-    Private Shared ReadOnly Db As New sql.SQLClass With {.ConnStr = Site.Conn}
     Private Shared Day As Date, DocType, Folder, Customer, Order As String
     Private Shared Sub411, Sub703, Sub602, Sub401 As Integer
 
     Shared Sub New()
         auto_sub.ConnectionString = Site.Conn
-        Dim t = "R" & Guid.NewGuid().ToString("N").Substring(0, 9)
+        Dim t = "R" & Tag(9)
         Day = Scalar("select coalesce(max(contir_date) + interval '1 day', '1901-01-01') from contir where contir_date < '1950-01-01'")
         DocType = Scalar("select coalesce(max(doc_id), 0) + 1 from doctype").ToString
         Run("insert into doctype (doc_id, des) values (" & DocType & ", '" & t & "')")
@@ -33,38 +32,14 @@ Public Class ReportTests
         NewDoc(100, {l602, 1, 100D, 0D, 3.0, 0.0}, {l401, 0, 0D, 100D, 0.0, 0.0}, {l411, 1, 50D, 0D, 0.0, 0.0, True}, {l411, 0, 0D, 50D, 0.0, 0.0, True})
     End Sub
 
-    Private Shared Sub Run(ByVal text As String)
-        Assert.Null(Db.RunSql(text))
-    End Sub
-
-    Private Shared Function Scalar(ByVal text As String) As Object
-        Db.SQL = text
-        Return Db.Populate_view()(0)(0)
-    End Function
-
     Private Shared Function NewSub(ByVal account As Integer) As Integer
         Dim s As Integer = Scalar("select coalesce(max(sub_account), 0) + 1 from account_partidi where account = " & account)
         Run("insert into accounts (account, sub_account, des) values (" & account & ", " & s & ", 'R" & account & "/" & s & "')")
         Return s
     End Function
 
-    Private Shared Function NewLot(ByVal account As Integer, ByVal subAccount As Integer, ByVal p1 As String) As Guid
-        Dim u = Guid.NewGuid()
-        Run(String.Format("insert into account_partidi (uniq_part, account, sub_account, p1_id) values ('{0}', {1}, {2}, '{3}')", u, account, subAccount, p1))
-        Return u
-    End Function
-
-    ''' <summary>A posted document of the order entered as the pages enter it; lines marked True belong to a deal opened by the document itself.</summary>
     Private Shared Sub NewDoc(ByVal suma As Decimal, ByVal ParamArray lines()() As Object)
-        Dim u As Object = Nothing
-        auto_sub.crst = New altaNo.contir
-        auto_sub.add_contir(DBNull.Value, Day, DocType, "R" & suma, Day, Customer, "", True, "ЛВ.", 1, suma, 0, Order, Folder, 0, u)
-        auto_sub.save_contir_add()
-        auto_sub.hrst = New altaNo.chron
-        For Each l In lines
-            auto_sub.add_chron(u, l(0), l(1), l(2), l(3), l(4), l(5), If(l.Length > 6, u, DBNull.Value))
-        Next
-        auto_sub.save_chron()
+        Dim u = Data.NewDoc(DocType, "R" & suma, Day, Customer, "", True, suma, 0, Order, Folder, lines)
         Run("update contir set order_id = '" & Order & "' where uniq_cont = '" & u.ToString & "'")
     End Sub
 
