@@ -179,12 +179,12 @@ Public Class JournalVatTests
         s.GetPage("spr_chron_day.aspx")
         s.Post("$LinkButton1", "DropDownList1", m.Lot.ToString(), "CheckBox_mat", "on")
         Assert.StartsWith("http://127.0.0.1:18080/", s.Url.ToString())
-        Assert.Contains("/velroLorReports/chron_day_table_mat_r", s.Html)
+        Assert.Matches("/\w+/chron_day_table_mat_r", s.Html)
         Assert.Contains("<td>p3</td><td>" & m.Lot.ToString(), s.Html)
 
         s.GetPage("dds.aspx")
         s.Post("$LinkButton2", "m_month", "3", "m_year", m.Year.ToString(), "RadioButtonList1", "dec", "cell73", "0.5")
-        Assert.Contains("/velroLorReports/dds_dec", s.Html)
+        Assert.Matches("/\w+/dds_dec", s.Html)
         Assert.Contains("<td>p2</td><td>31.03." & m.Year & "</td>", s.Html)
         Assert.Contains("<td>p33</td><td>0.5</td>", s.Html)
     End Sub

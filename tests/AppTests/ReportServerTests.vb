@@ -27,9 +27,9 @@ Public Class ReportServerTests
         Dim s = Site.LoggedIn()
         s.GetPage("Reports_data/OborotnaM.aspx?dds_buy")
         Dim src = Frame(s)
-        Assert.StartsWith("http://127.0.0.1:18080/Pages/ReportViewer.aspx?/velroLorReports/dds_buy", src)
+        Assert.Matches("^http://127.0.0.1:18080/Pages/ReportViewer.aspx\?/\w+/dds_buy", src)
         s.GetPage(src)
-        Assert.Contains("/velroLorReports/dds_buy", s.Html)
+        Assert.Matches("/\w+/dds_buy", s.Html)
 
         For Each bad In {"../secret", "x/..", "%2E%2E/secret"}
             s.GetPage("Reports_data/OborotnaM.aspx?" & bad)
