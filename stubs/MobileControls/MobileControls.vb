@@ -48,7 +48,6 @@ Namespace System.Web.UI.MobileControls
                 _active = value
                 ViewState("activeForm") = value.ID
                 If old Is value AndAlso shown Then Return
-                If old IsNot value AndAlso old IsNot Nothing AndAlso shown Then old.OnDeactivate()
                 _activated = True
                 value.OnActivate()
             End Set
@@ -76,7 +75,6 @@ Namespace System.Web.UI.MobileControls
         Implements IPostBackEventHandler
 
         Public Event Activate As EventHandler
-        Public Event Deactivate As EventHandler
         Public Event Paginated As EventHandler
 
         Public Property Title As String = ""
@@ -108,10 +106,6 @@ Namespace System.Web.UI.MobileControls
 
         Friend Sub OnActivate()
             RaiseEvent Activate(Me, EventArgs.Empty)
-        End Sub
-
-        Friend Sub OnDeactivate()
-            RaiseEvent Deactivate(Me, EventArgs.Empty)
         End Sub
 
         Private Sub RaisePostBackEvent(ByVal eventArgument As String) Implements IPostBackEventHandler.RaisePostBackEvent
@@ -203,8 +197,6 @@ Namespace System.Web.UI.MobileControls
 
         Public Property Password As Boolean
 
-        Public Property Size As Integer
-
         Private Function LoadPostData(ByVal postDataKey As String, ByVal postCollection As NameValueCollection) As Boolean Implements IPostBackDataHandler.LoadPostData
             Dim v As String = postCollection(UniqueID)
             If v Is Nothing OrElse v = Text Then Return False
@@ -217,7 +209,7 @@ Namespace System.Web.UI.MobileControls
 
         Protected Overrides Sub RenderContent(ByVal w As HtmlTextWriter)
             w.Write("<input type=""" & If(Password, "password", "text") & """ name=""" & UniqueID & """ id=""" & ClientID & """ value=""" &
-                    If(Password, "", HttpUtility.HtmlAttributeEncode(Text)) & """" & If(Size > 0, " size=""" & Size & """", "") & " />")
+                    If(Password, "", HttpUtility.HtmlAttributeEncode(Text)) & """" & " />")
         End Sub
     End Class
 
@@ -258,12 +250,8 @@ Namespace System.Web.UI.MobileControls
     Public Class Image
         Inherits MobileControl
 
-        Public Property ImageUrl As String = ""
-
-        Public Property AlternateText As String = ""
-
+        ' No page gives an image its address, so it shows nothing.
         Protected Overrides Sub RenderContent(ByVal w As HtmlTextWriter)
-            w.Write("<img src=""" & HttpUtility.HtmlAttributeEncode(ResolveUrl(ImageUrl)) & """ alt=""" & HttpUtility.HtmlAttributeEncode(AlternateText) & """ />")
         End Sub
     End Class
 
@@ -418,33 +406,13 @@ Namespace System.Web.UI.MobileControls
         End Function
     End Class
 
-    Public Class MobileListItem
-        Public Property Text As String
-        Public Property Value As String
-        Public Property Index As Integer
-    End Class
-
-    Public Class ListCommandEventArgs
-        Inherits WebControls.CommandEventArgs
-
-        Public ReadOnly Property ListItem As MobileListItem
-
-        Public Sub New(ByVal item As MobileListItem)
-            MyBase.New("", item.Value)
-            ListItem = item
-        End Sub
-    End Class
-
-    ''' <summary>A list of texts bound to a data source; items are links when ItemCommand is handled.</summary>
+    ''' <summary>A list of texts bound to a data source.</summary>
     Public Class List
         Inherits PagedControl
-        Implements IPostBackEventHandler
 
         Public Property DataSource As Object
         Public Property DataTextField As String = ""
-        Public Property DataValueField As String = ""
-        Public ReadOnly Property Items As New List(Of MobileListItem)
-        Public Event ItemCommand As EventHandler(Of ListCommandEventArgs)
+        Public ReadOnly Property Items As New List(Of String)
 
         Protected Overrides ReadOnly Property BoundCount As Integer
             Get
@@ -456,28 +424,18 @@ Namespace System.Web.UI.MobileControls
             MyBase.OnDataBinding(e)
             Dim names As New List(Of String)
             Dim rows As List(Of String()) = ReadRows(DataSource, names)
-            Items.Clear()
             Dim t As Integer = Math.Max(0, FieldIndex(names, DataTextField))
-            Dim v As Integer = FieldIndex(names, DataValueField)
-            For Each r As String() In rows
-                Items.Add(New MobileListItem With {.Text = r(t), .Value = r(If(v < 0, t, v)), .Index = Items.Count})
-            Next
+            Items.Clear()
+            Items.AddRange(rows.Select(Function(r) r(t)))
         End Sub
 
         Protected Overrides Function SaveViewState() As Object
-            Dim names As New List(Of String) From {"Text", "Value"}
-            Return New Pair(MyBase.SaveViewState(), Pack(names, Items.Select(Function(i) New String() {i.Text, i.Value})))
+            Return New Pair(MyBase.SaveViewState(), Pack(New List(Of String) From {"Text"}, Items.Select(Function(i) New String() {i})))
         End Function
 
         Protected Overrides Sub LoadViewState(ByVal savedState As Object)
             Items.Clear()
-            For Each r As String() In Restore(savedState, New List(Of String))
-                Items.Add(New MobileListItem With {.Text = r(0), .Value = r(1), .Index = Items.Count})
-            Next
-        End Sub
-
-        Private Sub RaisePostBackEvent(ByVal eventArgument As String) Implements IPostBackEventHandler.RaisePostBackEvent
-            RaiseEvent ItemCommand(Me, New ListCommandEventArgs(Items(CInt(eventArgument))))
+            Items.AddRange(Restore(savedState, New List(Of String)).Select(Function(r) r(0)))
         End Sub
 
         Protected Overrides Sub Render(ByVal w As HtmlTextWriter)
@@ -488,8 +446,7 @@ Namespace System.Web.UI.MobileControls
             Dim first As Integer
             Dim n As Integer = Window(first)
             For i As Integer = first To first + n - 1
-                Dim t As String = Enc(Items(i).Text)
-                w.Write(If(ItemCommandEvent Is Nothing, t, PostBackLink(Me, i.ToString(), t)) & "<br />" & vbLf)
+                w.Write(Enc(Items(i)) & "<br />" & vbLf)
             Next
         End Sub
     End Class
