@@ -84,7 +84,7 @@ NGINX
 }
 
 stop() {
-  for n in sqlserver reportserver fastcgi; do [ -f "$RUN/$n.pid" ] && kill "$(cat "$RUN/$n.pid")" 2>/dev/null; rm -f "$RUN/$n.pid"; done
+  for n in sqlserver reportserver fastcgi; do [ -f "$RUN/$n.pid" ] && kill "$(cat "$RUN/$n.pid")" 2>/dev/null || true; rm -f "$RUN/$n.pid"; done
   [ -f "$RUN/nginx.pid" ] && nginx -c "$RUN/nginx.conf" -s stop 2>/dev/null || true
   pg $PGBIN/pg_ctl -D "$PGDATA" -w stop >/dev/null 2>&1 || true
 }

@@ -1,4 +1,4 @@
-Imports System.Data.SqlClient
+﻿Imports System.Data.SqlClient
 Imports System.Globalization
 Imports System.Net
 Imports System.Text.RegularExpressions
@@ -41,7 +41,9 @@ Public Class DesktopTests
         Dim nom = "F" & DateTime.Now.ToString("HHmmssfff"), tax = "7" & DateTime.Now.ToString("HHmmssfff"), doc As String
         Using c As New SqlConnection(Site.Conn)
             c.Open()
-            doc = New SqlCommand("select min(doc_id) from doctype", c).ExecuteScalar().ToString
+            Dim kind = New SqlCommand("insert into doctype (doc_id, des) select coalesce(max(doc_id), 0) + 1, @nom from doctype returning doc_id", c)
+            kind.Parameters.AddWithValue("@nom", nom)
+            doc = kind.ExecuteScalar().ToString
             Dim ins = New SqlCommand("insert into contir (contir_date, doc_id, doc_nom, doc_date, papka_id, tax_number) values ('02.15.2026', @doc, @nom, '02.15.2026', 1, @tax)", c)
             ins.Parameters.AddWithValue("@doc", doc)
             ins.Parameters.AddWithValue("@nom", nom)

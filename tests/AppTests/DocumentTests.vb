@@ -1,4 +1,4 @@
-Imports System.Data
+﻿Imports System.Data
 Imports System.Net
 Imports System.Text.RegularExpressions
 Imports Xunit
@@ -29,7 +29,7 @@ Public Class DocumentTests
     ''' <summary>A document type (doc_type: 1 a VAT ledger) with its scheme as account, flag_dk pairs.</summary>
     Private Shared Function DocType(ByVal ledger As Integer, ByVal ParamArray scheme() As Integer) As Short
         Dim des = "Вид " & T & " " & String.Join("", scheme)
-        Run("insert into doctype (doc_id, des, doc_type) select max(doc_id) + 1, '" & des & "', " & ledger & " from doctype")
+        Run("insert into doctype (doc_id, des, doc_type) select coalesce(max(doc_id), 0) + 1, '" & des & "', " & ledger & " from doctype")
         Dim id As Short = Rows("select doc_id from doctype where des = '" & des & "'")(0)(0)
         For i = 0 To scheme.Length - 1 Step 2
             Run("insert into doc_account (uniq_part, account, sub_account, flag_dk, doc_id, des) select uniq_part, account, sub_account, " &
