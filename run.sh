@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Build, start and test the accounting site. Usage: ./run.sh build|db|start|stop|test
+# Build, start and test the accounting site. Usage: ./run.sh build|db [name]|start|stop|test
 set -euo pipefail
 cd "$(dirname "$0")"
 ROOT=$PWD
@@ -21,16 +21,18 @@ start_db() {
     pg $PGBIN/pg_ctl -D "$PGDATA" -o "-p 54320 -k $RUN -c listen_addresses=127.0.0.1" -l "$RUN/pg.log" -w start >/dev/null
 }
 
-load_db() { # (re)create database acc from db/*.sql
+load_db() { # (re)create database $1 (acc) from db/*.sql
+  local db=${1:-acc}
   export PGPASSWORD=postgres
-  psql -q -h 127.0.0.1 -p 54320 -U postgres -d postgres -v ON_ERROR_STOP=1 <<'SQL'
-DROP DATABASE IF EXISTS acc WITH (FORCE);
-DO $$ BEGIN IF NOT EXISTS (SELECT 1 FROM pg_roles WHERE rolname = 'sa') THEN CREATE ROLE sa LOGIN PASSWORD 'sa'; END IF; END $$;
+  psql -q -h 127.0.0.1 -p 54320 -U postgres -d postgres -v ON_ERROR_STOP=1 <<SQL
+SET client_min_messages = warning;
+DROP DATABASE IF EXISTS $db WITH (FORCE);
+DO \$\$ BEGIN IF NOT EXISTS (SELECT 1 FROM pg_roles WHERE rolname = 'sa') THEN CREATE ROLE sa LOGIN PASSWORD 'sa'; END IF; END \$\$;
 ALTER ROLE sa SUPERUSER;
-CREATE DATABASE acc OWNER sa;
+CREATE DATABASE $db OWNER sa;
 SQL
   export PGPASSWORD=sa
-  for f in db/*.sql; do psql -q -h 127.0.0.1 -p 54320 -U sa -d acc -v ON_ERROR_STOP=1 -f "$f" >/dev/null; done
+  for f in db/*.sql; do psql -q -h 127.0.0.1 -p 54320 -U sa -d $db -v ON_ERROR_STOP=1 -f "$f" >/dev/null; done
 }
 
 PARTS="001_altaNo/src/altaNo.vbproj 010_sql/src/sql.vbproj 009_part/src/App.vbproj 002_part/src/App.vbproj
@@ -66,6 +68,7 @@ http {
   client_body_temp_path $RUN; fastcgi_temp_path $RUN; proxy_temp_path $RUN; uwsgi_temp_path $RUN; scgi_temp_path $RUN;
   server {
     listen 127.0.0.1:8080;
+    charset utf-8;
     root $ROOT/web;
     index Default.aspx;
     location / {
@@ -91,10 +94,10 @@ stop() {
 
 case "${1:-}" in
   build) build ;;
-  db) start_db; load_db ;;
+  db) start_db; load_db "${2:-acc}" ;;
   start) start ;;
   stop) stop ;;
-  test) build; stop; start_db; load_db; start
+  test) build; stop; start_db; load_db; load_db acc2; start
     set +e; dotnet test tests/AppTests | tee "$RUN/test.log"; rc=${PIPESTATUS[0]}
     sed -nE 's/.*Failed: +([0-9]+), Passed: +([0-9]+).*/\2 passed, \1 failed/p' "$RUN/test.log"; exit $rc ;;
   *) echo "usage: $0 build|db|start|stop|test"; exit 2 ;;

@@ -11,7 +11,14 @@ Public Class DesktopDefault
     ' Loads the user's period and rights and the firm into auto_sub, as MobileDefault does; the
     ' desktop pages read the period from Session as dates and from auto_sub as "dd.MM.yyyy" text.
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        sys_user.Text = altaNo.return_users.return_user
+        Try
+            sys_user.Text = altaNo.return_users.return_user
+        Catch ex As SqlException
+            ' A failed login goes back to File_connection, which shows the database's message.
+            message_text = ex.Errors(0).Message
+            Dim csb As New SqlConnectionStringBuilder(ConnectionString)
+            Response.Redirect("File_connection.aspx?" & csb.DataSource.Replace(",", "&") & "&" & csb.UserID & "&" & csb.InitialCatalog)
+        End Try
         open_users(sys_user.Text)
         If f_rst.Read() Then
             Session("c_date1") = f_rst.GetDateTime(1)

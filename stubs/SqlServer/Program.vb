@@ -4,7 +4,7 @@
 ' Start:  dotnet run --project stubs/SqlServer -- 14330
 '    or:  dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServer.dll 14330
 ' Port: first argument, else environment variable SQLSERVER_PORT, else 14330.
-' Each TDS connection opens one PostgreSQL connection (127.0.0.1:54320) with the login's user name,
+' Each TDS connection opens one unpooled PostgreSQL connection (127.0.0.1:54320, opened anew when the server ends it) with the login's user name,
 ' password and database. No encryption; TDS 7.4 as System.Data.SqlClient speaks it.
 
 Module Program
@@ -60,11 +60,8 @@ Class Session
         If BitConverter.ToInt32(d, 8) >= 512 Then size = BitConverter.ToInt32(d, 8)
         Try
             pg = New NpgsqlConnection(New NpgsqlConnectionStringBuilder With {.Host = "127.0.0.1", .Port = 54320,
-                .Username = user, .Password = Encoding.Unicode.GetString(pw), .Database = If(db = "", Nothing, db)}.ConnectionString)
-            pg.Open()
-            Using c As New NpgsqlCommand("SET DateStyle = 'ISO, MDY'", pg)
-                c.ExecuteNonQuery()
-            End Using
+                .Username = user, .Password = Encoding.Unicode.GetString(pw), .Database = If(db = "", Nothing, db), .Pooling = False}.ConnectionString)
+            OpenPg()
             EnvChange(w, 1, Encoding.Unicode.GetBytes(pg.Database))
             EnvChange(w, 7, Collation)
             LoginAck(w, d.Skip(4).Take(4).Reverse().ToArray())
@@ -78,6 +75,13 @@ Class Session
         Send(s, 4, ms.ToArray(), size)
         Return pg IsNot Nothing
     End Function
+
+    Sub OpenPg()
+        pg.Open()
+        Using c As New NpgsqlCommand("SET DateStyle = 'ISO, MDY'", pg)
+            c.ExecuteNonQuery()
+        End Using
+    End Sub
 
     Function Answer(type As Byte, msg As Byte()) As Byte()
         Dim ms As New MemoryStream, w As New BinaryWriter(ms)
@@ -128,7 +132,13 @@ Class Session
         For n = 0 To list.Count - 1
             Dim more = If(inProc OrElse n < list.Count - 1, DoneMore, 0)
             Try
-                RunStatement(w, Translate(list(n), prms, pg), tok, more)
+                Try
+                    RunStatement(w, Translate(list(n), prms, pg), tok, more)
+                Catch ex As Exception When n = 0 AndAlso pg.State = Data.ConnectionState.Closed
+                    ' The server ended the PostgreSQL connection (its database dropped and made anew): a new one runs the batch.
+                    OpenPg()
+                    RunStatement(w, Translate(list(n), prms, pg), tok, more)
+                End Try
             Catch ex As Exception
                 ErrorToken(w, 50000, 16, If(TryCast(ex, PostgresException)?.MessageText, ex.Message))
                 Done(w, tok, DoneError Or If(inProc, DoneMore, 0), 0, 0)
@@ -185,7 +195,8 @@ Class Session
         Return Convert.ToString(v, CultureInfo.InvariantCulture)
     End Function
 
-    ''' <summary>The TDS type of a result column; smallint columns declared as domain tinyint go out as tinyint.</summary>
+    ''' <summary>The TDS type of a result column; smallint columns declared as domain tinyint go out as tinyint, and a
+    ''' function's tsql_decimal column as decimal with no decimals.</summary>
     Function ColType(c As Schema.NpgsqlDbColumn, st As PgStatement, i As Integer) As TType
         Select Case c.TypeOID
             Case 16 : Return New TType(&H68, 1)
@@ -194,7 +205,7 @@ Class Session
             Case 20 : Return New TType(&H26, 8)
             Case 700 : Return New TType(&H6D, 4)
             Case 701 : Return New TType(&H6D, 8)
-            Case 790, 1700 : Return New TType(&H6E, 8)
+            Case 790, 1700 : Return If(c.TableOID = 0 AndAlso DeclaredType(c, st, i) = "tsql_decimal", New TType(&H6A, 17) With {.Prec = 38}, New TType(&H6E, 8))
             Case 2950 : Return New TType(&H24, 16)
             Case 1082, 1114, 1184 : Return New TType(&H6F, 8)
         End Select

@@ -21,10 +21,10 @@ Public Class Site
         Client.DefaultRequestHeaders.Add("User-Agent", userAgent)
     End Sub
 
-    ''' <summary>A session that has connected through File_connection as the seeded user.</summary>
-    Public Shared Function LoggedIn() As Site
+    ''' <summary>A session that has connected through File_connection as the seeded user (to database acc, or db).</summary>
+    Public Shared Function LoggedIn(Optional ByVal db As String = "acc") As Site
         Dim s As New Site()
-        s.GetPage("Default.aspx?127.0.0.1&14330&sa&acc")
+        s.GetPage("Default.aspx?127.0.0.1&14330&sa&" & db)
         s.Post("OK", "t_password", "sa", "t_reportserver", "127.0.0.1:18080")
         Return s
     End Function
