@@ -97,14 +97,16 @@ Public Module [document_sub]
             ElseIf m_pr_prih = 6 Or m_pr_prih = 7 Then ' fifo and lifo methods
                 path_name = "exec mat_fifo_lifo @p1,@p2,@p3,@p4 output,@p5 output,@p6 output"
                 my_commandA = New SqlCommand(path_name, my_connectionA)
-                my_commandA.Parameters.Add("@p2", SqlDbType.Real).Value = 1
-                my_commandA.Parameters.Add("@p3", SqlDbType.Money).Value = 1
-                my_commandA.Parameters.Add("@p4", SqlDbType.Real)
+                my_commandA.Parameters.AddWithValue("@p1", uniq_part1_1)
+                my_commandA.Parameters.Add("@p2", SqlDbType.Real).Value = kredit_m
+                my_commandA.Parameters.Add("@p3", SqlDbType.Money).Value = m_pr_prih
+                my_commandA.Parameters.Add("@p4", SqlDbType.Real).Direction = ParameterDirection.Output
                 param = my_commandA.Parameters.Add("@p5", SqlDbType.Money)
+                param.Direction = ParameterDirection.Output
                 param_out_data = my_commandA.Parameters.Add("@p6", SqlDbType.Real)
                 param_out_data.Direction = ParameterDirection.Output
-                my_connectionA.Open()
                 my_commandA.ExecuteNonQuery()
+                check_uniq = param.Value
             Else
                 ' For an unsupported method only the message is set; the return value keeps its
                 ' default of 0.

@@ -38,8 +38,8 @@ Partial Class contir_chron_40_sdelka
             debit = 0
             debit_minor = 0
         Else
-            debit = ostatok
-            debit_minor = ostatok_minor
+            debit = -ostatok
+            debit_minor = -ostatok_minor
             kredit = 0
             kredit_minor = 0
         End If
@@ -63,7 +63,7 @@ Partial Class contir_chron_40_sdelka
         chr_id = System.ComponentModel.TypeDescriptor.GetConverter(chr_id).ConvertFrom(uniq_chron)
 
         Dim moyDB As New ChronsDB
-        str = moyDB.UpdateChron(debit, kredit, debit_minor, kredit_minor, False, ext_obj, gu_id, chr_id)
+        str = moyDB.UpdateChron(debit, kredit, debit_minor, kredit_minor, ostatok < 0, ext_obj, gu_id, chr_id)
 
         Server.Transfer("contir_form_new.aspx?uniq_cont=" + Session("uniq_cont"))
     End Sub

@@ -60,7 +60,7 @@ Partial Class contir_form_new
             GridViewContir.Visible = True
             NewButton.Visible = True
         End If
-        MessageLabel.Text = ""
+        If commandName <> "" Then MessageLabel.Text = ""
     End Sub
 
     Protected Sub Form_contir_ItemUpdating(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.FormViewUpdateEventArgs) Handles Form_contir.ItemUpdating

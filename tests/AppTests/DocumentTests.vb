@@ -15,11 +15,11 @@ Public Class DocumentTests
         Day = CDate(Rows("select c_date1 from usersa where account_name = 'sa'")(0)(0)).AddDays(10)
         Run("insert into company (tax_number, name) values ('" & Tax & "', 'Клиент " & T & "')")
         Run("insert into notes (des) values ('" & Note & "')")
-        For Each a In {411, 702, 503, 601, 611}
+        For Each a In {411, 702, 503, 601, 611, 401, 304}
             Run("insert into accounts (account, sub_account, des) select " & a & ", min(n), '" & T & "' from generate_series(1, 999) n where not exists " &
                 "(select 1 from accounts where account = " & a & " and sub_account = n) and not exists (select 1 from account_partidi where account = " & a & " and sub_account = n)")
             Acc(a) = a & CInt(Rows("select sub_account from accounts where account = " & a & " and des = '" & T & "'")(0)(0)).ToString("000")
-            Run("insert into account_partidi (account, sub_account, p1_id) values (" & a & ", " & Acc(a).Substring(3) & ", '" & If(a = 411, Tax, a & T) & "')")
+            Run("insert into account_partidi (account, sub_account, p1_id) values (" & a & ", " & Acc(a).Substring(3) & ", '" & If(a = 411 OrElse a = 401, Tax, a & T) & "')")
         Next
         Invoice = DocType(0, 411, 1, 702, 0)
         Bank = DocType(1, 411, 1, 503, 0)
@@ -53,12 +53,13 @@ Public Class DocumentTests
                "Form_contir$DropDownListMeasure", "ЛВ.", "Form_contir$suma_valTextBox", "", "Form_contir$fixingTextBox", "", "Form_contir$TextBox_note", T)
     End Sub
 
-    ''' <summary>Adds a posting through Form_chron: account (411, 702...), analytic text, amounts.</summary>
-    Private Shared Sub AddPosting(ByVal s As Site, ByVal account As Integer, ByVal p1 As String, ByVal debit As String, ByVal kredit As String)
+    ''' <summary>Adds a posting through Form_chron: account (411, 702...), analytic text, amounts, credited quantity.</summary>
+    Private Shared Sub AddPosting(ByVal s As Site, ByVal account As Integer, ByVal p1 As String, ByVal debit As String, ByVal kredit As String,
+                                  Optional ByVal kreditMat As String = "")
         s.Post("$NewButton")
         s.Post("$Form_chron$InsertButton", "Form_chron$DropDownListAccount", Acc(account), "Form_chron$p1_idTextBox", p1, "Form_chron$p2_idTextBox", "",
                "Form_chron$p3_idTextBox", "", "Form_chron$debitTextBox", debit, "Form_chron$kreditTextBox", kredit, "Form_chron$debit_matTextBox", "",
-               "Form_chron$kredit_matTextBox", "", "Form_chron$DropDownListKontragent", "")
+               "Form_chron$kredit_matTextBox", kreditMat, "Form_chron$DropDownListKontragent", "")
     End Sub
 
     Private Shared Function Uniq(ByVal nom As String) As String
@@ -168,6 +169,37 @@ Public Class DocumentTests
     End Sub
 
     <Fact>
+    Public Sub TheDocumentsLinksShowTheirMessages()
+        Dim s = Site.LoggedIn()
+        NewDoc(s, T & "L", DocType(0))
+        s.Post("$Form_contir$LinkButton_auto_cont")
+        Assert.Equal("Към документа няма контировки !!!", Message(s.Html))
+        AddPosting(s, 411, Tax, "100", "")
+        AddPosting(s, 503, "", "", "100")
+        s.Post("$Form_contir$EditButton")
+        s.Post("$Form_contir$UpdateButton", "Form_contir$f1", "on")
+        For Each link In {"LinkButton_auto_cont", "LinkButton_conn_doc", "LinkButton_tertip"}
+            s.Post("$Form_contir$" & link)
+            Assert.Equal("Kонтировката е вече осчетоводена !!!", Message(s.Html))
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FifoAndLifoPriceAnIssueFromTheReceiptsInTheirOrder()
+        altaNo.auto_sub.ConnectionString = Site.Conn
+        Dim lot = Rows("select uniq_part from account_partidi where p1_id = '304" & T & "'")(0)(0)
+        Data.NewDoc(Invoice, T & "R1", Day, Tax, "", True, 20, 0, "0000000000", 0, {lot, 1, 20D, 0D, 10.0, 0.0})
+        Data.NewDoc(Invoice, T & "R2", Day.AddDays(1), Tax, "", True, 30, 0, "0000000000", 0, {lot, 1, 30D, 0D, 10.0, 0.0})
+        Dim s = Site.LoggedIn()
+        NewDoc(s, T & "I")
+        For Each method In {6, 7}
+            Run("update accounts set type_id = 1, pr_prih = " & method & " where account = 304 and sub_account = " & Acc(304).Substring(3))
+            AddPosting(s, 304, "", "", "", "12")
+        Next
+        Assert.Equal({Acc(304) & " 304" & T & " 0.00 26.00", Acc(304) & " 304" & T & " 0.00 34.00"}, Postings(Uniq(T & "I")).OrderBy(Function(x) x))
+    End Sub
+
+    <Fact>
     Public Sub DatesOutsideThePeriodOrBeforeTheDocumentAreRefused()
         Dim s = Site.LoggedIn()
         NewDoc(s, T & "D", contirDate:=D(-1))
@@ -236,5 +268,25 @@ Public Class DocumentTests
         Assert.Matches("label_ostatak_" & deal.Groups(2).Value & """>200.0000</span>", s.Html)
         s.Post("$GridView1|" & deal.Groups(1).Value)
         Assert.Equal({Acc(411) & " " & Tax & " 0.00 200.00 " & T & "O"}, Postings(Uniq(T & "Q")))
+    End Sub
+
+    <Fact>
+    Public Sub SdelkaClosesASuppliersDealWithADebitAndTheDocumentPosts()
+        Dim s = Site.LoggedIn()
+        NewDoc(s, T & "V")
+        AddPosting(s, 401, Tax, "", "120")
+        Run("update chron set uniq_cor = uniq_cont where uniq_cont = '" & Uniq(T & "V") & "'")
+        NewDoc(s, T & "W")
+        AddPosting(s, 401, Tax, "30", "")
+        s.Post("$GridViewContir|sdelka$0")
+        Dim deal = Regex.Match(s.Html, "(Select\$(\d+))&#39;\)"">Select</a></td><td>\d+</td><td>" & T & "V</td>")
+        Assert.Matches("label_ostatak_" & deal.Groups(2).Value & """>-120.0000</span>", s.Html)
+        s.Post("$GridView1|" & deal.Groups(1).Value)
+        Assert.Equal({Acc(401) & " " & Tax & " 120.00 0.00 " & T & "V"}, Postings(Uniq(T & "W")))
+        s.GetPage("contir_form_new.aspx?uniq_cont=" & Uniq(T & "W"))
+        AddPosting(s, 503, "", "", "120")
+        s.Post("$Form_contir$EditButton")
+        s.Post("$Form_contir$UpdateButton", "Form_contir$f1", "on")
+        Assert.Equal("O.K.", Message(s.Html))
     End Sub
 End Class
