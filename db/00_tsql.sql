@@ -1,5 +1,7 @@
 -- What the T-SQL texts of the code need and PostgreSQL lacks (see notes/CONVENTIONS.md).
 CREATE DOMAIN tinyint AS smallint CHECK (VALUE BETWEEN 0 AND 255);
+-- T-SQL's decimal (precision 18, scale 0): a whole number that goes out as decimal, where other numerics go out as money.
+CREATE DOMAIN tsql_decimal AS numeric(18, 0);
 
 CREATE FUNCTION getdate() RETURNS timestamp LANGUAGE sql STABLE AS 'SELECT localtimestamp';
 CREATE FUNCTION isnull(anycompatible, anycompatible) RETURNS anycompatible LANGUAGE sql IMMUTABLE AS 'SELECT coalesce($1, $2)';

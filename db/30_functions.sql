@@ -5,13 +5,15 @@
 
 CREATE FUNCTION return_user(OUT p1 varchar) LANGUAGE sql STABLE AS 'SELECT session_user::varchar';
 
--- Documents of a period, one document, and the list of the mobile pages.
+-- Documents of a period, one document, and the list of the mobile pages (p5: its filter, conditions each ending in "And").
 CREATE FUNCTION contir_stored_internet(p1 integer, p2 integer, p3 timestamp, p4 timestamp) RETURNS SETOF contir_internet
 LANGUAGE sql STABLE AS $$
   SELECT * FROM contir_internet WHERE contir_date BETWEEN p3 AND p4 AND (flag_of = (p1 <> 0) OR flag_of = (p2 <> 0))
   ORDER BY contir_date, i_cert $$;
-CREATE FUNCTION contir_stored_internet_mobile(p1 integer, p2 integer, p3 timestamp, p4 timestamp) RETURNS SETOF contir_internet
-LANGUAGE sql STABLE AS 'SELECT * FROM contir_stored_internet(p1, p2, p3, p4)';
+CREATE FUNCTION contir_stored_internet_mobile(p1 integer, p2 integer, p3 timestamp, p4 timestamp, p5 text DEFAULT '') RETURNS SETOF contir_internet
+LANGUAGE plpgsql STABLE AS $$ BEGIN
+  RETURN QUERY EXECUTE 'SELECT * FROM contir_stored_internet($1, $2, $3, $4) WHERE ' || p5 || ' true' USING p1, p2, p3, p4;
+END $$;
 CREATE FUNCTION contir_stored_internet_uniq(p1 uuid) RETURNS SETOF contir_internet
 LANGUAGE sql STABLE AS 'SELECT * FROM contir_internet WHERE uniq_cont = p1';
 
@@ -214,11 +216,11 @@ LANGUAGE sql STABLE AS $$
   FROM contir_dds_stored(p1, p2, p3) WHERE col10 <> 0 GROUP BY vat_number ORDER BY vat_number $$;
 -- VIES totals (NULL total when there is nothing to declare), number of VIR lines, and the declarant.
 CREATE FUNCTION contir_dds_stored_vies_sum(p1 text, p2 text, p3 integer)
-RETURNS TABLE(total numeric, total_tri numeric, lines numeric, total_3 numeric, total_serv numeric, egn varchar, vat_number varchar,
+RETURNS TABLE(total numeric, total_tri numeric, lines tsql_decimal, total_3 numeric, total_serv numeric, egn varchar, vat_number varchar,
   name varchar, city varchar, contact varchar, phone varchar, address varchar)
 LANGUAGE sql STABLE AS $$
   SELECT v.t, 0::numeric, v.n, 0::numeric, 0::numeric, f.shef_egn, f.vat_number, f.name, f.city, f.contact, f.phone_1, f.street
-  FROM firma f, (SELECT sum(col10) AS t, count(DISTINCT vat_number)::numeric AS n FROM contir_dds_stored(p1, p2, p3) WHERE col10 <> 0) v
+  FROM firma f, (SELECT sum(col10) AS t, count(DISTINCT vat_number)::tsql_decimal AS n FROM contir_dds_stored(p1, p2, p3) WHERE col10 <> 0) v
   LIMIT 1 $$;
 
 -- Day journal (Reports_build/chron_day_table.aspx): posted lines of lot p3 from p1 to p2, each with the lot's

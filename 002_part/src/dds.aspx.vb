@@ -169,7 +169,7 @@ Partial Public Class dds_new
         Dim my_binary_writer As New BinaryWriter(my_file_stream)
 
         Dim m_my_sql_select As String
-        m_my_sql_select = "EXEC contir_dds_stored_decl @s_date, @e_date"
+        m_my_sql_select = "EXEC contir_dds_stored_decl @s_date, @e_date, @p3"
 
         Dim my_sting As StringBuilder
         Dim m_my_sql_comand As SqlClient.SqlCommand
@@ -181,6 +181,7 @@ Partial Public Class dds_new
         m_my_sql_comand = New SqlClient.SqlCommand(m_my_sql_select, m_my_connection)
         m_my_sql_comand.Parameters.AddWithValue("@s_date", s_date)
         m_my_sql_comand.Parameters.AddWithValue("@e_date", e_date)
+        m_my_sql_comand.Parameters.AddWithValue("@p3", Val(cell73.Text))
         m_my_connection.Open()
         reader = m_my_sql_comand.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
 
@@ -890,7 +891,7 @@ Partial Public Class dds_new
                 my_sting.Append("VTR;")
                 my_sting.Append(my_mult_tax_number + ";" + my_decl_tax_number + ";")
                 my_sting.Append(my_mult_city + " " + my_mult_contact + " " + my_mult_name)
-                my_sting.Append(my_mult_name + ";" + my_hold)
+                my_sting.Append(";" + my_hold)
 
                 encodedChars = targetEncoding.GetBytes(my_sting.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)

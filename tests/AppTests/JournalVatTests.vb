@@ -109,7 +109,7 @@ Public Class JournalVatTests
         Dim egn As String = Scalar("select top 1 shef_egn from firma")
         Dim s = Site.LoggedIn()
         s.GetPage("dds.aspx")
-        s.Post("Button1", "m_month", "3", "m_year", m.Year.ToString())
+        s.Post("Button1", "m_month", "3", "m_year", m.Year.ToString(), "cell73", "0.5")
         Dim head = vat.PadRight(15) & m.Year & "03"
 
         Dim sales = FileLines(s, "HyperLink3")
@@ -132,6 +132,7 @@ Public Class JournalVatTests
         Assert.Equal(sales.Sum(Function(l) Amount(l, 167)), cell(0))
         Assert.Equal(sales.Sum(Function(l) Amount(l, 182)), cell(1))
         Assert.Equal({Amount(buys(0), 182), Amount(buys(0), 197)}, {cell(16), cell(17)})
+        Assert.Equal("0.50", decl.Substring(h + 345, 4))
         Assert.Equal(140D, Amount(decl, h + 364))
     End Sub
 
@@ -142,7 +143,8 @@ Public Class JournalVatTests
         s.GetPage("dds.aspx")
         s.Post("Button2", "m_month", "3", "m_year", m.Year.ToString())
         Dim lines = FileLines(s, "HyperLink4")
-        Assert.StartsWith("VHR;03/" & m.Year & ";1", lines(0))
+        Assert.Equal("VHR;03/" & m.Year & ";1", lines(0))
+        Assert.EndsWith(" " & Scalar("select top 1 name from firma").ToString & ";A", lines(2))
         Assert.StartsWith("TTR;500.", lines(3))
         Assert.StartsWith("VIR;1;" & m.EuVat & ";11.03." & m.Year, lines(4))
         Assert.Contains(";500.00;", lines(4))
