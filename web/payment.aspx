@@ -12,7 +12,6 @@
       </asp:MenuItem>
       <asp:MenuItem Text="Номенклатури">
         <asp:MenuItem Text="Сметки" NavigateUrl="~/Nomenkalturi_accounts.aspx" />
-        <asp:MenuItem Text="Партиди" NavigateUrl="~/Nomenkalturi_accounts_partidi.aspx" />
         <asp:MenuItem Text="Контрагенти" NavigateUrl="~/Nomenkalturi_company.aspx" />
         <asp:MenuItem Text="Видове документи" NavigateUrl="~/Nomenkalturi_doctype.aspx" />
         <asp:MenuItem Text="Поръчки" NavigateUrl="~/Nomenkalturi_orders.aspx" />
@@ -26,7 +25,6 @@
       <asp:MenuItem Text="ДДС" NavigateUrl="~/dds.aspx" />
       <asp:MenuItem Text="Справки" NavigateUrl="~/spr_reports.aspx">
         <asp:MenuItem Text="Оборотна ведомост" NavigateUrl="~/Form1.aspx" />
-        <asp:MenuItem Text="Справка по име" NavigateUrl="~/Reports_data/OborotnaM.aspx" />
         <asp:MenuItem Text="Справки по филтър" NavigateUrl="~/spr_reports.aspx" />
       </asp:MenuItem>
     </Items>

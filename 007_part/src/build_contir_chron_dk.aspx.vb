@@ -16,7 +16,7 @@ Partial Class Reports_build_contir_chron_dk
 
     End Sub
 
-    Protected Sub GridView1_RowDataBound(sender As Object, e As GridViewRowEventArgs) Handles GridView1.RowDataBound
+    Protected Sub GridView1_RowCreated(sender As Object, e As GridViewRowEventArgs) Handles GridView1.RowCreated
 
         Dim sds As SqlDataSource
         Select Case e.Row.RowType

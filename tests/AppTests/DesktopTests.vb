@@ -29,6 +29,8 @@ Public Class DesktopTests
         Assert.StartsWith(firm, Shown(s.Html, "firm"))
         Assert.StartsWith(d1.ToString("dd.MM.yyyy") & " - " & d2.ToString("dd.MM.yyyy"), Shown(s.Html, "period"))
         Assert.Contains("href=""spr_reports.aspx""", s.Html)
+        ' No menu entry opens a page without what it reads from its query.
+        Assert.DoesNotMatch("href=""[^""]*(OborotnaM|Nomenkalturi_accounts_partidi)\.aspx""", s.Html)
 
         s.GetPage("spr_reports.aspx")
         Assert.Equal(d1.ToString("MM/dd/yyyy", CultureInfo.InvariantCulture), Shown(s.Html, "data1"))

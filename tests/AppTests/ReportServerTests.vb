@@ -7,19 +7,33 @@ Public Class ReportServerTests
         Return Site.Attr(Regex.Match(s.Html, "<iframe[^>]*>").Value, "src")
     End Function
 
-    <Fact>
-    Public Sub LocalReportShowsTheTurnoverOfThePeriod()
+    ''' <summary>A posted document of the day (MM.dd.yyyy) that debits 77.5 to a new sub-account of 503, which it gives.</summary>
+    Private Shared Function Posted503(ByVal day As String) As Integer
         Dim db As New sql.SQLClass With {.ConnStr = Site.Conn}
         Dim doc = Guid.NewGuid(), lot = Guid.NewGuid(), subAccount = 9000 + New Random().Next(999)
         Assert.Null(db.RunSql(String.Format("insert into account_partidi (uniq_part, account, sub_account) values ('{0}', 503, {1});" &
-            "insert into contir (uniq_cont, contir_date, doc_id, doc_nom, doc_date, papka_id, f_hron) values ('{2}', '03.07.2078', 1, 'R1', '03.07.2078', 1, 1);" &
-            "insert into chron (uniq_cont, uniq_part, flag_dk, debit, kredit) values ('{2}', '{0}', 1, 77.5, 0)", lot, subAccount, doc)))
+            "insert into contir (uniq_cont, contir_date, doc_id, doc_nom, doc_date, papka_id, f_hron) values ('{2}', '{3}', 1, 'R1', '{3}', 1, 1);" &
+            "insert into chron (uniq_cont, uniq_part, flag_dk, debit, kredit) values ('{2}', '{0}', 1, 77.5, 0)", lot, subAccount, doc, day)))
+        Return subAccount
+    End Function
+
+    <Fact>
+    Public Sub LocalReportShowsTheTurnoverOfThePeriod()
+        Dim subAccount = Posted503("03.07.2078")
         Dim s = Site.LoggedIn()
         s.GetPage("spr_reports.aspx")
         s.Post("Button1", "report", "Reports_data/OborotnaD.aspx", "data1", "03/01/2078", "data2", "03/31/2078")
         s.GetPage("Form1.aspx")
         Assert.Matches("<td>503</td><td>" & subAccount & "</td>", s.Html.Replace(vbCrLf, ""))
         Assert.Contains("77.5", s.Html)
+    End Sub
+
+    <Fact>
+    Public Sub LocalReportFromTheMenuShowsTheUsersPeriod()
+        Dim subAccount = Posted503(CDate(Data.Scalar("select c_date2 from usersa where account_name = 'sa'")).ToString("MM.dd.yyyy"))
+        Dim s = Site.LoggedIn()
+        s.GetPage("Form1.aspx")
+        Assert.Matches("<td>503</td><td>" & subAccount & "</td>", s.Html.Replace(vbCrLf, ""))
     End Sub
 
     <Fact>

@@ -107,7 +107,28 @@ Public Class ReportTests
     End Sub
 
     <Fact>
+    Public Sub ContirChronDkReadsThePostingsFromTheUsersDatabase()
+        Dim acc2 As New sql.SQLClass With {.ConnStr = Site.Conn.Replace("Catalog=acc;", "Catalog=acc2;")}, t = "K" & Tag(9)
+        Assert.Null(acc2.RunSql(String.Format("insert into doctype (doc_id, des) select coalesce(max(doc_id), 0) + 1, '{0}' from doctype;" &
+            "insert into account_partidi (uniq_part, account, sub_account) values ('{1}', 501, 1);" &
+            "insert into contir (uniq_cont, contir_date, doc_id, doc_nom, doc_date, papka_id, tax_number) select '{2}', '05.01.2026', doc_id, '{0}', '05.01.2026', 0, '0000000000' from doctype where des = '{0}';" &
+            "insert into chron (uniq_cont, uniq_part, flag_dk, debit) values ('{2}', '{1}', 1, 12.5)", t, Guid.NewGuid(), Guid.NewGuid())))
+        acc2.SQL = "select doc_id from doctype where des = '" & t & "'"
+        Dim s = Site.LoggedIn("acc2")
+        s.GetPage("spr_reports.aspx")
+        s.Post("Button1", "report", "Reports_build/contir_chron_dk.aspx", "data1", "05/01/2026", "data2", "05/01/2026",
+               "dokument", acc2.Populate_view()(0)(0).ToString, "kontragent", "0000000000", "papka", "0")
+        Assert.Contains(t, s.Html)
+        Assert.Matches("<td>501001</td>[\s\S]*?<td[^>]*>12.50</td>", s.Html)
+    End Sub
+
+    <Fact>
     Public Sub OrdersPrihShowsIncomeAndCostsOfTheOrder()
+        ' A draft of the order (not posted) counts in neither.
+        Dim draft = Guid.NewGuid().ToString
+        Run("insert into contir (uniq_cont, contir_date, doc_id, doc_nom, doc_date, papka_id, tax_number, order_id, f_hron) values ('" & draft & "', '" &
+            Day.ToString("yyyy-MM-dd") & "', 0, 'R99', '" & Day.ToString("yyyy-MM-dd") & "', 0, '0000000000', '" & Order & "', 0)")
+        Run("insert into chron (uniq_cont, uniq_part, flag_dk, debit) select '" & draft & "', uniq_part, 1, 99 from account_partidi where account = 602 and sub_account = " & Sub602)
         Dim s = Site.LoggedIn()
         s.GetPage("Reports_build/orders_prih.aspx?order_id=" & Order)
         Assert.Equal({"703", Sub703.ToString, "R703/" & Sub703, "240.00"}, Rows(s.Html, "GridView1").Single())

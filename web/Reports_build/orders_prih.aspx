@@ -28,13 +28,13 @@
             </Columns>
         </asp:GridView>
         <asp:SqlDataSource ID="SqlDataSource1" runat="server" ProviderName="System.Data.SqlClient"
-            SelectCommand="SELECT a.account, a.sub_account, s.des, SUM(h.kredit) AS suma FROM contir c JOIN chron h ON h.uniq_cont = c.uniq_cont JOIN account_partidi a ON a.uniq_part = h.uniq_part LEFT JOIN accounts s ON s.account = a.account AND s.sub_account = a.sub_account WHERE c.order_id = @order_id AND a.account BETWEEN 700 AND 799 GROUP BY a.account, a.sub_account, s.des ORDER BY a.account, a.sub_account">
+            SelectCommand="SELECT a.account, a.sub_account, s.des, SUM(h.kredit) AS suma FROM contir c JOIN chron h ON h.uniq_cont = c.uniq_cont JOIN account_partidi a ON a.uniq_part = h.uniq_part LEFT JOIN accounts s ON s.account = a.account AND s.sub_account = a.sub_account WHERE c.order_id = @order_id AND c.f_hron = 1 AND a.account BETWEEN 700 AND 799 GROUP BY a.account, a.sub_account, s.des ORDER BY a.account, a.sub_account">
             <SelectParameters>
                 <asp:ControlParameter Name="order_id" ControlID="order_id" PropertyName="Text" />
             </SelectParameters>
         </asp:SqlDataSource>
         <asp:SqlDataSource ID="SqlDataSource2" runat="server" ProviderName="System.Data.SqlClient"
-            SelectCommand="SELECT a.account, a.sub_account, s.des, SUM(h.debit) AS suma FROM contir c JOIN chron h ON h.uniq_cont = c.uniq_cont JOIN account_partidi a ON a.uniq_part = h.uniq_part LEFT JOIN accounts s ON s.account = a.account AND s.sub_account = a.sub_account WHERE c.order_id = @order_id AND a.account BETWEEN 600 AND 699 GROUP BY a.account, a.sub_account, s.des ORDER BY a.account, a.sub_account">
+            SelectCommand="SELECT a.account, a.sub_account, s.des, SUM(h.debit) AS suma FROM contir c JOIN chron h ON h.uniq_cont = c.uniq_cont JOIN account_partidi a ON a.uniq_part = h.uniq_part LEFT JOIN accounts s ON s.account = a.account AND s.sub_account = a.sub_account WHERE c.order_id = @order_id AND c.f_hron = 1 AND a.account BETWEEN 600 AND 699 GROUP BY a.account, a.sub_account, s.des ORDER BY a.account, a.sub_account">
             <SelectParameters>
                 <asp:ControlParameter Name="order_id" ControlID="order_id" PropertyName="Text" />
             </SelectParameters>
