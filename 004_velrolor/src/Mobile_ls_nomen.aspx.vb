@@ -147,9 +147,9 @@ Partial Public Class Mobile_ls_nomen
 
             Do While dr.Read
                 arr.Add(New sql.dosie_class("tresh_id", "Код:" & dr.GetSqlByte(0).ToString, dr.GetSqlByte(0).ToString, 2, dr.GetSqlByte(0).ToString, 0))
-                arr.Add(New sql.dosie_class("tres_des", "Описание:" & dr.GetString(1), dr.GetString(1), 1, dr.GetSqlByte(0).ToString, 0))
+                arr.Add(New sql.dosie_class("tresh_des", "Описание:" & dr.GetString(1), dr.GetString(1), 1, dr.GetSqlByte(0).ToString, 0))
                 arr.Add(New sql.dosie_class("tresh", "Сума:" & dr.GetFloat(2).ToString, dr.GetFloat(2).ToString, 2, dr.GetSqlByte(0).ToString, 0))
-                arr.Add(New sql.dosie_class("tres_date", "Година:" & dr.GetDateTime(3).ToString, dr.GetDateTime(3).ToString, 1, dr.GetSqlByte(0).ToString, 0))
+                arr.Add(New sql.dosie_class("val_date", "Година:" & dr.GetDateTime(3).ToString, dr.GetDateTime(3).ToString, 1, dr.GetSqlByte(0).ToString, 0))
             Loop
         End If
         dr.Close()
@@ -328,6 +328,10 @@ Partial Public Class Mobile_ls_nomen
             ElseIf Session("flag_type") = 4 Then
                 condition = "dlaz_id='" & Replace(key1_, "'", "''") & "'"
                 SQL = "Update dlaz set " & text_sql & " where " & condition
+                Comp.RunSql(SQL)
+            ElseIf Session("flag_type") = 10 Then
+                condition = "id=" & CType(key1_, Integer)
+                SQL = "Update plus set " & text_sql & " where " & condition
                 Comp.RunSql(SQL)
             End If
 

@@ -59,7 +59,7 @@ Partial Class Mobile_Mobile_documenti
     End Sub
     Public Function BindMastergrid() As SqlClient.SqlDataReader
         Dim current_sql As String
-        current_sql = "exec contir_stored_internet_mobile " & f_of & "," & f_ck & ",'" & start_date & "','" & end_date & "'"
+        current_sql = "exec contir_stored_internet_mobile " & f_of & "," & f_ck & ",'" & start_date & "','" & end_date & "','" & Replace(Me.Session("a_filter") & "", "'", "''") & "'"
         Comp.SQL = current_sql
         BindMastergrid = Comp.Populate_SqlDataReader()
     End Function
@@ -423,7 +423,7 @@ Partial Class Mobile_Mobile_documenti
 
 
                         If IsNumeric(aorder_id) = True Then
-                            buh_acc = agrup
+                            buh_acc = aorder_id
                             If agrup < 300 Then
 
                                 aorder_id = buh_acc.ToString("0000000000")
@@ -514,7 +514,7 @@ Partial Class Mobile_Mobile_documenti
                 If field_name = "kredit_mat" Then
                     If doss_cl.Editable <> 0 Then
                         Dim dosss As dosie_class
-                        dosss = arr(i + 1)
+                        dosss = arr(i + 2)
                         Dim x As Single
                         Dim sub_sql As String
                         x = altaNo.document_sub.check_uniq(dosss.Editable, Me.Session("uniq_cont"), doss_cl.Editable, sub_sql)
@@ -574,7 +574,7 @@ Partial Class Mobile_Mobile_documenti
             rdr1 = Comp.Populate_SqlDataReader()
             If rdr1.HasRows Then
                 Do While rdr1.Read
-                    arr_nomen.Add(New dosie_class("doc_id", "О-е:" & rdr1.GetSqlString(0).ToString, rdr1.GetSqlString(0).ToString, 2, rdr1.GetSqlInt16(1).ToString, 0))
+                    arr_nomen.Add(New dosie_class("doc_id", "О-е:" & rdr1.GetSqlString(0).ToString, rdr1.GetSqlInt16(1).ToString, 2, rdr1.GetSqlInt16(1).ToString, 0))
                 Loop
             End If
             rdr1.Close()

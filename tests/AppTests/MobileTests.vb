@@ -13,7 +13,7 @@ Public Class MobileTests
     Private Const Phone As String = "Mozilla/5.0 (Linux; Android 13) AppleWebKit/537.36 Mobile Safari/537.36"
     Private Shared ReadOnly T As String = "M" & Tag(7)
     Private Shared ReadOnly Day As New Date(2026, 11, 27)
-    Private Shared DocType, Customer As String, Sub411 As Integer, Lot411 As Guid
+    Private Shared DocType, Customer As String, Sub411 As Integer, Lot411, Lot703 As Guid
 
     Shared Sub New()
         auto_sub.ConnectionString = Site.Conn
@@ -23,7 +23,8 @@ Public Class MobileTests
         Run("insert into company (tax_number, name) values ('" & Customer & "', '" & T & "')")
         Sub411 = NewSub(411, des:=T & 411)
         Lot411 = NewLot(411, Sub411, T)
-        Dim sale = NewDoc("S" & T, Day, True, {Lot411, 1, 240D, 0D, 0.0, 0.0, True}, {NewLot(703, NewSub(703, des:=T & 703), T), 0, 0D, 240D, 0.0, 0.0})
+        Lot703 = NewLot(703, NewSub(703, des:=T & 703), T)
+        Dim sale = NewDoc("S" & T, Day, True, {Lot411, 1, 240D, 0D, 0.0, 0.0, True}, {Lot703, 0, 0D, 240D, 0.0, 0.0})
         NewDoc("P" & T, Day.AddDays(-1), True, {NewLot(501, NewSub(501, des:=T & 501), T), 1, 100D, 0D, 0.0, 0.0}, {Lot411, 0, 0D, 100D, 0.0, 0.0, sale})
     End Sub
 
@@ -94,6 +95,91 @@ Public Class MobileTests
         s.Post("Command_field_add", "TextBox_account", "411", "TextBox_sub_account", Sub411.ToString)
         Assert.Contains(String.Format("СМЕТКА:411{0:000}", Sub411), Lines(s.Html))
         Assert.Equal(1, CInt(Scalar("select count(*) from chron where flag_dk and uniq_cont = '" & doc.ToString & "' and uniq_part = '" & Lot411.ToString & "'")))
+    End Sub
+
+    ''' <summary>A phone on the edit list of document nom (Dokument_edit), found page by page.</summary>
+    Private Shared Function Editing(ByVal nom As String) As Site
+        Dim s = LoggedIn()
+        s.GetPage("mobile/Mobile_documenti.aspx")
+        Do While LinkTo(s.Html, nom) Is Nothing
+            Click(s, ">>")
+        Loop
+        Click(s, nom)
+        Click(s, "Редакция")
+        Return s
+    End Function
+
+    <Fact>
+    Public Sub PostingADocumentPadsItsNumberToTenDigits()
+        Dim nom = New Random().Next(100000000, 999999999).ToString
+        Dim doc = NewDoc(nom, Day, False, {Lot411, 1, 50D, 0D, 0.0, 0.0}, {Lot703, 0, 0D, 50D, 0.0, 0.0})
+        Dim s = Editing(nom)
+        Click(s, "..UNCHECKED..")
+        s.Post("Command_save", "Editable", "1")
+        Assert.Equal({"0" & nom, "True"}, Rows("select doc_nom, f_hron from contir where uniq_cont = '" & doc.ToString & "'")(0).Row.ItemArray.Select(Function(x) x.ToString))
+    End Sub
+
+    <Fact>
+    Public Sub ACreditQuantityIsPricedOnItsLot()
+        Dim lot = NewLot(304, NewSub(304, 1, T & 304), T)
+        NewDoc("R" & T, Day.AddDays(-2), True, {lot, 1, 300D, 0D, 10.0, 0.0})
+        NewDoc("I" & T, Day, False, {lot, 0, 0D, 0D, 0.0, 0.0})
+        Dim s = LoggedIn()
+        s.GetPage("mobile/Mobile_documenti.aspx")
+        Do While LinkTo(s.Html, "I" & T) Is Nothing
+            Click(s, ">>")
+        Loop
+        Click(s, "I" & T)
+        Click(s, "Кредит")
+        Click(s, "к-во:0")
+        s.Post("Command_save", "Editable", "2")
+        Assert.Contains("Максимално количество= 10 кг  на цена=  30", WebUtility.HtmlDecode(s.Html))
+    End Sub
+
+    <Fact>
+    Public Sub TheTypePickListPutsTheCodeIntoTheField()
+        Dim other = Scalar("insert into doctype (doc_id, des) select max(doc_id) + 1, 'Друг " & T & "' from doctype returning doc_id").ToString
+        Dim doc = NewDoc("K" & T, Day, False)
+        Dim s = Editing("K" & T)
+        Click(s, "Код:" & DocType)
+        s.Post("Command_select_from_nomen")
+        Click(s, "О-е:Друг " & T)
+        s.Post("Command_save")
+        Assert.Equal(other, Scalar("select doc_id from contir where uniq_cont = '" & doc.ToString & "'").ToString)
+    End Sub
+
+    <Fact>
+    Public Sub TheFilterOnAFieldListsOnlyTheMatchingDocuments()
+        Dim only = Scalar("insert into doctype (doc_id, des) select max(doc_id) + 1, 'Филтър " & T & "' from doctype returning doc_id").ToString
+        Data.NewDoc(only, "F" & T, Day, Customer, "", False, 0, 0, "0000000000", 1)
+        Dim s = Editing("F" & T)
+        s.Post(LinkTo(s.Html, "Код:" & only).Replace("|s", "|c") & ":Filter")
+        s.Post("Command_filter")
+        Dim listed = Function() Regex.Matches(s.Html, "&#39;s\d+&#39;\)"">([^<]*)</a>").Cast(Of Match).Select(Function(m) WebUtility.HtmlDecode(m.Groups(1).Value)).ToArray()
+        Click(s, "Прилагане на филтъра")
+        Assert.Equal({"F" & T}, listed())
+        Click(s, "F" & T)
+        Click(s, "Без филтър")
+        Click(s, "Първа страница")
+        Assert.True(listed().Length > 1)
+    End Sub
+
+    <Fact>
+    Public Sub ThresholdsAndAccrualsSaveTheirEdits()
+        Dim id = Scalar("select min(n) from generate_series(1, 255) n where n not in (select tresh_id from tresh)").ToString
+        Run("insert into tresh (tresh_id, tresh_des, tresh, val_date) values (" & id & ", 'П" & T & "', 100, '2026-01-01')")
+        Run("insert into plus (id, des) select coalesce(max(id), 0) + 1, 'Н" & T & "' from plus")
+        Dim s = LoggedIn()
+        s.GetPage("mobile/Mobile_ls_nomen.aspx")
+        s.Post("Command_tresh")
+        Click(s, "Описание:П" & T)
+        s.Post("Command_save", "Editable", "Q" & T)
+        Assert.Equal("Q" & T, Scalar("select tresh_des from tresh where tresh_id = " & id))
+        s.GetPage("mobile/Mobile_ls_nomen.aspx")
+        s.Post("Command_plus")
+        Click(s, "Описание:Н" & T)
+        s.Post("Command_save", "Editable", "W" & T)
+        Assert.Equal(1, CInt(Scalar("select count(*) from plus where des = 'W" & T & "'")))
     End Sub
 
     <Fact>
