@@ -253,35 +253,33 @@ Public Class DocumentTests
         Assert.Contains("№ " & T & "T от", s.Html)
     End Sub
 
+    ''' <summary>Opens a deal on account with a line (debit, kredit) of document opening, then closes it on the sdelka page from
+    ''' a line of document closing, after checking the balance the page shows.</summary>
+    Private Shared Sub CloseDeal(ByVal s As Site, ByVal account As Integer, ByVal opening As String, ByVal openLine() As String,
+                                 ByVal closing As String, ByVal closeLine() As String, ByVal balance As String)
+        NewDoc(s, T & opening)
+        AddPosting(s, account, Tax, openLine(0), openLine(1))
+        ' The posting opens its deal as posting with the firm's flag_400 would.
+        Run("update chron set uniq_cor = uniq_cont where uniq_cont = '" & Uniq(T & opening) & "'")
+        NewDoc(s, T & closing)
+        AddPosting(s, account, Tax, closeLine(0), closeLine(1))
+        s.Post("$GridViewContir|sdelka$0")
+        Dim deal = Regex.Match(s.Html, "(Select\$(\d+))&#39;\)"">Select</a></td><td>\d+</td><td>" & T & opening & "</td>")
+        Assert.Matches("label_ostatak_" & deal.Groups(2).Value & """>" & balance & "</span>", s.Html)
+        s.Post("$GridView1|" & deal.Groups(1).Value)
+    End Sub
+
     <Fact>
     Public Sub SdelkaClosesTheOpenDealWithThePosting()
         Dim s = Site.LoggedIn()
-        NewDoc(s, T & "O")
-        AddPosting(s, 411, Tax, "200", "")
-        Dim opening = Uniq(T & "O")
-        ' The posting opens its deal as posting with the firm's flag_400 would.
-        Run("update chron set uniq_cor = uniq_cont where uniq_cont = '" & opening & "'")
-        NewDoc(s, T & "Q")
-        AddPosting(s, 411, Tax, "", "30")
-        s.Post("$GridViewContir|sdelka$0")
-        Dim deal = Regex.Match(s.Html, "(Select\$(\d+))&#39;\)"">Select</a></td><td>\d+</td><td>" & T & "O</td>")
-        Assert.Matches("label_ostatak_" & deal.Groups(2).Value & """>200.0000</span>", s.Html)
-        s.Post("$GridView1|" & deal.Groups(1).Value)
+        CloseDeal(s, 411, "O", {"200", ""}, "Q", {"", "30"}, "200.0000")
         Assert.Equal({Acc(411) & " " & Tax & " 0.00 200.00 " & T & "O"}, Postings(Uniq(T & "Q")))
     End Sub
 
     <Fact>
     Public Sub SdelkaClosesASuppliersDealWithADebitAndTheDocumentPosts()
         Dim s = Site.LoggedIn()
-        NewDoc(s, T & "V")
-        AddPosting(s, 401, Tax, "", "120")
-        Run("update chron set uniq_cor = uniq_cont where uniq_cont = '" & Uniq(T & "V") & "'")
-        NewDoc(s, T & "W")
-        AddPosting(s, 401, Tax, "30", "")
-        s.Post("$GridViewContir|sdelka$0")
-        Dim deal = Regex.Match(s.Html, "(Select\$(\d+))&#39;\)"">Select</a></td><td>\d+</td><td>" & T & "V</td>")
-        Assert.Matches("label_ostatak_" & deal.Groups(2).Value & """>-120.0000</span>", s.Html)
-        s.Post("$GridView1|" & deal.Groups(1).Value)
+        CloseDeal(s, 401, "V", {"", "120"}, "W", {"30", ""}, "-120.0000")
         Assert.Equal({Acc(401) & " " & Tax & " 120.00 0.00 " & T & "V"}, Postings(Uniq(T & "W")))
         s.GetPage("contir_form_new.aspx?uniq_cont=" & Uniq(T & "W"))
         AddPosting(s, 503, "", "", "120")

@@ -77,13 +77,7 @@ Public Class MobileTests
     <Fact>
     Public Sub DocumentsListsADocumentSavesAFieldAndAddsAPosting()
         Dim doc = NewDoc("D" & T, Day, False)
-        Dim s = LoggedIn()
-        s.GetPage("mobile/Mobile_documenti.aspx")
-        Do While LinkTo(s.Html, "D" & T) Is Nothing
-            Click(s, ">>")
-        Loop
-        Click(s, "D" & T)
-        Click(s, "Редакция")
+        Dim s = Editing("D" & T)
         Click(s, "О-е:D" & T)
         s.Post("Command_save", "Editable", "E" & T)
         Assert.Contains("О-е:E" & T, Lines(s.Html))
@@ -97,14 +91,20 @@ Public Class MobileTests
         Assert.Equal(1, CInt(Scalar("select count(*) from chron where flag_dk and uniq_cont = '" & doc.ToString & "' and uniq_part = '" & Lot411.ToString & "'")))
     End Sub
 
-    ''' <summary>A phone on the edit list of document nom (Dokument_edit), found page by page.</summary>
-    Private Shared Function Editing(ByVal nom As String) As Site
+    ''' <summary>A phone on the commands of document nom in the list, found page by page.</summary>
+    Private Shared Function Listed(ByVal nom As String) As Site
         Dim s = LoggedIn()
         s.GetPage("mobile/Mobile_documenti.aspx")
         Do While LinkTo(s.Html, nom) Is Nothing
             Click(s, ">>")
         Loop
         Click(s, nom)
+        Return s
+    End Function
+
+    ''' <summary>A phone on the edit list of document nom (Dokument_edit).</summary>
+    Private Shared Function Editing(ByVal nom As String) As Site
+        Dim s = Listed(nom)
         Click(s, "Редакция")
         Return s
     End Function
@@ -124,12 +124,7 @@ Public Class MobileTests
         Dim lot = NewLot(304, NewSub(304, 1, T & 304), T)
         NewDoc("R" & T, Day.AddDays(-2), True, {lot, 1, 300D, 0D, 10.0, 0.0})
         NewDoc("I" & T, Day, False, {lot, 0, 0D, 0D, 0.0, 0.0})
-        Dim s = LoggedIn()
-        s.GetPage("mobile/Mobile_documenti.aspx")
-        Do While LinkTo(s.Html, "I" & T) Is Nothing
-            Click(s, ">>")
-        Loop
-        Click(s, "I" & T)
+        Dim s = Listed("I" & T)
         Click(s, "Кредит")
         Click(s, "к-во:0")
         s.Post("Command_save", "Editable", "2")
