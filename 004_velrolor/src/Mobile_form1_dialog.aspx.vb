@@ -51,7 +51,7 @@ Public Class Mobile_form1_dialog
         Thread.CurrentThread.CurrentCulture.DateTimeFormat.DateSeparator = "."
         '<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<
         '<< ÊÎÑÒÎÒÎ, ÊÎÅÒÎ ÂÐÚÙÀ ÄÀÒÀÒÀ >>
-        ConnectionString = System.Configuration.ConfigurationManager.ConnectionStrings("velroLor2005ConnectionString2").ConnectionString
+        ConnectionString = altaNo.auto_sub.ConnectionString
         '<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<
         Comp = New sql.SQLClass
         Comp.ConnStr = ConnectionString

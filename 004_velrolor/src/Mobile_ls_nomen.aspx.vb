@@ -51,7 +51,6 @@ Partial Public Class Mobile_ls_nomen
 
 
         'инициализация на старт на страницата
-        altaNo.auto_sub.ConnectionString = System.Configuration.ConfigurationManager.ConnectionStrings("velroLor2005ConnectionString2").ConnectionString
         Comp = New SQLClass
         Comp.ConnStr = altaNo.auto_sub.ConnectionString  ' връзка с базата
 

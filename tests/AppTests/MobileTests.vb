@@ -32,10 +32,10 @@ Public Class MobileTests
         Return Data.NewDoc(DocType, nom, dated, Customer, nom, posted, 0, 0, "0000000000", 1, lines)
     End Function
 
-    ''' <summary>A phone logged in through Mobile_File_connection (password typed), on MobileDefault.</summary>
-    Private Shared Function LoggedIn() As Site
+    ''' <summary>A phone logged in through Mobile_File_connection (password typed) to database acc or db, on MobileDefault.</summary>
+    Private Shared Function LoggedIn(Optional ByVal db As String = "acc") As Site
         Dim s As New Site(Phone)
-        s.GetPage("Default.aspx?127.0.0.1&14330&sa&acc")
+        s.GetPage("Default.aspx?127.0.0.1&14330&sa&" & db)
         s.Post("Command1", "t_password", "sa")
         Return s
     End Function
@@ -178,6 +178,21 @@ Public Class MobileTests
     End Sub
 
     <Fact>
+    Public Sub NomenclaturesAndReportsReadTheDatabaseLoggedInto()
+        Dim acc2 As New sql.SQLClass With {.ConnStr = Site.Conn.Replace("Catalog=acc;", "Catalog=acc2;")}, doc = Guid.NewGuid(), lot = Guid.NewGuid()
+        Assert.Null(acc2.RunSql(String.Format("insert into zveno (zveno, zveno_des) values ('{0}', 'Z{0}');" &
+            "insert into accounts (account, sub_account, des) values (501, 77, 'B{0}');" &
+            "insert into account_partidi (uniq_part, account, sub_account) values ('{1}', 501, 77);" &
+            "insert into contir (uniq_cont, contir_date, doc_id, doc_nom, doc_date, f_hron) values ('{2}', '{3}', 1, 'N{0}', '{3}', 1);" &
+            "insert into chron (uniq_cont, uniq_part, flag_dk, debit) values ('{2}', '{1}', 1, 40)", T, lot, doc, Day.ToString("yyyy-MM-dd"))))
+        Dim s = LoggedIn("acc2")
+        s.GetPage("mobile/Mobile_ls_nomen.aspx")
+        s.Post("Command_zveno")
+        Assert.Contains("Описание:Z" & T, Lines(s.Html))
+        Assert.Contains("B" & T, Report("acc2", "Command_cint"))
+    End Sub
+
+    <Fact>
     Public Sub NomenclaturesEditAndSaveAnEntry()
         Run("insert into zveno (zveno, zveno_des) values ('" & T & "', 'Z" & T & "')")
         Dim s = LoggedIn()
@@ -191,8 +206,8 @@ Public Class MobileTests
 
     ''' <summary>Opens report command of Mobile_form1_dialog with the day as the period and the other filter fields
     ''' given (label shown, value typed), prints it and gives the lines shown.</summary>
-    Private Shared Function Report(ByVal command As String, ByVal ParamArray filter() As String) As List(Of String)
-        Dim s = LoggedIn(), d = Day.ToString("MM.dd.yyyy")
+    Private Shared Function Report(ByVal db As String, ByVal command As String, ByVal ParamArray filter() As String) As List(Of String)
+        Dim s = LoggedIn(db), d = Day.ToString("MM.dd.yyyy")
         s.GetPage("mobile/Mobile_form1_dialog.aspx")
         s.Post(command)
         Dim fields = {"Начало:", d, "Край:", d}.Concat(filter).ToArray()
@@ -209,14 +224,14 @@ Public Class MobileTests
 
     <Fact>
     Public Sub TurnoverReportsShowTheRowsOfTheDocumentsForTheFilterBuilt()
-        Dim r = Report("Command_cint")
+        Dim r = Report("acc", "Command_cint")
         Dim i = r.IndexOf(T & "411")
         Assert.Equal({"411" & Sub411, T & "411", "Н.Д-т:0.00", "Н.К-т:100.00", "Н.Д-т:240.00", "Н.К-т:0.00", "Н.Д-т:140.00", "Н.К-т:0.00"}, r.Skip(i - 1).Take(8))
 
-        r = Report("Command_anal", "Сметка:", "411", "Под.с-ка", Sub411.ToString, "АН1:", T)
+        r = Report("acc", "Command_anal", "Сметка:", "411", "Под.с-ка", Sub411.ToString, "АН1:", T)
         Assert.Equal({"Н.К-т:100.00", "Об.Д-т:240.00", "Об.К-т:0.00", "Кр.Д-т:140.00", "AH1.:" & T}, Starting(r, "Н.К-т:", "Об.Д-т:", "Об.К-т:", "Кр.Д-т:", "AH1.:"))
 
-        r = Report("Command_anal40", "Сметка:", "411", "Под.с-ка", Sub411.ToString, "НДР:", Customer)
+        r = Report("acc", "Command_anal40", "Сметка:", "411", "Под.с-ка", Sub411.ToString, "НДР:", Customer)
         Assert.Equal({"Н.К-т:100.00", "Об.Д-т:240.00", "Об.К-т:0.00", "Кр.Д-т:140.00", T, "N:S" & T}, Starting(r, "Н.К-т:", "Об.Д-т:", "Об.К-т:", "Кр.Д-т:", T, "N:"))
     End Sub
 End Class
