@@ -36,6 +36,7 @@
       <asp:BoundField DataField="des" HeaderText="Наименование" />
       <asp:BoundField DataField="tax_number" HeaderText="Контрагент" />
       <asp:BoundField DataField="cena" HeaderText="Цена" />
+      <asp:HyperLinkField Text="Приходи и разходи" DataNavigateUrlFields="order_id" DataNavigateUrlFormatString="Reports_build/orders_prih.aspx?order_id={0}" />
     </Columns>
   </asp:GridView>
   <asp:LinkButton ID="NewButton" runat="server" Text="Нова поръчка" />

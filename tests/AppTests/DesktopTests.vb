@@ -46,7 +46,7 @@ Public Class DesktopTests
             Dim kind = New SqlCommand("insert into doctype (doc_id, des) select coalesce(max(doc_id), 0) + 1, @nom from doctype returning doc_id", c)
             kind.Parameters.AddWithValue("@nom", nom)
             doc = kind.ExecuteScalar().ToString
-            Dim ins = New SqlCommand("insert into contir (contir_date, doc_id, doc_nom, doc_date, papka_id, tax_number) values ('02.15.2026', @doc, @nom, '02.15.2026', 1, @tax)", c)
+            Dim ins = New SqlCommand("insert into contir (contir_date, doc_id, doc_nom, doc_date, papka_id, tax_number, f_hron) values ('02.15.2026', @doc, @nom, '02.15.2026', 1, @tax, 1)", c)
             ins.Parameters.AddWithValue("@doc", doc)
             ins.Parameters.AddWithValue("@nom", nom)
             ins.Parameters.AddWithValue("@tax", tax)

@@ -90,10 +90,17 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub ContirChronShortNumbersTheDocumentsAndTotalsThem()
-        Dim r = Rows(Report("Reports_build/contir_chronshort.aspx", "dokument", DocType, "kontragent", Customer, "papka", Folder).Html)
-        Assert.Equal({"1", "2"}, {r(0)(0), r(1)(0)})
-        Assert.Equal({"Общо:", "340.00"}, {r(2)(1), r(2)(5)})
+    Public Sub ContirChronShortNumbersThePostedDocumentsAndTotalsThem()
+        ' A draft (not posted) of the same filter is left out; it is removed again, for proba lists drafts too.
+        Dim draft = Data.NewDoc(DocType, "R99", Day, Customer, "", False, 99, 0, Order, Folder)
+        Try
+            Dim r = Rows(Report("Reports_build/contir_chronshort.aspx", "dokument", DocType, "kontragent", Customer, "papka", Folder).Html)
+            Assert.Equal(3, r.Count)
+            Assert.Equal({"1", "2"}, {r(0)(0), r(1)(0)})
+            Assert.Equal({"Общо:", "340.00"}, {r(2)(1), r(2)(5)})
+        Finally
+            Run("delete from contir where uniq_cont = '" & draft.ToString & "'")
+        End Try
     End Sub
 
     <Fact>
@@ -111,7 +118,7 @@ Public Class ReportTests
         Dim acc2 As New sql.SQLClass With {.ConnStr = Site.Conn.Replace("Catalog=acc;", "Catalog=acc2;")}, t = "K" & Tag(9)
         Assert.Null(acc2.RunSql(String.Format("insert into doctype (doc_id, des) select coalesce(max(doc_id), 0) + 1, '{0}' from doctype;" &
             "insert into account_partidi (uniq_part, account, sub_account) values ('{1}', 501, 1);" &
-            "insert into contir (uniq_cont, contir_date, doc_id, doc_nom, doc_date, papka_id, tax_number) select '{2}', '05.01.2026', doc_id, '{0}', '05.01.2026', 0, '0000000000' from doctype where des = '{0}';" &
+            "insert into contir (uniq_cont, contir_date, doc_id, doc_nom, doc_date, papka_id, tax_number, f_hron) select '{2}', '05.01.2026', doc_id, '{0}', '05.01.2026', 0, '0000000000', 1 from doctype where des = '{0}';" &
             "insert into chron (uniq_cont, uniq_part, flag_dk, debit) values ('{2}', '{1}', 1, 12.5)", t, Guid.NewGuid(), Guid.NewGuid())))
         acc2.SQL = "select doc_id from doctype where des = '" & t & "'"
         Dim s = Site.LoggedIn("acc2")
@@ -129,8 +136,11 @@ Public Class ReportTests
         Run("insert into contir (uniq_cont, contir_date, doc_id, doc_nom, doc_date, papka_id, tax_number, order_id, f_hron) values ('" & draft & "', '" &
             Day.ToString("yyyy-MM-dd") & "', 0, 'R99', '" & Day.ToString("yyyy-MM-dd") & "', 0, '0000000000', '" & Order & "', 0)")
         Run("insert into chron (uniq_cont, uniq_part, flag_dk, debit) select '" & draft & "', uniq_part, 1, 99 from account_partidi where account = 602 and sub_account = " & Sub602)
+        ' Opened from the order's row of the orders list.
         Dim s = Site.LoggedIn()
-        s.GetPage("Reports_build/orders_prih.aspx?order_id=" & Order)
+        s.GetPage("Nomenkalturi_orders.aspx")
+        s.GetPage(WebUtility.HtmlDecode(Regex.Match(s.Html, "href=""(Reports_build/orders_prih\.aspx\?order_id=" & Order & ")""").Groups(1).Value))
+        Assert.Contains("order_id=" & Order, s.Url.Query)
         Assert.Equal({"703", Sub703.ToString, "R703/" & Sub703, "240.00"}, Rows(s.Html, "GridView1").Single())
         Assert.Equal({"602", Sub602.ToString, "R602/" & Sub602, "100.00"}, Rows(s.Html, "GridView2").Single())
     End Sub

@@ -38,7 +38,7 @@
             </Columns>
         </asp:GridView>
         <asp:SqlDataSource ID="SqlDataSource1" runat="server" ProviderName="System.Data.SqlClient"
-            SelectCommand="SELECT c.uniq_cont, c.contir_date, d.des, c.doc_nom, c.doc_date, co.name, c.suma, c.note FROM contir c JOIN doctype d ON d.doc_id = c.doc_id LEFT JOIN company co ON co.tax_number = c.tax_number WHERE c.contir_date BETWEEN @p1 AND @p2 AND c.doc_id = @p3 AND c.tax_number = @p4 AND c.papka_id = @p5 ORDER BY c.contir_date, c.doc_nom">
+            SelectCommand="SELECT c.uniq_cont, c.contir_date, d.des, c.doc_nom, c.doc_date, co.name, c.suma, c.note FROM contir c JOIN doctype d ON d.doc_id = c.doc_id LEFT JOIN company co ON co.tax_number = c.tax_number WHERE c.contir_date BETWEEN @p1 AND @p2 AND c.doc_id = @p3 AND c.tax_number = @p4 AND c.papka_id = @p5 AND c.f_hron = 1 ORDER BY c.contir_date, c.doc_nom">
             <SelectParameters>
                 <asp:SessionParameter Name="p1" SessionField="p1" />
                 <asp:SessionParameter Name="p2" SessionField="p2" />
