@@ -153,8 +153,9 @@ Class Session
         If st.Skip Then Done(w, tok, more, 0, 0) : Return
         Dim rows As New List(Of Object()), cols As IList(Of Schema.NpgsqlDbColumn) = Nothing, affected As Integer
         Using c As New NpgsqlCommand(st.Text, pg)
-            For Each a In st.Args
-                c.Parameters.Add(New NpgsqlParameter With {.NpgsqlDbType = NpgsqlDbType.Unknown, .Value = PgText(a.Value)})
+            Dim zeros = EmptyNumbers(st)
+            For i = 0 To st.Args.Count - 1
+                c.Parameters.Add(New NpgsqlParameter With {.NpgsqlDbType = NpgsqlDbType.Unknown, .Value = If(zeros.Contains(i), "0", PgText(st.Args(i).Value))})
             Next
             Using r = c.ExecuteReader()
                 If r.FieldCount > 0 Then cols = r.GetColumnSchema()
@@ -186,6 +187,18 @@ Class Session
         Done(b, tok, more Or DoneCount, CmdSelect, rows.Count)
         w.Write(ms.ToArray())
     End Sub
+
+    ''' <summary>The empty-string arguments where PostgreSQL infers a number, which SQL Server converts to 0; PREPARE tells
+    ''' the inferred types.</summary>
+    Function EmptyNumbers(st As PgStatement) As Integer()
+        If Not st.Args.Any(Function(a) "".Equals(a.Value)) Then Return {}
+        Using c As New NpgsqlCommand("PREPARE empty_args AS " & st.Text & "; SELECT parameter_types::text[] FROM pg_prepared_statements " &
+                                     "WHERE name = 'empty_args'; DEALLOCATE empty_args", pg)
+            Dim types = CType(c.ExecuteScalar(), String())
+            Return Enumerable.Range(0, st.Args.Count).Where(Function(i) "".Equals(st.Args(i).Value) AndAlso
+                Regex.IsMatch(types(i), "^(smallint|tinyint|integer|bigint|real|double precision|numeric|tsql_decimal)$")).ToArray()
+        End Using
+    End Function
 
     ''' <summary>Parameters go to PostgreSQL as untyped text, so it infers their types from the statement.</summary>
     Shared Function PgText(v As Object) As Object

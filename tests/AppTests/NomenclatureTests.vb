@@ -8,7 +8,7 @@ Public Class NomenclatureTests
 
     <Fact> Public Sub Accounts()
         AddListEditDelete("Nomenkalturi_accounts.aspx", "С" & U, "accountTextBox", FreeId("accounts", "account", 900), "sub_accountTextBox", "1",
-                          "desTextBox", "С" & U, "type_idTextBox", "0", "pr_prihTextBox", "5")
+                          "desTextBox", "С" & U, "type_idTextBox", "", "pr_prihTextBox", "")
     End Sub
 
     <Fact> Public Sub AccountLots()
@@ -21,7 +21,7 @@ Public Class NomenclatureTests
 
     <Fact> Public Sub DocumentTypes()
         AddListEditDelete("Nomenkalturi_doctype.aspx", "Д" & U, "doc_idTextBox", FreeId("doctype", "doc_id", 9000), "desTextBox", "Д" & U,
-                          "doc_kindTextBox", "1", "rate_bpTextBox", "20", "doc_typeTextBox", "2", "doc_parTextBox", "0")
+                          "doc_kindTextBox", "1", "rate_bpTextBox", "20", "doc_typeTextBox", "2", "doc_parTextBox", "")
     End Sub
 
     <Fact> Public Sub Orders()
