@@ -571,13 +571,16 @@ Public Module auto_sub
         Dim myreader As SqlDataReader
 
         myconnection.Open()
-        myreader = mycommand.ExecuteReader()
-        If myreader.HasRows Then
-            myreader.Read()
-            find_uniq_tax_number = myreader.GetString(0)
-        End If
-        myreader.Close()
-        myconnection.Close()
+        Try
+            myreader = mycommand.ExecuteReader()
+            If myreader.HasRows Then
+                myreader.Read()
+                find_uniq_tax_number = myreader.GetString(0)
+            End If
+            myreader.Close()
+        Finally
+            myconnection.Close()
+        End Try
     End Function
 
 End Module

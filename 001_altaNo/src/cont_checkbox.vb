@@ -461,6 +461,7 @@ Public Module cont_checkbox
                     ' ПРОВЕРКА ДЕБИТ
                     If count_new = 1 And count_dk <> 1 Then
                         findre = crac_all.Tables(0).DefaultView.Find(1)
+                        dcrow = crac_all.Tables(0).DefaultView.Item(findre).Row
                         mef_a_account = crac_all.Tables(0).DefaultView.Item(findre).Item("uniq_part")
 
                         If Not IsDBNull(dcrow.Item("uniq_cor")) Then mef_dma_part = dcrow.Item("uniq_cor")
@@ -468,6 +469,7 @@ Public Module cont_checkbox
                     ElseIf count_new <> 1 And count_dk = 1 Then
                         'ПРОВЕРКА  КРЕДИТ
                         findre = crac_all.Tables(0).DefaultView.Find(0)
+                        dcrow = crac_all.Tables(0).DefaultView.Item(findre).Row
                         mef_a_account = crac_all.Tables(0).DefaultView.Item(findre).Item("uniq_part")
                         If Not IsDBNull(dcrow.Item("uniq_cor")) Then mef_dma_part = dcrow.Item("uniq_cor")
 
@@ -475,6 +477,7 @@ Public Module cont_checkbox
 
                     Else
                         findre = crac_all.Tables(0).DefaultView.Find(0)
+                        dcrow = crac_all.Tables(0).DefaultView.Item(findre).Row
 
                         If IsDBNull(dcrow.Item("uniq_cor")) Then
                             mef_a_account = dcrow.Item("uniq_part")
@@ -482,6 +485,7 @@ Public Module cont_checkbox
 
                         Else
                             findre = crac_all.Tables(0).DefaultView.Find(1)
+                            dcrow = crac_all.Tables(0).DefaultView.Item(findre).Row
                             mef_a_account = dcrow.Item("uniq_part")
 
                             If Not IsDBNull(dcrow.Item("uniq_cor")) Then mef_dma_part = dcrow.Item("uniq_cor")
@@ -504,7 +508,9 @@ Public Module cont_checkbox
 
 
         Catch ex As Exception
-            ' On any exception the result stays True and StrMsg carries the full exception text.
+            ' On any exception, the save included, the result is True and StrMsg carries the full
+            ' exception text.
+            oschet = True
             Beep()
             StrMsg = ex.ToString
         End Try

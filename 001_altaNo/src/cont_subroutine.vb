@@ -48,7 +48,7 @@ Public Function auto_cont(ByVal mef_f_hron, ByVal mef_doc_id, ByVal mef_suma, By
           End If
   
           
-          If CBool(acc = 453 = 456) And CBool(flagdk = 1) Then
+          If CBool(acc = 456) And CBool(flagdk = 1) Then
              suma573 = System.Math.Round(suma573 / (1 + 100 / max_proc), 2)
              smet573 -= suma573
              ElseIf CBool(acc = 456) And CBool(flagdk = 0) Then
@@ -57,7 +57,7 @@ Public Function auto_cont(ByVal mef_f_hron, ByVal mef_doc_id, ByVal mef_suma, By
           End If
           add_chron(mef_uniq_cont, uniq_part, flagdk, suma573, suma793, 0, 0, DBNull.Value)
           Catch MyError As Exception
-          StrMsg = "Към документа няма контировки !!!"
+          StrMsg = MyError.Message
           End Try
         Loop
   
@@ -90,7 +90,7 @@ Public Function con_cont(ByVal mef_doc_id, ByVal mef_doc_nom, ByVal mef_doc_date
   Call open_doc_account(m_doc_id, True)
   If docrst.HasRows Then
     cnt = -1
-    Do While docrst.Read
+    Do While cnt < 2 AndAlso docrst.Read
       cnt += 1
       acc_cont(cnt) = docrst.GetGuid(0)
       acc_fl(cnt) = docrst.GetSqlByte(3).Value
@@ -161,6 +161,7 @@ Public Function con_cont_611(ByVal mef_doc_id, ByVal mef_doc_nom, ByVal mef_doc_
     If d_row("account") > 600 And d_row("account") < 611 Then
       If d_row("flag_dk") = 1 Then
         j_cnt += 1
+        If j_cnt > 10 Then ReDim Preserve p_acc(j_cnt), cont_acc(j_cnt), cont_acc_prn(j_cnt)
         cont_acc_prn(j_cnt) = d_row("uniq_part")
         p1 = d_row("p1_id")
         ' p_acc is always 0, so each group 60 amount goes into the suma793 column, the side
@@ -188,6 +189,7 @@ Public Function con_cont_611(ByVal mef_doc_id, ByVal mef_doc_nom, ByVal mef_doc_
     flagdk_m = docrst.GetSqlByte(3).Value
   Else
     StrMsg = "Транзитна контировка ,но в документа липсва сметка от гр. 61!"
+    docrst.Close()
     Exit Function
   End If
   docrst.Close()

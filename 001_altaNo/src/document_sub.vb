@@ -26,6 +26,7 @@ Public Module [document_sub]
         Dim sleen_v, sfakt As Single
         Dim ed_anal As String
         my_connectionA.Open()
+        Try
         Dim my_reader As SqlDataReader
         Dim param As SqlParameter
         Dim param_out_data As SqlParameter
@@ -117,7 +118,9 @@ Public Module [document_sub]
             message_text = "Липсват записи за тази партида !"
         End If
         my_reader.Close()
-        my_connectionA.Close()
+        Finally
+            my_connectionA.Close()
+        End Try
     End Function
 
 End Module

@@ -13,8 +13,12 @@ Public Module [return_users]
         param_out_data = my_command.Parameters.Add("@p1", SqlDbType.NVarChar, 20)
         param_out_data.Direction = ParameterDirection.Output
         my_connection.Open()
-        my_command.ExecuteNonQuery()
-        ' If the procedure leaves the output NULL, the result is DBNull rather than a string.
-        return_user = param_out_data.Value
+        Try
+            my_command.ExecuteNonQuery()
+            ' If the procedure leaves the output NULL, the result is DBNull rather than a string.
+            return_user = param_out_data.Value
+        Finally
+            my_connection.Close()
+        End Try
     End Function
 End Module

@@ -15,6 +15,7 @@ Partial Public Class File_connection
 
             If qstr_or <> "" Then
                 qstr = qstr_or.Split("&")
+                ReDim Preserve qstr(10)
                 t_server.Text = qstr(0) & "," & qstr(1)
                 t_sa.Text = qstr(2)
                 t_database.Text = qstr(3)

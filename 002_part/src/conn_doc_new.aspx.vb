@@ -22,20 +22,24 @@ Public Class conn_doc_new
         mycomm.Parameters.AddWithValue("@uniq_cont", mef_uniq_cont)
         conn.Open()
         ' CloseConnection makes vrydr.Close also close conn.
-        vrydr = mycomm.ExecuteReader(CommandBehavior.CloseConnection)
-        If vrydr.HasRows Then
-            ' With several matching rows, the last row read wins; with none, the mef_ fields stay
-            ' Nothing.
-            Do While vrydr.Read
-                mef_doc_id = vrydr.GetSqlInt16(0).Value
-                mef_doc_nom = vrydr.GetSqlString(1).Value
-                mef_doc_date = vrydr.GetSqlDateTime(2).ToString
-                mef_val_id = vrydr.GetSqlString(3).Value
-                mef_suma = vrydr.GetSqlMoney(4).Value
-                mef_doc_type = vrydr.GetSqlByte(5).Value
-            Loop
-        End If
-        vrydr.Close()
+        Try
+            vrydr = mycomm.ExecuteReader(CommandBehavior.CloseConnection)
+            If vrydr.HasRows Then
+                ' With several matching rows, the last row read wins; with none, the mef_ fields stay
+                ' Nothing.
+                Do While vrydr.Read
+                    mef_doc_id = vrydr.GetSqlInt16(0).Value
+                    mef_doc_nom = vrydr.GetSqlString(1).Value
+                    mef_doc_date = vrydr.GetSqlDateTime(2).ToString
+                    mef_val_id = vrydr.GetSqlString(3).Value
+                    mef_suma = vrydr.GetSqlMoney(4).Value
+                    mef_doc_type = vrydr.GetSqlByte(5).Value
+                Loop
+            End If
+            vrydr.Close()
+        Finally
+            conn.Close()
+        End Try
 
         If Not Page.IsPostBack Then
             Bind_conn_doc_list()
@@ -72,7 +76,8 @@ Public Class conn_doc_new
 
         Dim nomer, num, sm, vatgo, sum_new As Object
         Dim rezult As Object = Nothing
-        ' An item must be selected in conn_doc_list, or SelectedItem is Nothing.
+        ' With no item selected in conn_doc_list, nothing is entered.
+        If conn_doc_list.SelectedItem Is Nothing Then Exit Sub
         num = CType(conn_doc_list.SelectedItem.FindControl("Label1"), Label).Text
         nomer = CType(conn_doc_list.SelectedItem.FindControl("Label3"), Label).Text
         vatgo = CType(conn_doc_list.SelectedItem.FindControl("Label5"), Label).Text

@@ -65,6 +65,6 @@ Partial Class contir_chron_40_sdelka
         Dim moyDB As New ChronsDB
         str = moyDB.UpdateChron(debit, kredit, debit_minor, kredit_minor, ostatok < 0, ext_obj, gu_id, chr_id)
 
-        Server.Transfer("contir_form_new.aspx?uniq_cont=" + Session("uniq_cont"))
+        Server.Transfer("contir_form_new.aspx?uniq_cont=" + System.Convert.ToString(Session("uniq_cont")))
     End Sub
 End Class

@@ -13,6 +13,7 @@ Partial Public Class contir_tertip
         Dim tax_number As Object
         Dim main_row As GridViewRow
 
+        If Not IsNumeric(TextBox_current.Text) OrElse CInt(TextBox_current.Text) >= GridViewDoc_filter.Rows.Count Then Exit Sub
         main_row = GridViewDoc_filter.Rows(TextBox_current.Text)
         uniq_cont_old = (CType(main_row.FindControl("label_uniq_cont"), Label)).Text
         uniq_cont_new = Session("uniq_cont")
@@ -24,7 +25,7 @@ Partial Public Class contir_tertip
         val_id = (CType(main_row.FindControl("label_val_id"), Label)).Text
 
 
-        qstr = "exec chron_copy_to_empty '" & Replace(CStr(uniq_cont_old), "'", "''") & "','" & Replace(CStr(uniq_cont_new), "'", "''") & "'"
+        qstr = "exec chron_copy_to_empty '" & Replace(CStr(uniq_cont_old), "'", "''") & "','" & Replace(System.Convert.ToString(uniq_cont_new), "'", "''") & "'"
         Dim SqlConnector As sql.SQLClass = New sql.SQLClass
         SqlConnector.ConnStr = altaNo.auto_sub.ConnectionString
         SqlConnector.RunSql(qstr)
@@ -33,7 +34,7 @@ Partial Public Class contir_tertip
         End If
 
 
-        Server.Transfer("contir_form_new.aspx?uniq_cont=" + Session("uniq_cont"))
+        Server.Transfer("contir_form_new.aspx?uniq_cont=" + System.Convert.ToString(Session("uniq_cont")))
 
 
     End Sub

@@ -177,6 +177,7 @@ Partial Public Class dds_new
         Dim reader As SqlClient.SqlDataReader
         Dim sav_val As String
 
+        Try
         m_my_connection = New SqlClient.SqlConnection(altaNo.auto_sub.ConnectionString)
         m_my_sql_comand = New SqlClient.SqlCommand(m_my_sql_select, m_my_connection)
         m_my_sql_comand.Parameters.AddWithValue("@s_date", s_date)
@@ -362,6 +363,10 @@ Partial Public Class dds_new
         my_file_stream.Close()
 
         reader.Close()
+        Finally
+            my_file_stream.Close()
+            If m_my_connection IsNot Nothing Then m_my_connection.Close()
+        End Try
     End Function
 
 

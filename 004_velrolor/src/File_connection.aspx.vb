@@ -30,6 +30,7 @@ Partial Class Mobile_File_connection
 
             If strWF <> "" Then
                 pos = strWF.Split("&"c)
+                ReDim Preserve pos(10)
                 t_server.Text = pos(0) & "," & pos(1)
                 t_sa.Text = pos(2)
                 t_database.Text = pos(3)

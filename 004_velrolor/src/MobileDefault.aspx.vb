@@ -67,19 +67,23 @@ Partial Public Class Mobile_MobileDefault
         Dim firma_connection As New SqlConnection(ConnectionString)
         cmd_firma = New SqlCommand(firma, firma_connection)
         firma_connection.Open()
-        Dim firma_reader As SqlDataReader = cmd_firma.ExecuteReader(CommandBehavior.CloseConnection)
-        If firma_reader.HasRows = True Then
-            While firma_reader.Read()
-                tax_number.Text = firma_reader.GetString(0)
-                name.Text = firma_reader.GetString(1)
-                Session.Item("f_flag_order") = firma_reader.GetBoolean(2)
-                Session.Item("f_flag_611") = firma_reader.GetBoolean(3)
-                Session.Item("f_flag_400") = firma_reader.GetBoolean(4)
-                f_flag_lang = firma_reader.GetBoolean(5)
-                Session.Item("f_flag_order") = firma_reader.GetBoolean(6)
-            End While
-        End If
-        firma_reader.Close()
+        Try
+            Dim firma_reader As SqlDataReader = cmd_firma.ExecuteReader(CommandBehavior.CloseConnection)
+            If firma_reader.HasRows = True Then
+                While firma_reader.Read()
+                    tax_number.Text = firma_reader.GetString(0)
+                    name.Text = firma_reader.GetString(1)
+                    Session.Item("f_flag_order") = firma_reader.GetBoolean(2)
+                    Session.Item("f_flag_611") = firma_reader.GetBoolean(3)
+                    Session.Item("f_flag_400") = firma_reader.GetBoolean(4)
+                    f_flag_lang = firma_reader.GetBoolean(5)
+                    Session.Item("f_flag_order") = firma_reader.GetBoolean(6)
+                End While
+            End If
+            firma_reader.Close()
+        Finally
+            firma_connection.Close()
+        End Try
 
         If Page.IsPostBack = False Then
         End If

@@ -59,19 +59,18 @@ Partial Public Class Mobile_ls_nomen
     Dim SQL As String
 
     Private Sub Command_otdel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_otdel.Click
-        Comp.SQL = "select account,sub_account,des from accounts"
+        Comp.SQL = "select otdel,otdel_des from otdel"
 
         Dim dr As System.Data.SqlClient.SqlDataReader = Comp.Populate_SqlDataReader
         If dr.HasRows Then
             arr = New ArrayList
 
             Do While dr.Read
-                arr.Add(New sql.dosie_class("account", " Сметка:" & dr.GetSqlInt16(0).ToString, dr.GetSqlInt16(0).ToString, 2, dr.GetSqlInt16(0).ToString, 0))
-                arr.Add(New sql.dosie_class("account", "Под.с-ка:" & dr.GetSqlInt16(1).ToString, dr.GetSqlInt16(1).ToString, 2, dr.GetSqlInt16(0).ToString, 0))
-                If (Not IsDBNull(dr(2))) Then
-                    arr.Add(New sql.dosie_class("account_des", "Описание:" & dr.GetString(2), dr.GetString(2), 1, dr.GetString(2), 0))
+                arr.Add(New sql.dosie_class("otdel", "    Код:" & dr.GetString(0), dr.GetString(0), 1, dr.GetString(0), 0))
+                If (Not IsDBNull(dr(1))) Then
+                    arr.Add(New sql.dosie_class("otdel_des", "Описание:" & dr.GetString(1), dr.GetString(1), 1, dr.GetString(0), 0))
                 Else
-                    arr.Add(New sql.dosie_class("account_des", "Описание:", "", 1, dr.GetSqlInt16(0).ToString, 0))
+                    arr.Add(New sql.dosie_class("otdel_des", "Описание:", "", 1, dr.GetString(0), 0))
                 End If
             Loop
         End If

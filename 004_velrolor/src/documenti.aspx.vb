@@ -21,6 +21,7 @@ Partial Class Mobile_Mobile_documenti
     Public f_of As Object
     Public f_ck As Object
     Public te_date As Object
+    Private myguid As Object 'the document id of this request
 
     'Required by the Mobile Web Form Designer
     <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
@@ -121,7 +122,7 @@ Partial Class Mobile_Mobile_documenti
                 Me.TextView_error.Text = Comp.SQL
                 Me.ActiveForm = Me.Form_error
             Else
-                BindMastergrid()
+                BindMastergrid().Close()
                 ObjectList_Spisak.MoreText = " "
                 ObjectList_Spisak.DataSource = BindMastergrid()
                 ObjectList_Spisak.DataBind()
@@ -144,8 +145,8 @@ Partial Class Mobile_Mobile_documenti
             Dim cont_man As Object
             SQL = "select uniq_cont as uniq,f_hron,doc_id,doc_nom,doc_date,suma,contir_date,note,tax_number,papka_id,order_id,val_id,fixing,suma_val,dds_suma,dds_akciz,dds_basep,dds_base,i_cert from contir where " & cont_where
             Documenti_bind(SQL, 0, 3)
-            altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(uniq_cont)
-            Session("uniq_cont_new") = altaNo.auto_sub.myguid
+            myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(uniq_cont)
+            Session("uniq_cont_new") = myguid
             ObjectList_Spisak.MoreText = " "
             Me.conn_doc_ObjectList.DataSource = Bind_conn_doc_object()
             Me.conn_doc_ObjectList.DataBind()
@@ -164,8 +165,8 @@ Partial Class Mobile_Mobile_documenti
             y1 = arr(0).Editable
             f_irn = arr(1).Editable
             l = arr(4).Editable
-            altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(uniq_cont)
-            cont_man = altaNo.cont_subroutine.auto_cont(y1, f_irn, l, altaNo.auto_sub.myguid, errormsg1)
+            myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(uniq_cont)
+            cont_man = altaNo.cont_subroutine.auto_cont(y1, f_irn, l, myguid, errormsg1)
             If errormsg1 <> Nothing Then
                 Beep()
                 Me.TextView_error.Text = errormsg1
@@ -173,7 +174,7 @@ Partial Class Mobile_Mobile_documenti
             End If
 
         ElseIf e.CommandName = "FirstPage" Then
-            BindMastergrid()
+            BindMastergrid().Close()
             ObjectList_Spisak.MoreText = " "
             ObjectList_Spisak.DataSource = BindMastergrid()
             ObjectList_Spisak.DataBind()
@@ -181,7 +182,7 @@ Partial Class Mobile_Mobile_documenti
             Spisak.CurrentPage = 1
             Me.ActiveForm = Me.Spisak
         ElseIf e.CommandName = "LastPage" Then
-            BindMastergrid()
+            BindMastergrid().Close()
             ObjectList_Spisak.MoreText = " "
             ObjectList_Spisak.DataSource = BindMastergrid()
             ObjectList_Spisak.DataBind()
@@ -261,7 +262,7 @@ Partial Class Mobile_Mobile_documenti
                     Me.TextView_error.Text = Comp.SQL
                     Me.ActiveForm = Me.Form_error
                 Else
-                    BindMastergrid()
+                    BindMastergrid().Close()
                     ObjectList_Spisak.MoreText = " "
                     ObjectList_Spisak.DataSource = BindMastergrid()
                     ObjectList_Spisak.DataBind()
@@ -276,7 +277,7 @@ Partial Class Mobile_Mobile_documenti
                     Me.ActiveForm = Me.Form_error
                 Else
                     Dim SQL11 As String
-                    SQL11 = "select * from chron_debit_kredit_internet where flag_dk=1 and " & changeWhere
+                    SQL11 = "select * from chron_debit_kredit_internet where flag_dk=1 and uniq_cont='{" & Me.Session("uniq_cont") & "}'"
                     Hron_bind(SQL11, 2)
                 End If
             ElseIf Me.Session("flag_type") = 1 Then 'come from chron
@@ -288,7 +289,7 @@ Partial Class Mobile_Mobile_documenti
                     Me.ActiveForm = Me.Form_error
                 Else
                     Dim SQL11 As String
-                    SQL11 = "select * from chron_debit_kredit_internet where flag_dk=0 and " & changeWhere
+                    SQL11 = "select * from chron_debit_kredit_internet where flag_dk=0 and uniq_cont='{" & Me.Session("uniq_cont") & "}'"
                     Hron_bind(SQL11, 1)
                 End If
             End If
@@ -320,7 +321,7 @@ Partial Class Mobile_Mobile_documenti
             Me.ObjectList_Spisak.ViewMode = System.Web.UI.MobileControls.ObjectListViewMode.Commands
             Me.ActiveForm = Me.Spisak
         ElseIf e.CommandName = "LastPage" Then
-            BindMastergrid()
+            BindMastergrid().Close()
             ObjectList_Spisak.MoreText = " "
             ObjectList_Spisak.DataSource = BindMastergrid()
             ObjectList_Spisak.DataBind()
@@ -339,13 +340,13 @@ Partial Class Mobile_Mobile_documenti
         a_filter = Me.Session("a_filter")
         id = NomId.Text
         If id = "doc_id" Then
-            a_filter = a_filter & "doc_id=" & Editable.Text & " And "
+            a_filter = a_filter & "doc_id=" & Val(Editable.Text) & " And "
         ElseIf id = "papka_id" Then
-            a_filter = a_filter & "papka_id=" & Editable.Text & " And "
+            a_filter = a_filter & "papka_id=" & Val(Editable.Text) & " And "
         ElseIf id = "suma" Then
-            a_filter = a_filter & "suma=" & Editable.Text & " And "
+            a_filter = a_filter & "suma=" & Val(Editable.Text) & " And "
         ElseIf id = "val_id" Then
-            a_filter = a_filter & "val_id=" & Editable.Text & " And "
+            a_filter = a_filter & "val_id='" & Replace(Editable.Text, "'", "''") & "' And "
         End If
         Me.Session("a_filter") = a_filter
         Me.ActiveForm = Me.Spisak
@@ -416,7 +417,7 @@ Partial Class Mobile_Mobile_documenti
                         f_flag_400 = Me.Session("f_flag_400")
                         f_flag_order = Me.Session("f_flag_order")
                         f_flag_611 = Me.Session("f_flag_611")
-                        altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(key1)
+                        myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(key1)
 
                         agrup = arr(1).Editable
                         aorder_id = arr(2).Editable
@@ -439,13 +440,16 @@ Partial Class Mobile_Mobile_documenti
                         ds_vat_akciz = CDbl(arr(14).Editable)
                         dss_vat_base_p = CDbl(arr(15).Editable)
                         dssss = CDbl(arr(16).Editable)
-                        na_puknata_suma = altaNo.cont_checkbox.oschet(f_flag_400, f_flag_order, f_flag_611, altaNo.auto_sub.f_flag_lang, agrup, altaNo.auto_sub.myguid, aorder_id, totveno, tveno_vat_suma, tveno, obrat_tire, dss_vat_base, ds_vat_akciz, dss_vat_base_p, dssss, a1, uniq_netpart, dma_part, f_irn, purple_str, 0)
+                        na_puknata_suma = altaNo.cont_checkbox.oschet(f_flag_400, f_flag_order, f_flag_611, altaNo.auto_sub.f_flag_lang, agrup, myguid, aorder_id, totveno, tveno_vat_suma, tveno, obrat_tire, dss_vat_base, ds_vat_akciz, dss_vat_base_p, dssss, a1, uniq_netpart, dma_part, f_irn, purple_str, 0)
                         a1 = CInt(a1)
                         If Not na_puknata_suma Then
 
                             uniq_cont = "uniq_cont='{" & key1 & "}'"
-                            Me.SQL = "Update contir set f_hron=" & conc & ",doc_nom='" & aorder_id & "',suma=" & obrat_tire & ",dds_suma=" & dss_vat_base & ",dds_akciz=" & ds_vat_akciz & ",dds_basep=" & dss_vat_base_p & ",dds_base=" & dssss & ",flag_dk=" & a1 & ",uniq_part='" & uniq_netpart.ToString & "',dma_part='" & dma_part.ToString & "' where " & uniq_cont
-                            Comp.RunSql(Me.SQL)
+                            Me.SQL = "Update contir set f_hron=@f_hron,doc_nom=@doc_nom,suma=@suma,dds_suma=@dds_suma,dds_akciz=@dds_akciz,dds_basep=@dds_basep,dds_base=@dds_base,flag_dk=@flag_dk,uniq_part=@uniq_part,dma_part=@dma_part where uniq_cont=@uniq_cont"
+                            Comp.RunSql(Me.SQL, New SqlClient.SqlParameter("@f_hron", conc), New SqlClient.SqlParameter("@doc_nom", aorder_id), New SqlClient.SqlParameter("@suma", obrat_tire),
+                                New SqlClient.SqlParameter("@dds_suma", dss_vat_base), New SqlClient.SqlParameter("@dds_akciz", ds_vat_akciz), New SqlClient.SqlParameter("@dds_basep", dss_vat_base_p),
+                                New SqlClient.SqlParameter("@dds_base", dssss), New SqlClient.SqlParameter("@flag_dk", a1), New SqlClient.SqlParameter("@uniq_part", uniq_netpart),
+                                New SqlClient.SqlParameter("@dma_part", dma_part), New SqlClient.SqlParameter("@uniq_cont", key1))
                             If Comp.SQL <> Nothing Then
                                 Beep()
                                 Me.TextView_error.Text = Comp.SQL
@@ -801,6 +805,7 @@ Partial Class Mobile_Mobile_documenti
         Else
             Me.ActiveForm = Me.Field_add
             Hron_bind = 1
+            rdr.Close()
             Exit Function
         End If
         rdr.Close()
@@ -866,6 +871,8 @@ Partial Class Mobile_Mobile_documenti
             Loop
         Else
             Me.ActiveForm = Me.Spisak_add
+            rdr.Close()
+            Exit Function
         End If
         rdr.Close()
         Session("MyArrayList") = arr
@@ -897,8 +904,8 @@ Partial Class Mobile_Mobile_documenti
         i = ObjectList_Nomen.LastPage
         k = 0
         n = e.ItemCount
-        For i = k To n
-            items.Add(e.ItemIndex)
+        For i = k To n - 1
+            items.Add(e.ItemIndex + i)
 
         Next i
         ObjectList_Nomen.DataSource = items
@@ -979,8 +986,8 @@ Partial Class Mobile_Mobile_documenti
         Dim dds_sm, doc_p, doc_id, doc_type As String
         Dim account, sub_account, p1, p2, p3, amount, amount_mat, amount_mat_p As Object
         Dim tt_date, ehm_vat_suma, uniq_cont, mysql_code As Object
-        altaNo.auto_sub.myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(Me.Session("uniq_cont"))
-        Me.Session("uniq_cont_new") = altaNo.auto_sub.myguid
+        myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(Me.Session("uniq_cont"))
+        Me.Session("uniq_cont_new") = myguid
         arr = Me.Session("MyArrayList")
         account = arr(1).Editable
         sub_account = arr(2).Editable
@@ -1015,14 +1022,14 @@ Partial Class Mobile_Mobile_documenti
                     End If
                 End If
                 If doc_type <> 0 Then
-                    altaNo.cont_subroutine.con_cont(account, sub_account, p1, p3, altaNo.auto_sub.myguid, ehm_vat_suma, doc_id, oz, tt_date, uniq_cont, mysql_code)
+                    altaNo.cont_subroutine.con_cont(account, sub_account, p1, p3, myguid, ehm_vat_suma, doc_id, oz, tt_date, uniq_cont, mysql_code)
                 Else
-                    altaNo.cont_subroutine.con_cont_611(account, sub_account, p1, p3, altaNo.auto_sub.myguid, ehm_vat_suma, doc_id, oz, tt_date, uniq_cont, mysql_code)
+                    altaNo.cont_subroutine.con_cont_611(account, sub_account, p1, p3, myguid, ehm_vat_suma, doc_id, oz, tt_date, uniq_cont, mysql_code)
                 End If
             Else
                 Dim ehm_vat_suma1 As Object
                 ehm_vat_suma1 = amount_mat_p - Math.Round(amount_mat_p / 1.2, 2)
-                altaNo.cont_subroutine.con_cont(account, sub_account, p1, p3, altaNo.auto_sub.myguid, ehm_vat_suma1, doc_id, oz, tt_date, uniq_cont, mysql_code)
+                altaNo.cont_subroutine.con_cont(account, sub_account, p1, p3, myguid, ehm_vat_suma1, doc_id, oz, tt_date, uniq_cont, mysql_code)
             End If
             Me.TextView_error.Text = mysql_code
             Me.ActiveForm = Me.Form_error

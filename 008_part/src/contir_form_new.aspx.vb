@@ -137,7 +137,7 @@ Partial Class contir_form_new
 
         InstrPosition = InStr(1, auto_sub.message_text, ":", CompareMethod.Binary)
         InstrPosition1 = InStr(1, auto_sub.message_text, "!", CompareMethod.Binary)
-        If ((InstrPosition = 0 And InstrPosition1 = 0) = False) And (InstrPosition1 > InstrPosition) Then
+        If ((InstrPosition = 0 Or InstrPosition1 = 0) = False) And (InstrPosition1 > InstrPosition) Then
             MessageLabel.Text = Mid(auto_sub.message_text, InstrPosition, InstrPosition1 - InstrPosition + 1)
         Else
             MessageLabel.Text += auto_sub.message_text
@@ -389,7 +389,7 @@ Partial Class contir_form_new
                     sub_account = Mid(CType(row.FindControl("label_account"), Label).Text, 4, 3)
                     uniq_part = CType(row.FindControl("label_uniq_part"), Label).Text
 
-                    x_tax_number = auto_sub.find_uniq_tax_number(Session("uniq_cont"))
+                    x_tax_number = auto_sub.find_uniq_tax_number(Session("uniq_cont").ToString)
                     source = "contir_chron_40_sdelka.aspx?m_uniq_part=" + uniq_part
                     source += "&m_uniq_chro=" + uniq_chron
                     source += "&tax_number=" + x_tax_number + "&account=" + account + "&sub_account=" + sub_account

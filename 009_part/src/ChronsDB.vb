@@ -85,8 +85,11 @@ Public Class ChronsDB
         ' Execute the command
         Dim rowsAffected As Integer = 0
         conn.Open()
-        rowsAffected = comm.ExecuteNonQuery()
-        conn.Close()
+        Try
+            rowsAffected = comm.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
         ' Return number of rows affected
         Return rowsAffected
@@ -130,8 +133,11 @@ Public Class ChronsDB
         ' Execute the command
         Dim rowsAffected As Integer = 0
         conn.Open()
-        rowsAffected = comm.ExecuteNonQuery()
-        conn.Close()
+        Try
+            rowsAffected = comm.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
 
         ' Return number of rows affected
         Return rowsAffected
@@ -150,8 +156,11 @@ Public Class ChronsDB
         guid_string = tc.ConvertTo(uniq_chro, GetType(String))
         Dim comm As New SqlCommand("DELETE from chron where uniq_chro='" + guid_string + "'", conn)
         conn.Open()
-        comm.ExecuteNonQuery()
-        conn.Close()
+        Try
+            DeleteChron = comm.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Function
 
 

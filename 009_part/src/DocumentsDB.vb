@@ -140,10 +140,10 @@ Public Class DocumentsDB
              "dds_basep=@dds_basep,dds_base=@dds_base,val_id=@val_id,i_chain=@i_chain,flag_tertip=@flag_tertip,dds_date=@dds_date,flag_auto=@flag_auto"
 
         End If
-        If Not IsDBNull(a_account) Then
+        If a_account <> Guid.Empty Then
             strCmd = strCmd + ",uniq_part=@a_account"
         End If
-        If Not IsDBNull(dma_part) Then
+        If dma_part <> Guid.Empty Then
             strCmd = strcmd + ",dma_part=@dma_part"
         End If
 
@@ -232,10 +232,11 @@ Public Class DocumentsDB
         cmd.Connection = con
         Dim numRec As Integer = 0
         con.Open()
-
-        numRec = cmd.ExecuteNonQuery()
-
-        con.Close()
+        Try
+            numRec = cmd.ExecuteNonQuery()
+        Finally
+            con.Close()
+        End Try
 
 
         Return numRec
@@ -251,8 +252,11 @@ Public Class DocumentsDB
 
 
         cn.Open()
-        cm.ExecuteNonQuery()
-        cn.Close()
+        Try
+            nrecords = cm.ExecuteNonQuery()
+        Finally
+            cn.Close()
+        End Try
 
         Return nrecords
 

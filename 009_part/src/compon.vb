@@ -589,6 +589,10 @@ Public Class DocumentsComponent
             s_filter = s_filter & "dbo.contir.doc_id=" & doc_id & " And "
         End If
 
+        If Not IsDBNull(papka_id) And papka_id <> -99 Then
+            s_filter = s_filter & "dbo.contir.papka_id=" & papka_id & " And "
+        End If
+
 
         If Not IsDBNull(cont_day) And cont_day <> -99 Then
             s_filter = s_filter & "CONVERT ( char(10) , dbo.contir.create_date ,104 )=CONVERT ( char(10) , getdate() ,104 )" & " And "
@@ -628,9 +632,9 @@ Public Class DocumentComparer
             Case "i_cert"
                 result = Decimal.Compare(a.i_cert, b.i_cert)
         End Select
-        Dim reverseModifier As Integer = -1
+        Dim reverseModifier As Integer = 1
         If _reverse Then
-            reverseModifier = 1
+            reverseModifier = -1
         End If
         Return result * reverseModifier
     End Function

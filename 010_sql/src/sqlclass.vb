@@ -80,8 +80,14 @@ Public Class SQLClass
         conn.Open()
 
         ' With CloseConnection, the connection closes only when the caller closes the returned
-        ' reader.
-        Dim rdolist As SqlClient.SqlDataReader = comlist.ExecuteReader(CommandBehavior.CloseConnection)
+        ' reader; when the query fails, it is closed here.
+        Dim rdolist As SqlClient.SqlDataReader
+        Try
+            rdolist = comlist.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            conn.Close()
+            Throw
+        End Try
 
 
         Return rdolist
@@ -95,19 +101,21 @@ Public Class SQLClass
     End Function
 
     ''' <summary>
-    ''' Executes vsql rather than the SQL property. Returns Nothing on success and error text on
-    ''' failure.
+    ''' Executes vsql with the parameters given, rather than the SQL property. Returns Nothing on
+    ''' success and error text on failure.
     ''' </summary>
-    Public Function RunSql(ByVal vsql As String) As String
+    Public Function RunSql(ByVal vsql As String, ByVal ParamArray parameters() As SqlClient.SqlParameter) As String
 
         Dim lsResp As String
         Dim msg As String
+        Dim conn As SqlClient.SqlConnection = Nothing
 
 
         Try
             'object initialization... 
-            Dim conn = New SqlClient.SqlConnection(ls_ConnStr)
+            conn = New SqlClient.SqlConnection(ls_ConnStr)
             Dim cmd = New SqlClient.SqlCommand(vsql, conn)
+            cmd.Parameters.AddRange(parameters)
 
             conn.Open()
 
@@ -125,6 +133,8 @@ Public Class SQLClass
         Catch ex As Exception
             'handles the default exception...
             lsResp = "Exception: " & ex.ToString
+        Finally
+            If conn IsNot Nothing Then conn.Close()
         End Try
         ' The result overwrites SQL, so the stored query is gone after RunSql. On success SQL
         ' becomes Nothing.

@@ -158,6 +158,11 @@ Public Class DocumentTests
         s.Post("$Form_contir$DeleteButton", "Form_contir$f1", "on")
         Assert.Equal("Документът не може да бъде изтрит понеже е осчетоводен!", Message(s.Html))
         Assert.Equal(1, Rows("select 1 from contir where doc_nom = '" & T & "B'").Count)
+        ' An edit of the posted document keeps the lot that posting gave it.
+        Dim lot = Rows("select uniq_part from contir where doc_nom = '" & T & "B'")(0)(0)
+        s.Post("$Form_contir$UpdateButton", "Form_contir$f1", "on")
+        Assert.Equal(lot, Rows("select uniq_part from contir where doc_nom = '" & T & "B'")(0)(0))
+        Assert.NotEqual(Guid.Empty, lot)
     End Sub
 
     <Fact>
@@ -224,6 +229,8 @@ Public Class DocumentTests
         AddPosting(s, 411, Tax, "", "50")
         Dim doc = Uniq(T & "C")
         s.Post("$Form_contir$LinkButton_conn_doc")
+        s.Post("Button1")
+        Assert.Equal("", Message(s.Html, "DetailsLabel"))
         For Each type In {Bank, Distribution}
             Dim item = Regex.Match(s.Html, "__doPostBack\(&#39;(conn_doc_list\$ctl\d+\$SelectButton)&#39;[^<]*</a>\s*\(<span[^>]*>" & type & "<")
             s.Post("$" & item.Groups(1).Value)
@@ -245,6 +252,7 @@ Public Class DocumentTests
         AddPosting(s, 411, Tax, "", "70")
         NewDoc(s, T & "T", Bank)
         s.Post("$Form_contir$LinkButton_tertip")
+        s.Post("Button_copy")
         Dim row = Regex.Match(s.Html, "(Select\$\d+)&#39;\)"">Select</a></td><td>\d+</td><td>[^<]*</td><td>" & T & "S<")
         s.Post("$GridViewDoc_filter|" & row.Groups(1).Value)
         Assert.Contains("<td>70.00</td>", s.Html)
@@ -254,9 +262,10 @@ Public Class DocumentTests
     End Sub
 
     ''' <summary>Opens a deal on account with a line (debit, kredit) of document opening, then closes it on the sdelka page from
-    ''' a line of document closing, after checking the balance the page shows.</summary>
+    ''' a line of document closing, after checking the balance the page shows; with paymentTab, the payment page of the
+    ''' closing document is opened in another tab of the session first.</summary>
     Private Shared Sub CloseDeal(ByVal s As Site, ByVal account As Integer, ByVal opening As String, ByVal openLine() As String,
-                                 ByVal closing As String, ByVal closeLine() As String, ByVal balance As String)
+                                 ByVal closing As String, ByVal closeLine() As String, ByVal balance As String, Optional ByVal paymentTab As Boolean = False)
         NewDoc(s, T & opening)
         AddPosting(s, account, Tax, openLine(0), openLine(1))
         ' The posting opens its deal as posting with the firm's flag_400 would.
@@ -266,13 +275,19 @@ Public Class DocumentTests
         s.Post("$GridViewContir|sdelka$0")
         Dim deal = Regex.Match(s.Html, "(Select\$(\d+))&#39;\)"">Select</a></td><td>\d+</td><td>" & T & opening & "</td>")
         Assert.Matches("label_ostatak_" & deal.Groups(2).Value & """>" & balance & "</span>", s.Html)
+        If paymentTab Then
+            Dim html = s.Html, url = s.Url
+            s.GetPage("contir_form_new.aspx?uniq_cont=" & Uniq(T & closing))
+            s.Post("$Form_contir$LinkButton_conn_doc")
+            s.Html = html : s.Url = url
+        End If
         s.Post("$GridView1|" & deal.Groups(1).Value)
     End Sub
 
     <Fact>
     Public Sub SdelkaClosesTheOpenDealWithThePosting()
         Dim s = Site.LoggedIn()
-        CloseDeal(s, 411, "O", {"200", ""}, "Q", {"", "30"}, "200.0000")
+        CloseDeal(s, 411, "O", {"200", ""}, "Q", {"", "30"}, "200.0000", paymentTab:=True)
         Assert.Equal({Acc(411) & " " & Tax & " 0.00 200.00 " & T & "O"}, Postings(Uniq(T & "Q")))
     End Sub
 

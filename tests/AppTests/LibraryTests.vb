@@ -64,6 +64,23 @@ Public Class LibraryTests
         Assert.Equal("sa", return_users.return_user())
     End Sub
 
+    ''' <summary>On a pool of two connections, a connection kept after a call would leave a later call waiting for one.</summary>
+    <Fact>
+    Public Sub CallsGiveTheirConnectionBackAlsoWhenTheStatementFails()
+        Dim q As New sql.SQLClass With {.ConnStr = Site.Conn & ";Max Pool Size=2;Connect Timeout=3", .SQL = "select * from no_such_table"}
+        auto_sub.ConnectionString = q.ConnStr
+        Try
+            For i = 1 To 3
+                Assert.StartsWith("SQL Error", q.RunSql("insert into no_such_table values (1)"))
+                q.SQL = "select * from no_such_table"
+                Assert.Throws(Of SqlClient.SqlException)(Function() q.Populate_SqlDataReader())
+                Assert.Equal("sa", return_users.return_user())
+            Next
+        Finally
+            auto_sub.ConnectionString = Site.Conn
+        End Try
+    End Sub
+
     <Fact>
     Public Sub OpenUsersReadsTheUsersRowAndNothingForAnUnknownOne()
         Dim t = Tag()
@@ -184,6 +201,15 @@ Public Class LibraryTests
         cont_subroutine.auto_cont(False, NewDocType(0, 0), 120, doc, msg)
         Assert.Equal("Към документа няма контировки !!!", msg)
         Assert.Equal(posted, Postings(doc))
+
+        ' A debit on 456 takes its excise part and leaves the rest to the next debit.
+        Dim c456 = NewSub(456), c601 = NewSub(601), c401 = NewSub(401)
+        Dim excise = NewDocType(0, 0)
+        Run(String.Format("insert into doc_account (uniq_part, account, sub_account, flag_dk, doc_id, max_proc) values ('{0}', 456, {1}, 1, {6}, 10), " &
+                          "('{2}', 601, {3}, 1, {6}, 0), ('{4}', 401, {5}, 0, {6}, 0)", NewLot(456, c456), c456, NewLot(601, c601), c601, NewLot(401, c401), c401, excise))
+        doc = NewDoc(excise, False)
+        cont_subroutine.auto_cont(False, excise, 110, doc, msg)
+        Assert.Equal({"601/" & c601 & " True 100.00 0.00 ", "456/" & c456 & " True 10.00 0.00 ", "401/" & c401 & " False 0.00 110.00 "}, Postings(doc))
     End Sub
 
     <Fact>
@@ -198,13 +224,21 @@ Public Class LibraryTests
         Dim h = Rows("select doc_id, note, contir_date, uniq_part, flag_dk from contir where uniq_cont = '" & paid.ToString() & "'")(0)
         Assert.Equal({CObj(pay), "Пл.ф-ра -F77-05.01.2079", Day.AddDays(10), bank, True}, {h(0), h(1), h(2), h(3), h(4)})
         Assert.Equal({"503/" & c503 & " True 240.00 0.00 " & invoice.ToString(), "411/" & c411 & " False 0.00 240.00 "}, Postings(paid))
+
+        ' A payment type of four accounts enters the first three.
+        Dim c501 = NewSub(501), c502 = NewSub(502)
+        Dim four = NewDocType(0, 0, New Object() {bank, 503, c503, 1, 0}, New Object() {cust, 411, c411, 0, 0},
+                              New Object() {NewLot(501, c501), 501, c501, 1, 0}, New Object() {NewLot(502, c502), 502, c502, 1, 0})
+        paid = invoice
+        cont_subroutine.con_cont(0, "F78", "05.01.2079", "ЛВ.", invoice, 60, four, 1, Day.AddDays(10), paid, msg)
+        Assert.Equal({"503/" & c503 & " True 60.00 0.00 " & invoice.ToString(), "501/" & c501 & " True 0.00 0.00 ", "411/" & c411 & " False 0.00 60.00 "}, Postings(paid))
     End Sub
 
     ''' <summary>oschet with the company's flags (invoice checks on) for a document of type docType.</summary>
     Private Shared Function Oschet(ByVal docType As Short, ByVal doc As Guid, ByRef msg As Object, Optional ByRef suma As Object = 0,
                                    Optional ByRef ddsSuma As Object = 0, Optional ByRef base As Object = 0, Optional ByVal basep As Object = 0,
-                                   Optional ByRef account As Object = Nothing) As Boolean
-        Dim akciz As Object = 0, flagDk As Object = Nothing, dmaPart As Object = Nothing, flagAuto As Object = 0
+                                   Optional ByRef account As Object = Nothing, Optional ByRef dmaPart As Object = Nothing) As Boolean
+        Dim akciz As Object = 0, flagDk As Object = Nothing, flagAuto As Object = 0
         msg = ""
         Return cont_checkbox.oschet(True, False, False, False, docType, doc, "F1", Day, "0000000000", "1234567890",
                                     suma, ddsSuma, akciz, basep, base, flagDk, account, dmaPart, "ЛВ.", msg, flagAuto)
@@ -215,10 +249,11 @@ Public Class LibraryTests
         Dim c411 = NewSub(411, 4), c702 = NewSub(702)
         Dim cust = NewLot(411, c411), vat = NewLot(453, 2), sale = NewLot(702, c702), inv = NewDocType(1, 20)
         Dim doc = NewDoc(inv, False, Line(cust, 1, 120, 0), Line(sale, 0, 0, 100), Line(vat, 0, 0, 20))
-        Dim msg, suma, dds, base, account As Object
-        Assert.False(Oschet(inv, doc, msg, suma, dds, base, 0, account), CStr(msg))
+        Dim msg, suma, dds, base, account, deal As Object
+        Assert.False(Oschet(inv, doc, msg, suma, dds, base, 0, account, deal), CStr(msg))
         Assert.Equal({120D, 20D, 100D}, {CDec(suma), CDec(dds), CDec(base)})
         Assert.Equal(cust, account)
+        Assert.Equal(doc, deal)
         Assert.Equal("411/" & c411 & " True 120.00 0.00 " & doc.ToString(), Postings(doc)(0))
     End Sub
 
@@ -238,5 +273,23 @@ Public Class LibraryTests
         Assert.True(Oschet(inv, doc, msg, 0, 0, 100, 50))
         Assert.Matches("^ДДС по 453 с-ка не е равно на сумата на 20%\(ПК \+ ЧДК\)  : 20(\.0*)?<>20\+10$", CStr(msg))
         Assert.Equal("411/" & c411 & " True 120.00 0.00 ", Postings(doc)(0))
+    End Sub
+
+    <Fact>
+    Public Sub DocumentsComponentListsTheFolderAskedForInTheOrderAskedAndDeletes()
+        Dim tax = "L" & Tag(9), id = NewDocType(0, 0)
+        Run("insert into company (tax_number, name) values ('" & tax & "', 'L')")
+        Dim folder As Integer = Scalar("insert into papki (papka_id, des) select min(n), 'L' from generate_series(1, 250) n where n not in (select papka_id from papki) returning papka_id")
+        Data.NewDoc(id, "B", Day, tax, "", False, 0, 1, "0000000000", folder)
+        Data.NewDoc(id, "A", Day, tax, "", False, 0, 1, "0000000000", folder)
+        Dim other = Data.NewDoc(id, "C", Day, tax, "", False, 0, 1, "0000000000", 0)
+        auto_sub.c_date1_e = Day.ToString("MM.dd.yyyy")
+        auto_sub.c_date2_e = Day.ToString("MM.dd.yyyy")
+        auto_sub.flag_of = 1
+        auto_sub.flag_ck = 0
+        Dim listed = Function(sort As String) New DocumentsComponent().GetDocumentsFilter(tax, -99, folder, -99, sort).Select(Function(d) d.doc_nom.Trim())
+        Assert.Equal({"A", "B"}, listed("doc_nom"))
+        Assert.Equal({"B", "A"}, listed("doc_nom DESC"))
+        Assert.Equal(1, DocumentsDB.DeleteDocument(other))
     End Sub
 End Class

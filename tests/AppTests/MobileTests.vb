@@ -89,6 +89,14 @@ Public Class MobileTests
         s.Post("Command_field_add", "TextBox_account", "411", "TextBox_sub_account", Sub411.ToString)
         Assert.Contains(String.Format("СМЕТКА:411{0:000}", Sub411), Lines(s.Html))
         Assert.Equal(1, CInt(Scalar("select count(*) from chron where flag_dk and uniq_cont = '" & doc.ToString & "' and uniq_part = '" & Lot411.ToString & "'")))
+
+        ' A second posting, then one deleted: the other stays listed.
+        Click(s, "Още")
+        Click(s, "Нов запис")
+        s.Post("Command_field_add", "TextBox_account", "411", "TextBox_sub_account", Sub411.ToString)
+        Click(s, "Изтриване")
+        Assert.Equal(1, CInt(Scalar("select count(*) from chron where uniq_cont = '" & doc.ToString & "'")))
+        Assert.Contains(String.Format("СМЕТКА:411{0:000}", Sub411), s.Html)
     End Sub
 
     ''' <summary>A phone on the commands of document nom in the list, found page by page.</summary>
@@ -117,6 +125,15 @@ Public Class MobileTests
         Click(s, "..UNCHECKED..")
         s.Post("Command_save", "Editable", "1")
         Assert.Equal({"0" & nom, "True"}, Rows("select doc_nom, f_hron from contir where uniq_cont = '" & doc.ToString & "'")(0).Row.ItemArray.Select(Function(x) x.ToString))
+
+        ' A number typed with an apostrophe is kept as it is.
+        doc = NewDoc("A" & T, Day, False, {Lot411, 1, 50D, 0D, 0.0, 0.0}, {Lot703, 0, 0D, 50D, 0.0, 0.0})
+        s = Editing("A" & T)
+        Click(s, "No:A" & T)
+        s.Post("Command_save", "Editable", "O'" & T)
+        Click(s, "..UNCHECKED..")
+        s.Post("Command_save", "Editable", "1")
+        Assert.Equal({"O'" & T, "True"}, Rows("select doc_nom, f_hron from contir where uniq_cont = '" & doc.ToString & "'")(0).Row.ItemArray.Select(Function(x) x.ToString))
     End Sub
 
     <Fact>
@@ -202,6 +219,13 @@ Public Class MobileTests
         s.Post("Command_save", "Editable", "Y" & T)
         Assert.Contains("Описание:Y" & T, Lines(s.Html))
         Assert.Equal("Y" & T, Scalar("select zveno_des from zveno where zveno = '" & T & "'"))
+
+        Run("insert into otdel (otdel, otdel_des) values ('" & T & "', 'O" & T & "')")
+        s.GetPage("mobile/Mobile_ls_nomen.aspx")
+        s.Post("Command_otdel")
+        Click(s, "Описание:O" & T)
+        s.Post("Command_save", "Editable", "D" & T)
+        Assert.Equal("D" & T, Scalar("select otdel_des from otdel where otdel = '" & T & "'"))
     End Sub
 
     ''' <summary>Opens report command of Mobile_form1_dialog with the day as the period and the other filter fields

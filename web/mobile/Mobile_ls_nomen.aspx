@@ -2,7 +2,7 @@
 <%@ Register TagPrefix="mobile" Namespace="System.Web.UI.MobileControls" Assembly="MobileControls" %>
 <mobile:Form id="ls_nomen" runat="server" Title="Номенклатури">
   <mobile:Label id="Label1" runat="server" Text="Номенклатури" />
-  <mobile:Command id="Command_otdel" runat="server" Text="Сметки" />
+  <mobile:Command id="Command_otdel" runat="server" Text="Отдели" />
   <mobile:Command id="Command_zveno" runat="server" Text="Звена" />
   <mobile:Command id="Command_spec" runat="server" Text="Специалности" />
   <mobile:Command id="Command_tresh" runat="server" Text="Прагове" />
