@@ -35,9 +35,9 @@ SQL
   for f in db/*.sql; do psql -q -h 127.0.0.1 -p 54320 -U sa -d $db -v ON_ERROR_STOP=1 -f "$f" >/dev/null; done
 }
 
-PARTS="001_altaNo/src/altaNo.vbproj 010_sql/src/sql.vbproj 009_part/src/App.vbproj 002_part/src/App.vbproj
-  003_part/src/App.vbproj 004_velrolor/src/velrolor.vbproj 005_part/src/App.vbproj 006_part/src/App.vbproj
-  007_part/src/App.vbproj 008_part/src/App.vbproj stubs/SqlServer/SqlServer.vbproj stubs/ReportServer/ReportServer.vbproj"
+PARTS="altaNo/altaNo.vbproj sql/sql.vbproj App_Code/App.vbproj Desktop/App.vbproj ViewerReports/App.vbproj
+  velrolor/velrolor.vbproj Nomenclatures/App.vbproj Journals/App.vbproj Reports/App.vbproj Documents/App.vbproj
+  stubs/SqlServer/SqlServer.vbproj stubs/ReportServer/ReportServer.vbproj"
 
 build() {
   for p in $PARTS; do dotnet build -nologo -v q "$p" >"$RUN/build.log" || { grep -E "error" "$RUN/build.log"; exit 1; }; done

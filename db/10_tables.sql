@@ -1,4 +1,4 @@
--- Tables. Column order of contir and chron is that of the typed DataSets in 001_altaNo.
+-- Tables. Column order of contir and chron is that of the typed DataSets in altaNo.
 -- Money columns numeric(19,4); bit columns boolean; tinyint columns the domain tinyint.
 
 CREATE TABLE firma (                       -- the company keeping the books: one row
