@@ -53,7 +53,7 @@ Public Class SQLClass
     Public Function Populate_dataset() As DataSet
 
 
-        Dim conn As Object = New SqlClient.SqlConnection(ls_ConnStr)
+        Dim conn As New SqlClient.SqlConnection(ls_ConnStr)
         Dim cmd As IDbCommand = New SqlClient.SqlCommand()
         cmd.CommandText = ls_sql
         cmd.Connection = conn
@@ -72,31 +72,31 @@ Public Class SQLClass
     Public Function Populate_SqlDataReader() As SqlClient.SqlDataReader
 
 
-        Dim conn As Object = New SqlClient.SqlConnection(ls_ConnStr)
+        Dim conn As New SqlClient.SqlConnection(ls_ConnStr)
 
-        Dim comlist As SqlClient.SqlCommand = New SqlClient.SqlCommand(ls_sql, conn)
+        Dim cmd As New SqlClient.SqlCommand(ls_sql, conn)
 
 
         conn.Open()
 
         ' With CloseConnection, the connection closes only when the caller closes the returned
         ' reader; when the query fails, it is closed here.
-        Dim rdolist As SqlClient.SqlDataReader
+        Dim reader As SqlClient.SqlDataReader
         Try
-            rdolist = comlist.ExecuteReader(CommandBehavior.CloseConnection)
+            reader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
         Catch
             conn.Close()
             Throw
         End Try
 
 
-        Return rdolist
+        Return reader
 
     End Function
 
     Public Function test() As String
         Dim sbb As New StringBuilder(ls_sql)
-        sbb = sbb.Append("..returned from function test")
+        sbb.Append("..returned from function test")
         Return sbb.ToString
     End Function
 
