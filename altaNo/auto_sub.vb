@@ -120,12 +120,9 @@ Public Module auto_sub
 
     Public Sub open_chron_dsum(ByVal m_uniq_cont As Guid)
       
-        Dim d_uniq_chron As String
-        d_uniq_chron = m_uniq_cont.ToString()
-        Dim t_uniq_chron As String
         ' The key is sent as a braced string, for example "{" + guid text + "}", inside the EXEC
         ' text rather than as a parameter.
-        t_uniq_chron = "{" + d_uniq_chron + "}"
+        Dim t_uniq_chron As String = "{" + m_uniq_cont.ToString() + "}"
         Dim conn As New SqlConnection(ConnectionString)
         Dim SQLString As String
         SQLString = "EXEC chron_stored @p1='" + t_uniq_chron + "'"
@@ -139,18 +136,15 @@ Public Module auto_sub
     ''' update_chron_account later saves the rows changed in this dataset.
     ''' </summary>
     Public Sub open_chron_account(ByVal m_uniq_cont As Guid)
-        Dim d_uniq_chron As String
-        d_uniq_chron = m_uniq_cont.ToString()
-        Dim t_uniq_chron As String
-        t_uniq_chron = "{" + d_uniq_chron + "}"
+        Dim t_uniq_chron As String = "{" + m_uniq_cont.ToString() + "}"
         Dim conn As New SqlConnection(ConnectionString)
         Dim SQLString As String
         SQLString = "EXEC chron_account_stored @Въведи_партида='" + t_uniq_chron + "'"
-        Dim cmd As New SqlDataAdapter(SQLString, conn)
+        Dim adapter As New SqlDataAdapter(SQLString, conn)
         crac_all = New chron_account
         ' Fill opens and closes the connection itself.
-        cmd.Fill(crac_all.chron_account1)
-        cmd.Dispose()
+        adapter.Fill(crac_all.chron_account1)
+        adapter.Dispose()
         conn.Close()
     End Sub
 
@@ -158,56 +152,49 @@ Public Module auto_sub
     ''' Writes back only the crac_all rows whose state is not Unchanged. When nothing was edited, no
     ''' connection is made.
     ''' </summary>
-    Public Sub update_chron_account(ByVal mef_uniq_cont)
-        Dim mycommand As SqlDataAdapter
+    Public Sub update_chron_account(ByVal m_uniq_cont)
+        Dim adapter As SqlDataAdapter
         Dim myconnection As SqlConnection
-        Dim mystring1 As String
-        Dim mystring2 As String
+        Dim select_sql As String
+        Dim update_sql As String
         Dim myrow As DataRow
-        Dim ns As New ArrayList
+        Dim changed_rows As New ArrayList
 
 
        
         For Each myrow In crac_all.chron_account1.Rows
             If myrow.RowState <> DataRowState.Unchanged Then
-                ns.Add(myrow)
+                changed_rows.Add(myrow)
             End If
         Next
 
-        If ns.Count = 0 Then
+        If changed_rows.Count <> 0 Then
 
-        Else
-
-        Dim d_uniq_chron As String
-        d_uniq_chron = mef_uniq_cont.ToString()
-        Dim t_uniq_chron As String
-        t_uniq_chron = "{" + d_uniq_chron + "}"
+        Dim t_uniq_chron As String = "{" + m_uniq_cont.ToString() + "}"
         myconnection = New SqlConnection(ConnectionString)
-            mystring1 = "EXEC chron_account_stored @Въведи_партида=@partida"
+            select_sql = "EXEC chron_account_stored @Въведи_партида=@partida"
 
-            mystring2 = "UPDATE chron set flag_dk=@flag_dk,debit=@debit,kredit=@kredit,debit_mat=@debit_mat,kredit_mat=@kredit_mat,uniq_cor=@uniq_cor WHERE uniq_chro = @uniq_chro"
-            mycommand = New SqlDataAdapter(mystring1, myconnection)
-            mycommand.SelectCommand.Parameters.AddWithValue("@partida", t_uniq_chron)
-        mycommand.UpdateCommand = New SqlCommand(mystring2, myconnection)
+            update_sql = "UPDATE chron set flag_dk=@flag_dk,debit=@debit,kredit=@kredit,debit_mat=@debit_mat,kredit_mat=@kredit_mat,uniq_cor=@uniq_cor WHERE uniq_chro = @uniq_chro"
+            adapter = New SqlDataAdapter(select_sql, myconnection)
+            adapter.SelectCommand.Parameters.AddWithValue("@partida", t_uniq_chron)
+        adapter.UpdateCommand = New SqlCommand(update_sql, myconnection)
 
-            mycommand.UpdateCommand.Parameters.Add("@debit", SqlDbType.Money, 8, "debit")
-            mycommand.UpdateCommand.Parameters.Add("@kredit", SqlDbType.Money, 8, "kredit")
-            mycommand.UpdateCommand.Parameters.Add("@debit_mat", SqlDbType.Money, 8, "debit_mat")
-            mycommand.UpdateCommand.Parameters.Add("@kredit_mat", SqlDbType.Money, 8, "kredit_mat")
-            mycommand.UpdateCommand.Parameters.Add("@flag_dk", SqlDbType.Bit, 1, "flag_dk")
-            mycommand.UpdateCommand.Parameters.Add("@uniq_cor", SqlDbType.UniqueIdentifier, 16, "uniq_cor")
+            adapter.UpdateCommand.Parameters.Add("@debit", SqlDbType.Money, 8, "debit")
+            adapter.UpdateCommand.Parameters.Add("@kredit", SqlDbType.Money, 8, "kredit")
+            adapter.UpdateCommand.Parameters.Add("@debit_mat", SqlDbType.Money, 8, "debit_mat")
+            adapter.UpdateCommand.Parameters.Add("@kredit_mat", SqlDbType.Money, 8, "kredit_mat")
+            adapter.UpdateCommand.Parameters.Add("@flag_dk", SqlDbType.Bit, 1, "flag_dk")
+            adapter.UpdateCommand.Parameters.Add("@uniq_cor", SqlDbType.UniqueIdentifier, 16, "uniq_cor")
             ' The key is bound to the row's Original version, so the WHERE clause matches the row
             ' as loaded even if uniq_chro was edited in memory.
-            Dim param = mycommand.UpdateCommand.Parameters.Add("@uniq_chro", SqlDbType.UniqueIdentifier, 16)
+            Dim param = adapter.UpdateCommand.Parameters.Add("@uniq_chro", SqlDbType.UniqueIdentifier, 16)
             param.SourceColumn = "uniq_chro"
             param.SourceVersion = DataRowVersion.Original
 
-            Dim a1 As DataRow() = CType(ns.ToArray(GetType(System.Data.DataRow)), DataRow())
-
             ' Passing only the collected rows keeps Unchanged rows out of the batch.
-            mycommand.Update(a1)
+            adapter.Update(CType(changed_rows.ToArray(GetType(DataRow)), DataRow()))
 
-            mycommand.Dispose()
+            adapter.Dispose()
             myconnection.Close()
 
         End If
@@ -218,15 +205,13 @@ Public Module auto_sub
     ''' Returns 1 when a matching order_calc row exists and 0 otherwise.
     ''' </summary>
     Public Function find_order_calc(ByVal m_order_id, ByVal m_uniq_part) As Integer
-        Dim d_uniq_part As String
-        d_uniq_part = m_uniq_part.ToString()
         Dim SQLstring As String
 
         SQLstring = "SELECT TOP 1 order_id FROM order_calc WHERE order_id = @order_id And uniq_part = @uniq_part"
         Dim myconnection As New SqlConnection(ConnectionString)
         Dim mycommand As New SqlCommand(SQLstring, myconnection)
         mycommand.Parameters.AddWithValue("@order_id", m_order_id & "")
-        mycommand.Parameters.AddWithValue("@uniq_part", d_uniq_part)
+        mycommand.Parameters.AddWithValue("@uniq_part", m_uniq_part.ToString())
         Dim myreader As SqlDataReader
 
         myconnection.Open()
@@ -308,10 +293,10 @@ Public Module auto_sub
     ''' </summary>
     Public Sub upd_contir_old(ByVal suma, ByVal s_note, ByVal uniq_cont_new)
 
-        Dim myrow As DataRow, myguid As Guid
+        Dim myrow As DataRow, uniq_cont As Guid
         ' Parses the key text into a Guid. Text that is not a valid Guid makes the converter
         ' throw.
-        myguid = System.ComponentModel.TypeDescriptor.GetConverter(myguid).ConvertFrom(uniq_cont_new)
+        uniq_cont = System.ComponentModel.TypeDescriptor.GetConverter(uniq_cont).ConvertFrom(uniq_cont_new)
 
         crst1 = New contir
         myrow = crst1.Tables(0).NewRow()
@@ -333,11 +318,11 @@ Public Module auto_sub
         myrow("dds_basep") = suma
         myrow("dds_suma") = suma
         myrow("s_note") = s_note
-        myrow("uniq_cont") = myguid
+        myrow("uniq_cont") = uniq_cont
         crst1.Tables(0).Rows.Add(myrow)
       
 
-        save_contir_update(myguid, uniq_cont_new)
+        save_contir_update(uniq_cont, uniq_cont_new)
 
 
     End Sub
@@ -454,9 +439,9 @@ Public Module auto_sub
     ''' Substring throw.
     ''' </summary>
     Public Function find_uniq_part(ByVal account As String, ByVal m_AH1 As String, ByVal m_AH2 As String, ByVal m_AH3 As String) As Guid
-        Dim float_acc, float_sub_acc As String
-        float_acc = account.Substring(0, 3)
-        float_sub_acc = account.Substring(3)
+        Dim m_account, m_sub_account As String
+        m_account = account.Substring(0, 3)
+        m_sub_account = account.Substring(3)
         Dim SQLstring As String
 
         SQLstring = "SELECT     TOP 1 uniq_part FROM account_partidi WHERE account = @account And sub_account = @sub_account"
@@ -472,8 +457,8 @@ Public Module auto_sub
         End If
         Dim myconnection As New SqlConnection(ConnectionString)
         Dim mycommand As New SqlCommand(SQLstring, myconnection)
-        mycommand.Parameters.AddWithValue("@account", float_acc)
-        mycommand.Parameters.AddWithValue("@sub_account", float_sub_acc)
+        mycommand.Parameters.AddWithValue("@account", m_account)
+        mycommand.Parameters.AddWithValue("@sub_account", m_sub_account)
         ' All three parameters are added even when their filters were dropped. SQL Server ignores
         ' parameters the text does not use.
         mycommand.Parameters.AddWithValue("@p1_id", m_AH1 & "")
@@ -497,9 +482,9 @@ Public Module auto_sub
     ''' p2_id or p3_id.
     ''' </summary>
     Public Function find_uniq_part_like(ByVal account As String, ByVal m_AH1 As String, ByVal m_AH2 As String, ByVal m_AH3 As String) As Guid
-        Dim float_acc, float_sub_acc As String
-        float_acc = account.Substring(0, 3)
-        float_sub_acc = account.Substring(3)
+        Dim m_account, m_sub_account As String
+        m_account = account.Substring(0, 3)
+        m_sub_account = account.Substring(3)
         Dim SQLstring As String
 
         SQLstring = "SELECT     TOP 1 uniq_part FROM account_partidi WHERE account = @account And sub_account = @sub_account"
@@ -514,8 +499,8 @@ Public Module auto_sub
         End If
         Dim myconnection As New SqlConnection(ConnectionString)
         Dim mycommand As New SqlCommand(SQLstring, myconnection)
-        mycommand.Parameters.AddWithValue("@account", float_acc)
-        mycommand.Parameters.AddWithValue("@sub_account", float_sub_acc)
+        mycommand.Parameters.AddWithValue("@account", m_account)
+        mycommand.Parameters.AddWithValue("@sub_account", m_sub_account)
         mycommand.Parameters.AddWithValue("@p1_id", m_AH1 & "")
         mycommand.Parameters.AddWithValue("@p2_id", m_AH2 & "")
         mycommand.Parameters.AddWithValue("@p3_id", m_AH3 & "")

@@ -13,18 +13,18 @@ Public Module cont_checkbox
         ByVal mef_doc_id, ByVal mef_uniq_cont, ByVal mef_doc_nom, ByVal mef_doc_date, ByVal mef_order_id, ByVal mef_tax_number, _
         ByRef mef_suma, ByRef mef_dds_suma, ByRef mef_dds_akciz, ByRef mef_dds_basep, ByRef mef_dds_base, ByRef mef_flag_dk, ByRef mef_a_account, ByRef mef_dma_part, ByVal mef_val_id, ByRef StrMsg, _
         ByRef mef_flag_auto) As Boolean
-        Dim count_dk, count_new As Object
+        Dim count_kredit, count_debit As Object
         Dim dcrow As DataRow
         Dim pro_bp, pro_dds As Object
-        Dim sum_old_deb As Object
-        Dim rowcrya As Integer
-        Dim mef_sum_dds_min, mef_sum_dds_max, mef_sum_dma, mef_sum_dma_min, mef_sum_dma_max As Object
-        Dim m1 As Object
-        Dim m_calc As Object
+        Dim sum_debit As Object
+        Dim doc_kind As Integer
+        Dim order_calc_kredit, order_calc_debit, sum_kredit, sum_debit_mat, sum_kredit_mat As Object
+        Dim dds_base_calc As Object
+        Dim order_calc As Object
 
         ' Starting at True makes every Exit Function below report a rejection.
         oschet = True
-        Dim findre As Object
+        Dim row_index As Object
 
         Dim f_flag_401, f_flag_600 As Boolean
 
@@ -38,7 +38,7 @@ Public Module cont_checkbox
             open_doc(mef_doc_id, True)
             If drst.HasRows Then
                 drst.Read()
-                rowcrya = drst.GetSqlByte(3).Value
+                doc_kind = drst.GetSqlByte(3).Value
                 t_rate_bp = drst.GetSqlSingle(4).Value
                 If Not drst.GetSqlByte(2).IsNull Then
                     t_type_id = drst.GetSqlByte(2).Value
@@ -52,14 +52,14 @@ Public Module cont_checkbox
             drst.Close()
 
             ' Document kinds 1 and 2 are invoices and always need a counterparty.
-            If rowcrya = 1 Or rowcrya = 2 Then
+            If doc_kind = 1 Or doc_kind = 2 Then
                 If Trim(mef_tax_number) = "0000000000" Then
                     StrMsg = "Откривате фактура  , но не сте указали контрагент!"
                     Exit Function
                 End If
             End If
 
-            If rowcrya = 1 Or rowcrya = 2 And t_rate_bp <> 0 Then
+            If doc_kind = 1 Or doc_kind = 2 And t_rate_bp <> 0 Then
                 If Trim(mef_tax_number) = "0000000000" Then
                     StrMsg = "Откривате фактура за покупка , но не сте указали контрагент!"
                     Exit Function
@@ -75,16 +75,16 @@ Public Module cont_checkbox
             open_chron_dsum(mef_uniq_cont)
             If craca.HasRows Then
                 craca.Read()
-                sum_old_deb = craca.GetSqlMoney(0).Value
-                mef_sum_dma = craca.GetSqlMoney(1).Value
+                sum_debit = craca.GetSqlMoney(0).Value
+                sum_kredit = craca.GetSqlMoney(1).Value
 
-                count_new = craca.GetSqlInt32(2).Value
-                ' Column 3 is taken as the total row count, so count_dk is the rows that are not
-                ' counted in count_new. For example, 3 rows with 1 new gives count_dk 2.
-                count_dk = craca.GetSqlInt32(3).Value - count_new
+                count_debit = craca.GetSqlInt32(2).Value
+                ' Column 3 is taken as the total row count, so count_kredit is the rows that are not
+                ' counted in count_debit. For example, 3 rows with 1 debit gives count_kredit 2.
+                count_kredit = craca.GetSqlInt32(3).Value - count_debit
 
-                mef_sum_dma_min = craca.GetSqlDouble(4).Value
-                mef_sum_dma_max = craca.GetSqlDouble(5).Value
+                sum_debit_mat = craca.GetSqlDouble(4).Value
+                sum_kredit_mat = craca.GetSqlDouble(5).Value
             End If
 
             craca.Close()
@@ -97,13 +97,13 @@ Public Module cont_checkbox
                 ' When every row sits on one side, the first row with zero debit is moved to
                 ' flag_dk 0, so the entry becomes one-to-many. Find returns -1 when no such row
                 ' exists, and the entry is then left as it was.
-                If count_new > 1 And count_dk = 0 Then
+                If count_debit > 1 And count_kredit = 0 Then
                     crac_all.Tables(0).DefaultView.Sort = "debit"
-                    findre = crac_all.Tables(0).DefaultView.Find(0)
-                    If Not findre = -1 Then
+                    row_index = crac_all.Tables(0).DefaultView.Find(0)
+                    If Not row_index = -1 Then
 
-                        crac_all.Tables(0).DefaultView.Item(findre).Item("flag_dk") = 0
-                        count_dk = 1
+                        crac_all.Tables(0).DefaultView.Item(row_index).Item("flag_dk") = 0
+                        count_kredit = 1
                     End If
                 End If
 
@@ -113,51 +113,51 @@ Public Module cont_checkbox
 
                 ' Only one-to-many or many-to-one entries are processed. Any other shape falls
                 ' through to the many-to-many rejection.
-                If count_new = 1 Or count_dk = 1 Then
+                If count_debit = 1 Or count_kredit = 1 Then
 
                     ' Only the single side can be adjusted to match the other total. For example,
                     ' one debit row of 100 against credits totalling 105 sets that debit to 105
                     ' and reports 5. A difference that would have to go on the many side is
                     ' rejected.
-                    If sum_old_deb <> mef_sum_dma Then
+                    If sum_debit <> sum_kredit Then
 
-                        findre = crac_all.Tables(0).DefaultView.Find(1)
+                        row_index = crac_all.Tables(0).DefaultView.Find(1)
 
-                        If sum_old_deb < mef_sum_dma And count_new = 1 Then
-                            StrMsg = "Автоматично равнение по кредита = " & Str(mef_sum_dma - sum_old_deb)
-                            sum_old_deb = mef_sum_dma
+                        If sum_debit < sum_kredit And count_debit = 1 Then
+                            StrMsg = "Автоматично равнение по кредита = " & Str(sum_kredit - sum_debit)
+                            sum_debit = sum_kredit
 
-                            findre = crac_all.Tables(0).DefaultView.Find(1)
-                            crac_all.Tables(0).DefaultView.Item(findre).Item("debit") = mef_sum_dma
-                            mef_suma = mef_sum_dma
+                            row_index = crac_all.Tables(0).DefaultView.Find(1)
+                            crac_all.Tables(0).DefaultView.Item(row_index).Item("debit") = sum_kredit
+                            mef_suma = sum_kredit
 
-                        ElseIf sum_old_deb > mef_sum_dma And count_dk = 1 Then
+                        ElseIf sum_debit > sum_kredit And count_kredit = 1 Then
 
-                            StrMsg = "Автоматично равнение на дебита = " & Str(sum_old_deb - mef_sum_dma)
-
-
-                            mef_sum_dma = sum_old_deb
-
-                            findre = crac_all.Tables(0).DefaultView.Find(0)
+                            StrMsg = "Автоматично равнение на дебита = " & Str(sum_debit - sum_kredit)
 
 
-                            crac_all.Tables(0).DefaultView.Item(findre).Item("kredit") = sum_old_deb
-                            mef_suma = sum_old_deb
+                            sum_kredit = sum_debit
+
+                            row_index = crac_all.Tables(0).DefaultView.Find(0)
+
+
+                            crac_all.Tables(0).DefaultView.Item(row_index).Item("kredit") = sum_debit
+                            mef_suma = sum_debit
                         Else
 
-                            StrMsg = "Не мога да изравня автоматично. Неравнението е от много страната = " & Math.Abs(sum_old_deb - mef_sum_dma)
+                            StrMsg = "Не мога да изравня автоматично. Неравнението е от много страната = " & Math.Abs(sum_debit - sum_kredit)
 
                             Exit Function
                         End If
                     Else
-                        mef_suma = sum_old_deb
+                        mef_suma = sum_debit
 
                     End If
 
                     ' Zero totals are only a warning when there are several rows. A single row
                     ' with nothing on the other side is rejected.
-                    If sum_old_deb = 0.0R And mef_sum_dma = 0.0R Then
-                        If count_new + count_dk > 1 Then
+                    If sum_debit = 0.0R And sum_kredit = 0.0R Then
+                        If count_debit + count_kredit > 1 Then
 
                             StrMsg = "Стойността на документа е 0 !"
 
@@ -169,15 +169,15 @@ Public Module cont_checkbox
                     End If
 
                     ' A mismatch in material quantities is reported but does not stop the save.
-                    If mef_sum_dma_min <> mef_sum_dma_max Then
-                        StrMsg = "Неравнение на материалните количества! " & Format(Math.Round(mef_sum_dma_min - mef_sum_dma_max, 5), "")
+                    If sum_debit_mat <> sum_kredit_mat Then
+                        StrMsg = "Неравнение на материалните количества! " & Format(Math.Round(sum_debit_mat - sum_kredit_mat, 5), "")
                     End If
 
-                    ' mef_sum_dds_min/max are reused here to sum order calculation amounts per
-                    ' side. They are not VAT values.
+                    ' order_calc_kredit and order_calc_debit count the rows of each side found in the
+                    ' order calculation.
                     mef_dds_suma = 0
-                    mef_sum_dds_min = 0
-                    mef_sum_dds_max = 0
+                    order_calc_kredit = 0
+                    order_calc_debit = 0
 
                     For Each dcrow In crac_all.chron_account1.Rows
 
@@ -193,12 +193,12 @@ Public Module cont_checkbox
                         ' that feeds the order calculation.
                         If f_flag_order And mef_order_id <> "0000000000" Then
 
-                            m_calc = find_order_calc(mef_order_id, dcrow.Item("uniq_part"))
+                            order_calc = find_order_calc(mef_order_id, dcrow.Item("uniq_part"))
 
                             If dcrow.Item("flag_dk") = 0 Then
-                                mef_sum_dds_min = mef_sum_dds_min + m_calc
+                                order_calc_kredit = order_calc_kredit + order_calc
                             Else
-                                mef_sum_dds_max = mef_sum_dds_max + m_calc
+                                order_calc_debit = order_calc_debit + order_calc
                             End If
 
                         End If
@@ -327,7 +327,7 @@ Public Module cont_checkbox
 
                                 ' Opening an advance report is only allowed when the document kind
                                 ' is 11.
-                                If rowcrya <> 11 Then
+                                If doc_kind <> 11 Then
                                     StrMsg = "Откривате авансов отчет,но документът е неправилно указан!"
                                     Exit Function
                                 End If
@@ -361,7 +361,7 @@ Public Module cont_checkbox
 
                                 ' Closing an advance report is only allowed when the document kind
                                 ' is 3, 5 or 7.
-                                If rowcrya <> 3 And rowcrya <> 5 And rowcrya <> 7 Then
+                                If doc_kind <> 3 And doc_kind <> 5 And doc_kind <> 7 Then
                                     StrMsg = "Закривате фактура за продажба , но документа е неправилно указан!"
                                     Exit Function
                                 End If
@@ -400,7 +400,7 @@ Public Module cont_checkbox
                     Next
                     If f_flag_order Then
                         ' With an order given, at least one row must feed the order calculation.
-                        If mef_order_id <> "0000000000" And (mef_sum_dds_min = 0 And mef_sum_dds_max = 0) Then
+                        If mef_order_id <> "0000000000" And (order_calc_kredit = 0 And order_calc_debit = 0) Then
                             'Разбира се ! Ако има ДДС-410/420 сметки контирани по СЩЕ към поръчката , няма да получим съобщение !
                             StrMsg = "Задали поръчка,но няма сметки по дебита или кредита, които да се следят за приход/разход в калкулацията на изделието!"
                             Exit Function
@@ -414,25 +414,25 @@ Public Module cont_checkbox
                         End If
                     End If
 
-                    ' And binds tighter than Or, so rowcrya 1 always enters and rowcrya 2 only
+                    ' And binds tighter than Or, so doc_kind 1 always enters and doc_kind 2 only
                     ' with a non-zero rate. The inner test sends a zero rate to the plain base.
-                    If rowcrya = 1 Or rowcrya = 2 And t_rate_bp <> 0 Then
+                    If doc_kind = 1 Or doc_kind = 2 And t_rate_bp <> 0 Then
 
 
                         If t_rate_bp <> 0 Then
 
                             If mef_dds_basep = 0 Then
 
-                                m1 = pro_dds * mef_dds_suma
+                                dds_base_calc = pro_dds * mef_dds_suma
 
                                 ' The tolerance scales with pro_dds. At 20% it is 0.05. If total
                                 ' minus VAT is within 5 × VAT ± 0.05, the base comes from the
                                 ' total. Otherwise the base is taken from the VAT, which makes it
                                 ' a partial-credit invoice.
-                                If Math.Abs((mef_suma - mef_dds_suma) - m1) < 0.01 * pro_dds Then
+                                If Math.Abs((mef_suma - mef_dds_suma) - dds_base_calc) < 0.01 * pro_dds Then
                                     mef_dds_base = mef_suma - mef_dds_suma
                                 Else
-                                    mef_dds_base = m1
+                                    mef_dds_base = dds_base_calc
                                     StrMsg = "Неправилно изчислено ДДС! Трансформирам във фактура с частичен данъчен кредит !"
                                 End If
 
@@ -459,33 +459,33 @@ Public Module cont_checkbox
 
 
                     ' ПРОВЕРКА ДЕБИТ
-                    If count_new = 1 And count_dk <> 1 Then
-                        findre = crac_all.Tables(0).DefaultView.Find(1)
-                        dcrow = crac_all.Tables(0).DefaultView.Item(findre).Row
-                        mef_a_account = crac_all.Tables(0).DefaultView.Item(findre).Item("uniq_part")
+                    If count_debit = 1 And count_kredit <> 1 Then
+                        row_index = crac_all.Tables(0).DefaultView.Find(1)
+                        dcrow = crac_all.Tables(0).DefaultView.Item(row_index).Row
+                        mef_a_account = crac_all.Tables(0).DefaultView.Item(row_index).Item("uniq_part")
 
                         If Not IsDBNull(dcrow.Item("uniq_cor")) Then mef_dma_part = dcrow.Item("uniq_cor")
                         mef_flag_dk = 1
-                    ElseIf count_new <> 1 And count_dk = 1 Then
+                    ElseIf count_debit <> 1 And count_kredit = 1 Then
                         'ПРОВЕРКА  КРЕДИТ
-                        findre = crac_all.Tables(0).DefaultView.Find(0)
-                        dcrow = crac_all.Tables(0).DefaultView.Item(findre).Row
-                        mef_a_account = crac_all.Tables(0).DefaultView.Item(findre).Item("uniq_part")
+                        row_index = crac_all.Tables(0).DefaultView.Find(0)
+                        dcrow = crac_all.Tables(0).DefaultView.Item(row_index).Row
+                        mef_a_account = crac_all.Tables(0).DefaultView.Item(row_index).Item("uniq_part")
                         If Not IsDBNull(dcrow.Item("uniq_cor")) Then mef_dma_part = dcrow.Item("uniq_cor")
 
                         mef_flag_dk = 0
 
                     Else
-                        findre = crac_all.Tables(0).DefaultView.Find(0)
-                        dcrow = crac_all.Tables(0).DefaultView.Item(findre).Row
+                        row_index = crac_all.Tables(0).DefaultView.Find(0)
+                        dcrow = crac_all.Tables(0).DefaultView.Item(row_index).Row
 
                         If IsDBNull(dcrow.Item("uniq_cor")) Then
                             mef_a_account = dcrow.Item("uniq_part")
                             mef_flag_dk = 0
 
                         Else
-                            findre = crac_all.Tables(0).DefaultView.Find(1)
-                            dcrow = crac_all.Tables(0).DefaultView.Item(findre).Row
+                            row_index = crac_all.Tables(0).DefaultView.Find(1)
+                            dcrow = crac_all.Tables(0).DefaultView.Item(row_index).Row
                             mef_a_account = dcrow.Item("uniq_part")
 
                             If Not IsDBNull(dcrow.Item("uniq_cor")) Then mef_dma_part = dcrow.Item("uniq_cor")

@@ -1,7 +1,7 @@
 Public Module cont_subroutine
 Public Function auto_cont(ByVal mef_f_hron, ByVal mef_doc_id, ByVal mef_suma, ByVal mef_uniq_cont, ByRef StrMsg)
 'purpose:auto contir
-    Dim suma573, flag, suma793, au_proc, smet573, smet793, acc, max_proc, proc, flagdk, acc_aid, uniq_part As Object
+    Dim suma_debit, suma_kredit, au_proc, ost_debit, ost_kredit, acc, max_proc, proc, flagdk, acc_aid, uniq_part As Object
     ' Postings are built only when the document is not yet posted.
     If Not mef_f_hron Then
       Call open_doc(mef_doc_id, IsNumeric(mef_doc_id))
@@ -13,11 +13,10 @@ Public Function auto_cont(ByVal mef_f_hron, ByVal mef_doc_id, ByVal mef_suma, By
       hrst = New chron
       Call open_doc_account(mef_doc_id, IsNumeric(mef_doc_id))
 
-      ' smet573 and smet793 hold what is still unposted on each side; 453 rows take their tax part
+      ' ost_debit and ost_kredit hold what is still unposted on each side; 453 rows take their tax part
       ' and later rows take the whole remainder, so row order decides the split.
-      smet573 = mef_suma
-      smet793 = mef_suma
-      flag = True
+      ost_debit = mef_suma
+      ost_kredit = mef_suma
       If docrst.HasRows Then
         Do While docrst.Read
           Try
@@ -27,35 +26,35 @@ Public Function auto_cont(ByVal mef_f_hron, ByVal mef_doc_id, ByVal mef_suma, By
           flagdk = docrst.GetSqlByte(3).Value
           proc = docrst.GetSqlSingle(8).Value
           max_proc = docrst.GetSqlSingle(9).Value
-          If CBool(flagdk = 1) Then
-            If CBool(acc = 453) And CBool(acc_aid = 1) Then
+          If flagdk = 1 Then
+            If acc = 453 And acc_aid = 1 Then
               ' With a rate of 20, a gross 120 gives 120 / (1 + 100 / 20) = 20 tax, and 100 is
-              ' left in smet573 for the next rows.
-              suma573 = System.Math.Round(smet573 / (1 + 100 / proc), 2)
-               smet573 -= suma573
+              ' left in ost_debit for the next rows.
+              suma_debit = System.Math.Round(ost_debit / (1 + 100 / proc), 2)
+               ost_debit -= suma_debit
             Else
-              suma573 = smet573
+              suma_debit = ost_debit
             End If
-            suma793 = 0
+            suma_kredit = 0
           Else
-            If CBool(acc = 453) And CBool(acc_aid = 2) Then
-              suma793 = System.Math.Round(smet793 / (1 + 100 / proc), 2)
-               smet793 -= suma793
+            If acc = 453 And acc_aid = 2 Then
+              suma_kredit = System.Math.Round(ost_kredit / (1 + 100 / proc), 2)
+               ost_kredit -= suma_kredit
             Else
-              suma793 = smet793
+              suma_kredit = ost_kredit
             End If
-            suma573 = 0
+            suma_debit = 0
           End If
   
           
-          If CBool(acc = 456) And CBool(flagdk = 1) Then
-             suma573 = System.Math.Round(suma573 / (1 + 100 / max_proc), 2)
-             smet573 -= suma573
-             ElseIf CBool(acc = 456) And CBool(flagdk = 0) Then
-             suma793 = System.Math.Round(suma793 / (1 + 100 / max_proc), 2)
-             smet793 -= suma793
+          If acc = 456 And flagdk = 1 Then
+             suma_debit = System.Math.Round(suma_debit / (1 + 100 / max_proc), 2)
+             ost_debit -= suma_debit
+             ElseIf acc = 456 And flagdk = 0 Then
+             suma_kredit = System.Math.Round(suma_kredit / (1 + 100 / max_proc), 2)
+             ost_kredit -= suma_kredit
           End If
-          add_chron(mef_uniq_cont, uniq_part, flagdk, suma573, suma793, 0, 0, DBNull.Value)
+          add_chron(mef_uniq_cont, uniq_part, flagdk, suma_debit, suma_kredit, 0, 0, DBNull.Value)
           Catch MyError As Exception
           StrMsg = MyError.Message
           End Try
@@ -77,8 +76,8 @@ Public Function con_cont(ByVal mef_doc_id, ByVal mef_doc_nom, ByVal mef_doc_date
 'purpose:chron contir from contir_DD 
         
   'zad pod6etki
-  Dim acc_fl(2) As Object, i, j, cnt, nom_doc, sub_sch, acc_cont(2) As Object
-  Dim s_doc_opis, suma573, suma793, uniq_cont As Object
+  Dim acc_fl(2) As Object, i, cnt, acc_cont(2) As Object
+  Dim s_doc_opis, suma_debit, suma_kredit, uniq_cont As Object
   ' The marker 9 means an unused slot; only the first three document accounts are kept.
   For i = 0 To 2
     acc_fl(i) = 9
@@ -115,12 +114,12 @@ Public Function con_cont(ByVal mef_doc_id, ByVal mef_doc_nom, ByVal mef_doc_date
     For i = 0 To 2
       If Not (acc_fl(i) = 9) Then
         If acc_fl(i) = 0 Then
-          suma573 = 0
-          suma793 = m_suma
+          suma_debit = 0
+          suma_kredit = m_suma
 
         Else
-          suma573 = m_suma
-          suma793 = 0
+          suma_debit = m_suma
+          suma_kredit = 0
         End If
         ' Only the first posting carries the link to the paid document's posting.
         If i = 0 Then
@@ -129,11 +128,11 @@ Public Function con_cont(ByVal mef_doc_id, ByVal mef_doc_nom, ByVal mef_doc_date
           uniq_cont = DBNull.Value
         End If
         ' The third account gets a line with zero amounts.
-        If CBool(i = 2) Then
-          suma573 = 0
-          suma793 = 0
+        If i = 2 Then
+          suma_debit = 0
+          suma_kredit = 0
         End If
-        add_chron(m_uniq_cont_new, acc_cont(i), acc_fl(i), suma573, suma793, 0, 0, uniq_cont)
+        add_chron(m_uniq_cont_new, acc_cont(i), acc_fl(i), suma_debit, suma_kredit, 0, 0, uniq_cont)
       End If
     Next i
        
@@ -148,10 +147,10 @@ Public Function con_cont_611(ByVal mef_doc_id, ByVal mef_doc_nom, ByVal mef_doc_
 
         
   'zad pod6etki
-  Dim j_cnt As Object = -1, i, j, cnt, nom_doc, sub_sch As Object, d_row As DataRow, m_suma_cont As Object = 0
+  Dim j_cnt As Object = -1, i As Object, d_row As DataRow, m_suma_cont As Object = 0
 
   Dim p_acc(10) As Object, p1 As String, cont_acc(10) As Object, cont_acc_prn(10) As Object
-  Dim acc_cont_m, acc_m, acc_aid_m, flagdk_m, s_doc_opis, suma573, suma793 As Object
+  Dim acc_cont_m, acc_m, acc_aid_m, flagdk_m, s_doc_opis, suma_debit, suma_kredit As Object
   Dim uniq_cont_dd As Guid
 
 
@@ -164,7 +163,7 @@ Public Function con_cont_611(ByVal mef_doc_id, ByVal mef_doc_nom, ByVal mef_doc_
         If j_cnt > 10 Then ReDim Preserve p_acc(j_cnt), cont_acc(j_cnt), cont_acc_prn(j_cnt)
         cont_acc_prn(j_cnt) = d_row("uniq_part")
         p1 = d_row("p1_id")
-        ' p_acc is always 0, so each group 60 amount goes into the suma793 column, the side
+        ' p_acc is always 0, so each group 60 amount goes into the suma_kredit column, the side
         ' opposite the debit it was read from.
         p_acc(j_cnt) = 0
         cont_acc(j_cnt) = d_row("debit")
@@ -204,22 +203,22 @@ Public Function con_cont_611(ByVal mef_doc_id, ByVal mef_doc_nom, ByVal mef_doc_
   hrst = New chron
  
   If flagdk_m = 0 Then
-    suma573 = 0
-    suma793 = m_suma_cont
+    suma_debit = 0
+    suma_kredit = m_suma_cont
   Else
-    suma573 = m_suma_cont
-    suma793 = 0
+    suma_debit = m_suma_cont
+    suma_kredit = 0
   End If
-  Call add_chron(uniq_cont_dd, acc_cont_m, flagdk_m, suma573, suma793, 0, 0, DBNull.Value)
+  Call add_chron(uniq_cont_dd, acc_cont_m, flagdk_m, suma_debit, suma_kredit, 0, 0, DBNull.Value)
   For i = 0 To j_cnt
     If CBool(p_acc(i) = 0) Then
-      suma573 = 0
-      suma793 = cont_acc(i)
+      suma_debit = 0
+      suma_kredit = cont_acc(i)
     Else
-      suma573 = cont_acc(i)
-      suma793 = 0
+      suma_debit = cont_acc(i)
+      suma_kredit = 0
     End If
-    Call add_chron(uniq_cont_dd, cont_acc_prn(i), p_acc(i), suma573, suma793, 0, 0, DBNull.Value)
+    Call add_chron(uniq_cont_dd, cont_acc_prn(i), p_acc(i), suma_debit, suma_kredit, 0, 0, DBNull.Value)
   Next i
   Call save_contir_add()
      

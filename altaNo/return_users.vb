@@ -5,10 +5,8 @@ Public Module [return_users]
         Dim my_connection As SqlConnection = New SqlConnection(ConnectionString)
         Dim param_out_data As SqlParameter
         Dim my_command As SqlCommand = New SqlCommand
-        Dim msql As String
         my_command.Connection = my_connection
-        msql = "exec return_user @p1 output"
-        my_command.CommandText = msql
+        my_command.CommandText = "exec return_user @p1 output"
         ' Size 20 caps the length of the user name the procedure can hand back.
         param_out_data = my_command.Parameters.Add("@p1", SqlDbType.NVarChar, 20)
         param_out_data.Direction = ParameterDirection.Output

@@ -27,7 +27,7 @@ Public Module [utility]
         ' Ten integer digits are produced, and only digits 2 to 10 are read, so amounts must stay
         ' below 1,000,000,000. For example, 1234567.89 gives "0001234567.89", which splits into 1,
         ' 234 and 567.
-        Dim numString As Object = Format(num, "0000000000.00")
+        Dim numString As String = Format(num, "0000000000.00")
         Dim millValue As Double = Val(Mid(numString, 2, 3))
         Dim thousValue As Double = Val(Mid(numString, 5, 3))
         Dim restValue As Double = Val(Mid(numString, 8, 3))
@@ -91,10 +91,10 @@ Public Module [utility]
     Function HDE(ByVal num As Double, ByVal EB As Integer) As String
         ' The tables are static but are refilled on every call.
         Static aOnesE(2, 0 To 19) As Object
-        Static aOnesL(2, 0 To 9) As Object
-        Static aHoundses(2, 0 To 9) As Object
+        Static aTens(2, 0 To 9) As Object
+        Static aHundreds(2, 0 To 9) As Object
         Dim arrB(), arrE(), arrL(), arrT(), arrHE(), arrHD() As Object
-        Dim OneLen, cHunds, cTens, cOnes, nNum As Integer
+        Dim idx, cHunds, cTens, cOnes, nNum As Integer
         arrE = New Object() {"one", "two", "three", "four", "five", _
     "six", "seven", "eight", "nine", "ten", "eleven", _
     "twelve", "thirteen", "fourteen", "fifteen", _
@@ -104,11 +104,11 @@ Public Module [utility]
     "единадесет", "дванадесет", "тринадесет", "четиринадесет", _
     "петнадесет", "шестнадесет", "седемнадесет", _
     "осемнадесет", "деветнадесет"}
-        For OneLen = 1 To 19
-            aOnesE(1, OneLen) = arrE(OneLen - 1)
+        For idx = 1 To 19
+            aOnesE(1, idx) = arrE(idx - 1)
         Next
-        For OneLen = 1 To 19
-            aOnesE(2, OneLen) = arrB(OneLen - 1)
+        For idx = 1 To 19
+            aOnesE(2, idx) = arrB(idx - 1)
         Next
 
         arrL = New Object() {"ten ", "twenty ", "thirty ", "forty ", _
@@ -116,22 +116,22 @@ Public Module [utility]
         arrT = New Object() {"десет", "двадесет", "тридесет", "четиридесет", _
    "петдесет", "шестдесет", "седемдесет", "осемдесет", _
     "деветдесет"}
-        For OneLen = 1 To 9
-            aOnesL(1, OneLen) = arrL(OneLen - 1)
+        For idx = 1 To 9
+            aTens(1, idx) = arrL(idx - 1)
         Next
-        For OneLen = 1 To 9
-            aOnesL(2, OneLen) = arrT(OneLen - 1)
+        For idx = 1 To 9
+            aTens(2, idx) = arrT(idx - 1)
         Next
         arrHE = New Object() {"one hundred ", "two hundred ", "three hundred ", "four hundred ", _
      "five hundred ", "six hundred ", "seven hundred ", "eight hundred ", "nine hundred "}
         arrHD = New Object() {"сто", "двеста", "триста", "четиристотин", _
    "петстотин", "шестстотин", "седемстотин", "осемстотин", _
     "деветстотин"}
-        For OneLen = 1 To 9
-            aHoundses(1, OneLen) = arrHE(OneLen - 1)
+        For idx = 1 To 9
+            aHundreds(1, idx) = arrHE(idx - 1)
         Next
-        For OneLen = 1 To 9
-            aHoundses(2, OneLen) = arrHD(OneLen - 1)
+        For idx = 1 To 9
+            aHundreds(2, idx) = arrHD(idx - 1)
         Next
         Dim nString As String = ""
         ' For example, 345 splits into cHunds 3, nNum 45, cTens 4 and cOnes 5.
@@ -140,19 +140,19 @@ Public Module [utility]
         cTens = Int(nNum / 10)
         cOnes = nNum Mod 10
         If cHunds <> 0 Then
-            nString = aHoundses(EB, cHunds)
+            nString = aHundreds(EB, cHunds)
         End If
         ' Bulgarian joins the last word with "и". For example, 345 gives "триста четиридесет и
         ' пет", while English gives "three hundred  forty five".
         If nNum >= 20 Then ' two or more
             If cOnes = 0 Then
                 If cHunds <> 0 And EB = 2 Then
-                    nString = nString + " и " + aOnesL(EB, cTens)
+                    nString = nString + " и " + aTens(EB, cTens)
                 Else
-                    nString = nString + aOnesL(EB, cTens)
+                    nString = nString + aTens(EB, cTens)
                 End If
             Else
-                nString = nString + " " + aOnesL(EB, cTens)
+                nString = nString + " " + aTens(EB, cTens)
                 If EB = 1 Or nString = "" Then
                     'singular
                     nString = nString + aOnesE(EB, cOnes)
@@ -180,15 +180,15 @@ Public Module [utility]
     Function STRTRAN(ByVal InText As String, ByVal InChar As String, ByVal OutChar As String) As String
         Dim pos As Integer
         Dim offset As Integer
-        Dim untilPos As Integer
-        untilPos = Len(InChar)
+        Dim inLen As Integer
+        inLen = Len(InChar)
         offset = 1
         pos = InStr(offset, InText, InChar)
         Do While pos > 0
             ' The Mid statement overwrites at most Len(InChar) characters. OutChar must have the
             ' same length as InChar: a shorter one leaves part of the match, and a longer one is
             ' cut.
-            Mid(InText, pos, untilPos) = OutChar
+            Mid(InText, pos, inLen) = OutChar
             ' The search restarts one character after the match, so overlapping matches are also
             ' replaced.
             offset = pos + 1
@@ -202,7 +202,6 @@ Public Module [utility]
     ''' </summary>
     Function strdos(ByVal m_text As Array)
         Dim i As Integer, l As Integer
-        Dim char_arr As Byte
         l = m_text.GetLength(0) - 1
         For i = 0 To l
             If m_text(i) >= 192 Then
