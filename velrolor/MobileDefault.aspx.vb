@@ -85,9 +85,6 @@ Partial Public Class Mobile_MobileDefault
             firma_connection.Close()
         End Try
 
-        If Page.IsPostBack = False Then
-        End If
-
     End Sub
 
 End Class

@@ -79,12 +79,12 @@ Partial Class Mobile_Mobile_documenti
         ElseIf i = "account" Then
             sql = "SELECT distinct str(account,3) as c_name, str(account,3) as c_code FROM account_account_partidi ORDER BY account"
         ElseIf i = "p1_id" Then
-            Dim k As Integer, z1, z2 As Short
+            Dim k As Integer, account, sub_account As Short
             arr = Me.Session("MyArrayList")
             k = Objectlist_Field_edit.SelectedIndex
-            z1 = arr(k - 2).editable
-            z2 = arr(k - 1).editable
-            sql = "SELECT p1_id as c_name , account as c_code FROM account_partidi where account=" & z1 & " and sub_account=" & z2 & " ORDER BY account,sub_account"
+            account = arr(k - 2).editable
+            sub_account = arr(k - 1).editable
+            sql = "SELECT p1_id as c_name , account as c_code FROM account_partidi where account=" & account & " and sub_account=" & sub_account & " ORDER BY account,sub_account"
         End If
         Comp.SQL = sql
         GetNomenData = Comp.Populate_SqlDataReader()
@@ -142,7 +142,6 @@ Partial Class Mobile_Mobile_documenti
             Hron_bind(SQL, 1)
         ElseIf e.CommandName = "Cont_menu" Then
             Dim SQL As String
-            Dim cont_man As Object
             SQL = "select uniq_cont as uniq,f_hron,doc_id,doc_nom,doc_date,suma,contir_date,note,tax_number,papka_id,order_id,val_id,fixing,suma_val,dds_suma,dds_akciz,dds_basep,dds_base,i_cert from contir where " & cont_where
             Documenti_bind(SQL, 0, 3)
             myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(uniq_cont)
@@ -154,22 +153,21 @@ Partial Class Mobile_Mobile_documenti
 
         ElseIf e.CommandName = "Auto_menu" Then
             Dim SQL As String
-            Dim cont_man As Object
-            Dim f_irn As Short
-            Dim y1, y2 As Boolean
-            Dim l As Double
-            Dim errormsg1 As String
+            Dim doc_id As Short
+            Dim f_hron As Boolean
+            Dim suma As Double
+            Dim error_msg As String
             SQL = "select uniq_cont as uniq,f_hron,doc_id,doc_nom,doc_date,suma,contir_date,note,tax_number,papka_id,order_id,val_id,fixing,suma_val,dds_suma,dds_akciz,dds_basep,dds_base,i_cert from contir where " & cont_where
             Documenti_bind(SQL, 0, 3)
 
-            y1 = arr(0).Editable
-            f_irn = arr(1).Editable
-            l = arr(4).Editable
+            f_hron = arr(0).Editable
+            doc_id = arr(1).Editable
+            suma = arr(4).Editable
             myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(uniq_cont)
-            cont_man = altaNo.cont_subroutine.auto_cont(y1, f_irn, l, myguid, errormsg1)
-            If errormsg1 <> Nothing Then
+            altaNo.cont_subroutine.auto_cont(f_hron, doc_id, suma, myguid, error_msg)
+            If error_msg <> Nothing Then
                 Beep()
-                Me.TextView_error.Text = errormsg1
+                Me.TextView_error.Text = error_msg
                 Me.ActiveForm = Me.Form_error
             End If
 
@@ -194,7 +192,7 @@ Partial Class Mobile_Mobile_documenti
         End If
     End Sub
     Public Sub Objectlist_Dokument_edit_Click(ByVal sender As Object, ByVal e As System.Web.UI.MobileControls.ObjectListCommandEventArgs)
-        Dim f1, k1, k2 As String
+        Dim k1, k2 As String
         Dim i As Integer
         Dim tdate, uniq_cont, egn As String
         tdate = Me.Session("tdate")
@@ -227,7 +225,7 @@ Partial Class Mobile_Mobile_documenti
         End If
     End Sub
     Public Sub Objectlist_Field_edit_Click(ByVal sender As Object, ByVal e As System.Web.UI.MobileControls.ObjectListCommandEventArgs)
-        Dim f1, k1, k2 As String
+        Dim k1, k2 As String
         Dim i As Integer
         Dim tdate, uniq_cont, egn As String
         tdate = Me.Session("tdate")
@@ -276,9 +274,9 @@ Partial Class Mobile_Mobile_documenti
                     Me.TextView_error.Text = Comp.SQL
                     Me.ActiveForm = Me.Form_error
                 Else
-                    Dim SQL11 As String
-                    SQL11 = "select * from chron_debit_kredit_internet where flag_dk=1 and uniq_cont='{" & Me.Session("uniq_cont") & "}'"
-                    Hron_bind(SQL11, 2)
+                    Dim hron_sql As String
+                    hron_sql = "select * from chron_debit_kredit_internet where flag_dk=1 and uniq_cont='{" & Me.Session("uniq_cont") & "}'"
+                    Hron_bind(hron_sql, 2)
                 End If
             ElseIf Me.Session("flag_type") = 1 Then 'come from chron
                 changeWhere = "uniq_chro='" & k1 & "'"
@@ -288,9 +286,9 @@ Partial Class Mobile_Mobile_documenti
                     Me.TextView_error.Text = Comp.SQL
                     Me.ActiveForm = Me.Form_error
                 Else
-                    Dim SQL11 As String
-                    SQL11 = "select * from chron_debit_kredit_internet where flag_dk=0 and uniq_cont='{" & Me.Session("uniq_cont") & "}'"
-                    Hron_bind(SQL11, 1)
+                    Dim hron_sql As String
+                    hron_sql = "select * from chron_debit_kredit_internet where flag_dk=0 and uniq_cont='{" & Me.Session("uniq_cont") & "}'"
+                    Hron_bind(hron_sql, 1)
                 End If
             End If
 
@@ -304,15 +302,15 @@ Partial Class Mobile_Mobile_documenti
 
         ElseIf e.CommandName = "Debit" Then
             Dim SQL As String
-            Dim z13 As String
-            z13 = "uniq_cont='" & k1 & "'"
-            SQL = "select * from chron_debit_kredit_internet where flag_dk=1 and " & z13
+            Dim cont_where As String
+            cont_where = "uniq_cont='" & k1 & "'"
+            SQL = "select * from chron_debit_kredit_internet where flag_dk=1 and " & cont_where
             Hron_bind(SQL, 2)
         ElseIf e.CommandName = "Kredit" Then
             Dim SQL As String
-            Dim z13 As String
-            z13 = "uniq_cont='" & k1 & "'"
-            SQL = "select * from chron_debit_kredit_internet where flag_dk=0 and " & z13
+            Dim cont_where As String
+            cont_where = "uniq_cont='" & k1 & "'"
+            SQL = "select * from chron_debit_kredit_internet where flag_dk=0 and " & cont_where
             Hron_bind(SQL, 1)
         ElseIf e.CommandName = "Cont_menu" Then
         ElseIf e.CommandName = "Auto_menu" Then
@@ -352,27 +350,23 @@ Partial Class Mobile_Mobile_documenti
         Me.ActiveForm = Me.Spisak
     End Sub
     Private Sub Command_save_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command_save.Click
-        Dim myEznach As String
-        Dim keyID_up As String
         Dim field_name, conc As String
         Dim set_clause, uniq_cont As String
         Dim doss_cl As dosie_class
         Dim i As Integer
-        Dim obrat_tire As Object
-        Dim account, sub_account, sql_part, sql_account, sql_sub_account, uniq_part As Object
-        Dim afield_name, amyinform, myinform, aflag_irn_narah, f_flag_narah As String
+        Dim suma As Object
+        Dim account, sub_account, sql_part, uniq_part As Object
         Dim f_flag_400, f_flag_order, f_flag_611 As Boolean
-        Dim agrup, aorder_id As String
-        Dim totveno, tveno, tveno_vat_suma, f_irn As Object
-        Dim dss_vat_base, ds_vat_akciz, dss_vat_base_p As Double
+        Dim doc_id, doc_nom As String
+        Dim doc_date, tax_number, order_id, val_id As Object
+        Dim dds_suma, dds_akciz, dds_basep As Double
         Dim dma_part As Guid
-        Dim uniq_netpart As Guid
-        Dim purple_str As String
-        Dim parity_account As Short
-        Dim buh_acc As Integer
-        Dim dssss As Double
-        Dim a1 As Integer
-        Dim na_puknata_suma, faflag_lang As Boolean
+        Dim a_account As Guid
+        Dim str_msg As String
+        Dim doc_number As Integer
+        Dim dds_base As Double
+        Dim flag_dk As Integer
+        Dim rejected As Boolean
 
         If Me.Session("flag_type") = 0 Then
             i = Me.Objectlist_Dokument_edit.SelectedIndex
@@ -419,45 +413,44 @@ Partial Class Mobile_Mobile_documenti
                         f_flag_611 = Me.Session("f_flag_611")
                         myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(key1)
 
-                        agrup = arr(1).Editable
-                        aorder_id = arr(2).Editable
+                        doc_id = arr(1).Editable
+                        doc_nom = arr(2).Editable
 
 
-                        If IsNumeric(aorder_id) = True Then
-                            buh_acc = aorder_id
-                            If agrup < 300 Then
+                        If IsNumeric(doc_nom) = True Then
+                            doc_number = doc_nom
+                            If doc_id < 300 Then
 
-                                aorder_id = buh_acc.ToString("0000000000")
+                                doc_nom = doc_number.ToString("0000000000")
                             End If
                         End If
-                        totveno = arr(3).Editable
-                        obrat_tire = arr(4).Editable
-                        tveno = arr(7).Editable
-                        tveno_vat_suma = arr(9).Editable
-                        f_irn = arr(10).Editable
+                        doc_date = arr(3).Editable
+                        suma = arr(4).Editable
+                        tax_number = arr(7).Editable
+                        order_id = arr(9).Editable
+                        val_id = arr(10).Editable
 
-                        dss_vat_base = CDbl(arr(13).Editable)
-                        ds_vat_akciz = CDbl(arr(14).Editable)
-                        dss_vat_base_p = CDbl(arr(15).Editable)
-                        dssss = CDbl(arr(16).Editable)
-                        na_puknata_suma = altaNo.cont_checkbox.oschet(f_flag_400, f_flag_order, f_flag_611, altaNo.auto_sub.f_flag_lang, agrup, myguid, aorder_id, totveno, tveno_vat_suma, tveno, obrat_tire, dss_vat_base, ds_vat_akciz, dss_vat_base_p, dssss, a1, uniq_netpart, dma_part, f_irn, purple_str, 0)
-                        a1 = CInt(a1)
-                        If Not na_puknata_suma Then
+                        dds_suma = CDbl(arr(13).Editable)
+                        dds_akciz = CDbl(arr(14).Editable)
+                        dds_basep = CDbl(arr(15).Editable)
+                        dds_base = CDbl(arr(16).Editable)
+                        rejected = altaNo.cont_checkbox.oschet(f_flag_400, f_flag_order, f_flag_611, altaNo.auto_sub.f_flag_lang, doc_id, myguid, doc_nom, doc_date, order_id, tax_number, suma, dds_suma, dds_akciz, dds_basep, dds_base, flag_dk, a_account, dma_part, val_id, str_msg, 0)
+                        If Not rejected Then
 
                             uniq_cont = "uniq_cont='{" & key1 & "}'"
                             Me.SQL = "Update contir set f_hron=@f_hron,doc_nom=@doc_nom,suma=@suma,dds_suma=@dds_suma,dds_akciz=@dds_akciz,dds_basep=@dds_basep,dds_base=@dds_base,flag_dk=@flag_dk,uniq_part=@uniq_part,dma_part=@dma_part where uniq_cont=@uniq_cont"
-                            Comp.RunSql(Me.SQL, New SqlClient.SqlParameter("@f_hron", conc), New SqlClient.SqlParameter("@doc_nom", aorder_id), New SqlClient.SqlParameter("@suma", obrat_tire),
-                                New SqlClient.SqlParameter("@dds_suma", dss_vat_base), New SqlClient.SqlParameter("@dds_akciz", ds_vat_akciz), New SqlClient.SqlParameter("@dds_basep", dss_vat_base_p),
-                                New SqlClient.SqlParameter("@dds_base", dssss), New SqlClient.SqlParameter("@flag_dk", a1), New SqlClient.SqlParameter("@uniq_part", uniq_netpart),
+                            Comp.RunSql(Me.SQL, New SqlClient.SqlParameter("@f_hron", conc), New SqlClient.SqlParameter("@doc_nom", doc_nom), New SqlClient.SqlParameter("@suma", suma),
+                                New SqlClient.SqlParameter("@dds_suma", dds_suma), New SqlClient.SqlParameter("@dds_akciz", dds_akciz), New SqlClient.SqlParameter("@dds_basep", dds_basep),
+                                New SqlClient.SqlParameter("@dds_base", dds_base), New SqlClient.SqlParameter("@flag_dk", flag_dk), New SqlClient.SqlParameter("@uniq_part", a_account),
                                 New SqlClient.SqlParameter("@dma_part", dma_part), New SqlClient.SqlParameter("@uniq_cont", key1))
                             If Comp.SQL <> Nothing Then
                                 Beep()
                                 Me.TextView_error.Text = Comp.SQL
                                 Me.ActiveForm = Me.Form_error
 
-                            ElseIf purple_str <> Nothing Then
+                            ElseIf str_msg <> Nothing Then
                                 Beep()
-                                Me.TextView_inform.Text = purple_str
+                                Me.TextView_inform.Text = str_msg
                                 Me.ActiveForm = Me.Form_error_inform
                             Else
                                 Dim SQL As String
@@ -465,9 +458,9 @@ Partial Class Mobile_Mobile_documenti
                                 Documenti_bind(SQL, 0, 2)
                             End If
                         Else
-                            If purple_str <> Nothing Then
+                            If str_msg <> Nothing Then
                                 Beep()
-                                Me.TextView_error.Text = purple_str
+                                Me.TextView_error.Text = str_msg
                                 Me.ActiveForm = Me.Form_error
                             End If
                         End If
@@ -517,18 +510,18 @@ Partial Class Mobile_Mobile_documenti
             ElseIf Me.Session("flag_type") = 1 Then
                 If field_name = "kredit_mat" Then
                     If doss_cl.Editable <> 0 Then
-                        Dim dosss As dosie_class
-                        dosss = arr(i + 2)
-                        Dim x As Single
-                        Dim sub_sql As String
-                        x = altaNo.document_sub.check_uniq(dosss.Editable, Me.Session("uniq_cont"), doss_cl.Editable, sub_sql)
-                        If sub_sql <> Nothing Then
-                            set_clause = set_clause & ",kredit=" & x
+                        Dim lot_item As dosie_class
+                        lot_item = arr(i + 2)
+                        Dim kredit As Single
+                        Dim check_msg As String
+                        kredit = altaNo.document_sub.check_uniq(lot_item.Editable, Me.Session("uniq_cont"), doss_cl.Editable, check_msg)
+                        If check_msg <> Nothing Then
+                            set_clause = set_clause & ",kredit=" & kredit
                             uniq_cont = "uniq_chro='{" & key1 & "}'"
                             Me.SQL = "Update chron set " & set_clause & " where " & uniq_cont
                             Me.Session("sql_text") = Me.SQL
                             'here pop-up windows with sql-instruction for inserting kredit
-                            Me.TextView_inform.Text = sub_sql
+                            Me.TextView_inform.Text = check_msg
                             Me.ActiveForm = Me.Form_error_inform
                             Exit Sub
 
@@ -561,15 +554,11 @@ Partial Class Mobile_Mobile_documenti
         flag_select = 0
         Dim f_field As String
         Dim strSQL As String
-        Dim sql_account, sql_sub_account, sql_p1, sql_p2 As String
-        Dim sql_all, sql_temp As String
+        Dim sql_all As String
         Dim account, sub_account As String
-        Dim i As Integer
-        Dim doss_cl As dosie_class
         Dim rdr1 As SqlClient.SqlDataReader
-        Dim original_sql, m, n As String
-        Dim p1_id, p2_id As String
-        Dim z1 As Integer
+        Dim account_num, m, n As String
+        Dim k As Integer
         f_field = NomId.Text
         arr_nomen = New ArrayList
         If f_field = "doc_id" Then
@@ -641,10 +630,10 @@ Partial Class Mobile_Mobile_documenti
             flag_select = 1
         ElseIf f_field = "p1_id" Then
             arr = Me.Session("MyArrayList")
-            z1 = Objectlist_Field_edit.SelectedIndex
-            original_sql = arr(z1 - 1).editable
-            account = original_sql.Substring(0, 3)
-            sub_account = original_sql.Substring(3)
+            k = Objectlist_Field_edit.SelectedIndex
+            account_num = arr(k - 1).editable
+            account = account_num.Substring(0, 3)
+            sub_account = account_num.Substring(3)
             sql_all = "account=N'" & Replace(account, "'", "''") & "' and sub_account=N'" & Replace(sub_account, "'", "''") & "' ORDER BY p1_id"
             strSQL = "SELECT p1_id,uniq_part FROM account_account_partidi where " & sql_all
             Comp.SQL = strSQL
@@ -658,11 +647,11 @@ Partial Class Mobile_Mobile_documenti
             flag_select = 1
         ElseIf f_field = "p2_id" Then
             arr = Me.Session("MyArrayList")
-            z1 = Objectlist_Field_edit.SelectedIndex
-            m = arr(z1 - 2).editable
+            k = Objectlist_Field_edit.SelectedIndex
+            m = arr(k - 2).editable
             account = m.Substring(0, 3)
             sub_account = m.Substring(3)
-            n = arr(z1 - 1).editable
+            n = arr(k - 1).editable
             sql_all = "account=N'" & Replace(account, "'", "''") & "' and sub_account=N'" & Replace(sub_account, "'", "''") & "' and p1_id=N'" & Replace(n, "'", "''") & "' ORDER BY p2_id"
             strSQL = "SELECT p2_id,uniq_part FROM account_account_partidi where " & sql_all
             Comp.SQL = strSQL
@@ -677,12 +666,12 @@ Partial Class Mobile_Mobile_documenti
 
         ElseIf f_field = "p3_id" Then
             arr = Me.Session("MyArrayList")
-            z1 = Objectlist_Field_edit.SelectedIndex
-            original_sql = arr(z1 - 3).editable
-            account = original_sql.Substring(0, 3)
-            sub_account = original_sql.Substring(3)
-            m = arr(z1 - 2).editable
-            n = arr(z1 - 1).editable
+            k = Objectlist_Field_edit.SelectedIndex
+            account_num = arr(k - 3).editable
+            account = account_num.Substring(0, 3)
+            sub_account = account_num.Substring(3)
+            m = arr(k - 2).editable
+            n = arr(k - 1).editable
             sql_all = "account=N'" & Replace(account, "'", "''") & "' and sub_account=N'" & Replace(sub_account, "'", "''") & "' and p1_id=N'" & Replace(m, "'", "''") & "' and p2_id=N'" & Replace(n, "'", "''") & "' ORDER BY p3_id"
             strSQL = "SELECT p3_id,uniq_part FROM account_account_partidi where " & sql_all
             Comp.SQL = strSQL
@@ -696,10 +685,10 @@ Partial Class Mobile_Mobile_documenti
             flag_select = 1
         ElseIf f_field = "name" Then
             arr = Me.Session("MyArrayList")
-            z1 = Objectlist_Field_edit.SelectedIndex
-            original_sql = arr(z1 - 6).editable
-            account = original_sql.Substring(0, 3)
-            sub_account = original_sql.Substring(3)
+            k = Objectlist_Field_edit.SelectedIndex
+            account_num = arr(k - 6).editable
+            account = account_num.Substring(0, 3)
+            sub_account = account_num.Substring(3)
             strSQL = "SELECT ((str(i_cert))+substring(name,1,5)+doc_nom +(str(balance)))as name,uniq_cor FROM contir_chron_40_sdelka where account=N'" & Replace(account, "'", "''") & "' AND sub_account=N'" & Replace(sub_account, "'", "''") & "'"
             Comp.SQL = strSQL
             rdr1 = Comp.Populate_SqlDataReader()
@@ -754,13 +743,11 @@ Partial Class Mobile_Mobile_documenti
         End If
     End Sub
     Public Function Hron_bind(ByVal commandText As Object, ByVal f_type As Object)
-        Dim SQL As String
         Dim field As Integer
         Me.Session("flag_type") = f_type
 
         Comp.SQL = commandText
         Dim rdr As SqlClient.SqlDataReader
-        Dim dss As String
         ' Execute the command
         rdr = Comp.Populate_SqlDataReader()
 
@@ -819,7 +806,6 @@ Partial Class Mobile_Mobile_documenti
     End Function
     Public Function Documenti_bind(ByVal commandText As Object, ByVal f_type As Object, ByVal f_list As Object)
         Dim dss As String
-        Dim check As String
         Me.Session("flag_type") = f_type
         Comp.SQL = commandText
         Dim rdr As SqlClient.SqlDataReader
@@ -964,36 +950,36 @@ Partial Class Mobile_Mobile_documenti
         Me.Session("current_page") = Spisak.PageCount
     End Sub
     Public Function Bind_conn_doc_object() As SqlClient.SqlDataReader
-        Dim c_sql, cc_sql, cc_sql1 As String
-        Dim s_account As Short
-        Dim membership As Object
-        s_account = arr(1).Editable
-        If s_account < 199 Then
-            membership = 1
-        ElseIf s_account < 299 Then
-            membership = 2
+        Dim c_sql As String
+        Dim s_doc_id As Short
+        Dim doc_par As Object
+        s_doc_id = arr(1).Editable
+        If s_doc_id < 199 Then
+            doc_par = 1
+        ElseIf s_doc_id < 299 Then
+            doc_par = 2
         Else
-            membership = 0
+            doc_par = 0
         End If
-        c_sql = "select (str(doc_id)+des) as c_name , doc_id,dds_smetka , doc_par ,doc_type FROM doctype where doc_par=" & membership
+        c_sql = "select (str(doc_id)+des) as c_name , doc_id,dds_smetka , doc_par ,doc_type FROM doctype where doc_par=" & doc_par
         Comp.SQL = c_sql
         Bind_conn_doc_object = Comp.Populate_SqlDataReader()
     End Function
     Public Sub conn_doc_object_Click(ByVal sender As Object, ByVal e As System.Web.UI.MobileControls.ObjectListCommandEventArgs)
 
         Dim i As Integer
-        Dim oz, t_doc As Object
+        Dim f_dk As Object
         Dim dds_sm, doc_p, doc_id, doc_type As String
-        Dim account, sub_account, p1, p2, p3, amount, amount_mat, amount_mat_p As Object
-        Dim tt_date, ehm_vat_suma, uniq_cont, mysql_code As Object
+        Dim paid_doc_id, paid_doc_nom, paid_doc_date, paid_val_id, paid_suma As Object
+        Dim tt_date, pay_suma, uniq_cont, str_msg As Object
         myguid = TypeDescriptor.GetConverter(GetType(Guid)).ConvertFrom(Me.Session("uniq_cont"))
         Me.Session("uniq_cont_new") = myguid
         arr = Me.Session("MyArrayList")
-        account = arr(1).Editable
-        sub_account = arr(2).Editable
-        p1 = arr(3).Editable
-        amount_mat_p = arr(4).Editable
-        p3 = arr(10).Editable
+        paid_doc_id = arr(1).Editable
+        paid_doc_nom = arr(2).Editable
+        paid_doc_date = arr(3).Editable
+        paid_suma = arr(4).Editable
+        paid_val_id = arr(10).Editable
         i = conn_doc_ObjectList.SelectedIndex
         doc_id = e.ListItem("doc_id").ToString
         dds_sm = e.ListItem("dds_smetka").ToString
@@ -1002,36 +988,36 @@ Partial Class Mobile_Mobile_documenti
 
         If e.CommandName = "Select" Then
 
-            If account < 199 Then
-                oz = 0
-            ElseIf account < 299 Then
-                oz = 1
+            If paid_doc_id < 199 Then
+                f_dk = 0
+            ElseIf paid_doc_id < 299 Then
+                f_dk = 1
             End If
             tt_date = CStr(Me.Session("t_date"))
             uniq_cont = Me.Session("uniq_cont_new")
             If dds_sm = "False" Then
                 If doc_id = 110 Then
-                    ehm_vat_suma = amount_mat_p
-                ElseIf account = 210 Then
-                    ehm_vat_suma = Math.Round(amount_mat_p / 1.2, 2)
+                    pay_suma = paid_suma
+                ElseIf paid_doc_id = 210 Then
+                    pay_suma = Math.Round(paid_suma / 1.2, 2)
                 Else
                     If doc_type <> 3 And doc_type <> 4 Then
-                        ehm_vat_suma = Math.Round(amount_mat_p / 1.2, 2)
+                        pay_suma = Math.Round(paid_suma / 1.2, 2)
                     Else
-                        ehm_vat_suma = amount_mat_p
+                        pay_suma = paid_suma
                     End If
                 End If
                 If doc_type <> 0 Then
-                    altaNo.cont_subroutine.con_cont(account, sub_account, p1, p3, myguid, ehm_vat_suma, doc_id, oz, tt_date, uniq_cont, mysql_code)
+                    altaNo.cont_subroutine.con_cont(paid_doc_id, paid_doc_nom, paid_doc_date, paid_val_id, myguid, pay_suma, doc_id, f_dk, tt_date, uniq_cont, str_msg)
                 Else
-                    altaNo.cont_subroutine.con_cont_611(account, sub_account, p1, p3, myguid, ehm_vat_suma, doc_id, oz, tt_date, uniq_cont, mysql_code)
+                    altaNo.cont_subroutine.con_cont_611(paid_doc_id, paid_doc_nom, paid_doc_date, paid_val_id, myguid, pay_suma, doc_id, f_dk, tt_date, uniq_cont, str_msg)
                 End If
             Else
-                Dim ehm_vat_suma1 As Object
-                ehm_vat_suma1 = amount_mat_p - Math.Round(amount_mat_p / 1.2, 2)
-                altaNo.cont_subroutine.con_cont(account, sub_account, p1, p3, myguid, ehm_vat_suma1, doc_id, oz, tt_date, uniq_cont, mysql_code)
+                Dim vat_suma As Object
+                vat_suma = paid_suma - Math.Round(paid_suma / 1.2, 2)
+                altaNo.cont_subroutine.con_cont(paid_doc_id, paid_doc_nom, paid_doc_date, paid_val_id, myguid, vat_suma, doc_id, f_dk, tt_date, uniq_cont, str_msg)
             End If
-            Me.TextView_error.Text = mysql_code
+            Me.TextView_error.Text = str_msg
             Me.ActiveForm = Me.Form_error
         ElseIf e.CommandName = "Back" Then
             Me.ObjectList_Spisak.ViewMode = System.Web.UI.MobileControls.ObjectListViewMode.Commands
@@ -1041,12 +1027,12 @@ Partial Class Mobile_Mobile_documenti
     End Sub
     Private Sub Command_continue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Command_continue.Click
         If Me.Session("flag_type") = 0 Then
-            Dim SQL, uniq_cont As String
-            Dim wSQL As Object
+            Dim SQL As String
+            Dim cont_where As Object
             Dim key1 As Object
             key1 = Me.Session("key1")
-            wSQL = "uniq_cont='{" & key1 & "}'"
-            SQL = "select uniq_cont as uniq,f_hron,doc_id,doc_nom,doc_date,suma,contir_date,note,tax_number,papka_id,order_id,val_id,fixing,suma_val,dds_suma,dds_akciz,dds_basep,dds_base,i_cert from contir where " & wSQL
+            cont_where = "uniq_cont='{" & key1 & "}'"
+            SQL = "select uniq_cont as uniq,f_hron,doc_id,doc_nom,doc_date,suma,contir_date,note,tax_number,papka_id,order_id,val_id,fixing,suma_val,dds_suma,dds_akciz,dds_basep,dds_base,i_cert from contir where " & cont_where
             Documenti_bind(SQL, 0, 2)
 
         Else
@@ -1056,10 +1042,10 @@ Partial Class Mobile_Mobile_documenti
                 Me.TextView_error.Text = Comp.SQL
                 Me.ActiveForm = Me.Form_error
             Else
-                Dim currrentWsql As Object
+                Dim cont_where As Object
                 Dim SQL As String
-                currrentWsql = "uniq_cont='{" & Me.Session("uniq_cont") & "}'"
-                SQL = "select * from chron_debit_kredit_internet where flag_dk=0 and " & currrentWsql
+                cont_where = "uniq_cont='{" & Me.Session("uniq_cont") & "}'"
+                SQL = "select * from chron_debit_kredit_internet where flag_dk=0 and " & cont_where
                 Hron_bind(SQL, 1)
                 Me.ActiveForm = Me.Field_edit
             End If

@@ -36,9 +36,9 @@ Public Class Mobile_form1_dialog
     ''' Culture must be set before anything in the request formats dates or numbers.
     ''' </summary>
     Private Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        'Ïùå ú÷ðåìå ôîðìàòà çà äàòà òúé, êàêúòî å çàäàäåí â óåá.êîíôèãà
+        'Пще ъчреме формата за дата тъй, какъто е зададен в уеб.конфига
         Thread.CurrentThread.CurrentCulture = CultureInfo.CreateSpecificCulture("bg-BG")
-        'Ïùå ú÷ðåìå ïîçèöèÿòà íà äðîáíàòà ÷àñò, òúé, êàêúòî å çàäàäåíà â óåá.êîíôèãà
+        'Пще ъчреме позицията на дробната част, тъй, какъто е зададена в уеб.конфига
         Thread.CurrentThread.CurrentCulture.NumberFormat.NumberDecimalSeparator = "."
         Thread.CurrentThread.CurrentCulture.NumberFormat.CurrencyDecimalSeparator = "."
         ' With no grouping and "." as the decimal separator, an amount formats as 1234.56 instead
@@ -50,7 +50,7 @@ Public Class Mobile_form1_dialog
         Thread.CurrentThread.CurrentCulture.DateTimeFormat.ShortDatePattern = "MM/dd/yyyy"
         Thread.CurrentThread.CurrentCulture.DateTimeFormat.DateSeparator = "."
         '<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<
-        '<< ÊÎÑÒÎÒÎ, ÊÎÅÒÎ ÂÐÚÙÀ ÄÀÒÀÒÀ >>
+        '<< КОСТОТО, КОЕТО ВРЪЩА ДАТАТА >>
         ConnectionString = altaNo.auto_sub.ConnectionString
         '<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<<
         Comp = New sql.SQLClass
@@ -60,10 +60,7 @@ Public Class Mobile_form1_dialog
         If Not IsPostBack Then
             Session("start_date") = CType(Session("c_date1"), String)
             Session("end_date") = CType(Session("c_date2"), String)
-            ' Session keys match only when every character is the same. Keep this key spelled
-            ' exactly as in Command_filter_Click, PAM40_bind and Filter_bind, even though the
-            ' column id tested there reads "tax_number".
-            Session("tаx_number") = "0000000000"
+            Session("tax_number") = "0000000000"
         End If
     End Sub
     Public Sub ObjectList_spr_dialog_Click(ByVal sender As Object, _
@@ -103,21 +100,21 @@ Public Class Mobile_form1_dialog
 
         ' Only these ids update the session; any other id leaves all filters unchanged.
         If (columnName = "start_date") Then
-            Me.Session("start_date") = CType(Editable.Text, String)
+            Me.Session("start_date") = Editable.Text
         ElseIf (columnName = "end_date") Then
-            Me.Session("end_date") = CType(Editable.Text, String)
+            Me.Session("end_date") = Editable.Text
         ElseIf (columnName = "account") Then
-            Me.Session("account") = CType(Editable.Text, String)
+            Me.Session("account") = Editable.Text
         ElseIf (columnName = "sub_account") Then
-            Me.Session("sub_account") = CType(Editable.Text, String)
+            Me.Session("sub_account") = Editable.Text
         ElseIf (columnName = "p1_id") Then
-            Me.Session("p1_id") = CType(Editable.Text, String)
+            Me.Session("p1_id") = Editable.Text
         ElseIf (columnName = "p2_id") Then
-            Me.Session("p2_id") = CType(Editable.Text, String)
+            Me.Session("p2_id") = Editable.Text
         ElseIf (columnName = "p3_id") Then
-            Me.Session("p3_id") = CType(Editable.Text, String)
+            Me.Session("p3_id") = Editable.Text
         ElseIf (columnName = "tax_number") Then
-            Me.Session("tаx_number") = CType(Editable.Text, String)
+            Me.Session("tax_number") = Editable.Text
         End If
         Me.Session("b_filter") = b_filter
         Me.ActiveForm = Me.Form1_dialog
@@ -240,7 +237,7 @@ Public Class Mobile_form1_dialog
         Me.List_oborotna_c.DataTextField = "TaskName"
         Me.List_oborotna_c.DataSource = arr
         Me.List_oborotna_c.DataBind()
-        Me.Label1.Text = "Синт.Обор." & Me.Session("start_date") & "'-'" & Me.Session("end_date") 'Ïå÷àòàìå íàèìåíîâàíèå è ñúðàòêà íà äîêóìåíòà
+        Me.Label1.Text = "Синт.Обор." & Me.Session("start_date") & "'-'" & Me.Session("end_date") 'Печатаме наименование и съратка на документа
     End Function
     Public Function PAM_bind(ByVal filterValue) ' analiticna vedomost
         If Trim(CStr(filterValue)) > "" Then
@@ -280,12 +277,12 @@ Public Class Mobile_form1_dialog
         Me.List_oborotna_c.DataTextField = "TaskName"
         Me.List_oborotna_c.DataSource = arr
         Me.List_oborotna_c.DataBind()
-        Me.Label1.Text = "Ан.Обор." & Me.Session("start_date") & "'-'" & Me.Session("end_date") 'Ïå÷àòàìå íàèìåíîâàíèå è ñúðàòêà íà äîêóìåíòà
+        Me.Label1.Text = "Ан.Обор." & Me.Session("start_date") & "'-'" & Me.Session("end_date") 'Печатаме наименование и съратка на документа
     End Function
     Public Function PAM40_bind(ByVal filterValue) ' stored proc analiticna vedomost po NDR
         ' The tax number stays a quoted string, so leading zeros such as the default "0000000000"
         ' reach the procedure. A non-integer account or sub-account is sent as NULL.
-        Comp.SQL = "EXEC dbo.stored_anal_40 1,0,'" & SqlText(Me.Session("start_date")) & "','" & SqlText(Me.Session("end_date")) & "'," & SqlNumber(Me.Session("account")) & "," & SqlNumber(Me.Session("sub_account")) & ",'" & SqlText(Me.Session("tаx_number")) & "'"
+        Comp.SQL = "EXEC dbo.stored_anal_40 1,0,'" & SqlText(Me.Session("start_date")) & "','" & SqlText(Me.Session("end_date")) & "'," & SqlNumber(Me.Session("account")) & "," & SqlNumber(Me.Session("sub_account")) & ",'" & SqlText(Me.Session("tax_number")) & "'"
         Dim dr As SqlClient.SqlDataReader = Comp.Populate_SqlDataReader
         If dr.HasRows = True Then
             arr = New ArrayList
@@ -314,7 +311,7 @@ Public Class Mobile_form1_dialog
         Me.List_oborotna_c.DataTextField = "TaskName"
         Me.List_oborotna_c.DataSource = arr
         Me.List_oborotna_c.DataBind()
-        Me.Label1.Text = "Ан.Обор." & Me.Session("start_date") & "'-'" & Me.Session("end_date") 'Ïå÷àòàìå íàèìåíîâàíèå è ñúðàòêà íà äîêóìåíòà
+        Me.Label1.Text = "Ан.Обор." & Me.Session("start_date") & "'-'" & Me.Session("end_date") 'Печатаме наименование и съратка на документа
     End Function
     Public Function Filter_bind()
         arr = New ArrayList
@@ -334,7 +331,7 @@ Public Class Mobile_form1_dialog
         End If
         If (Me.Session("vedomost_type") = 2) Then
 
-            arr.Add(New sql.dosie_class("tax_number", "НДР:" + Me.Session("tаx_number"), Me.Session("tаx_number"), 1, "", 2))
+            arr.Add(New sql.dosie_class("tax_number", "НДР:" + Me.Session("tax_number"), Me.Session("tax_number"), 1, "", 2))
         End If
         ObjectList_spr_dialog.MoreText = " "
         Me.ObjectList_spr_dialog.DataSource = arr

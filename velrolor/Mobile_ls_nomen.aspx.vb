@@ -77,7 +77,7 @@ Partial Public Class Mobile_ls_nomen
         dr.Close()
 
         Session("MyArrayList") = arr
-        Objectlist_Field_edit.DataSource = CType(arr, IEnumerable)
+        Objectlist_Field_edit.DataSource = arr
         Objectlist_Field_edit.LabelField = "TaskName"
         Objectlist_Field_edit.DataBind()
 
@@ -85,7 +85,7 @@ Partial Public Class Mobile_ls_nomen
         Me.ActiveForm = Field_edit
     End Sub
 
-    Private Sub Command_zveno_Click111(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_zveno.Click
+    Private Sub Command_zveno_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_zveno.Click
         Comp.SQL = "select zveno,zveno_des from zveno"
 
         Dim dr As System.Data.SqlClient.SqlDataReader = Comp.Populate_SqlDataReader
@@ -105,7 +105,7 @@ Partial Public Class Mobile_ls_nomen
         dr.Close()
 
         Session("MyArrayList") = arr
-        Objectlist_Field_edit.DataSource = CType(arr, IEnumerable)
+        Objectlist_Field_edit.DataSource = arr
         Objectlist_Field_edit.LabelField = "TaskName"
         Objectlist_Field_edit.DataBind()
 
@@ -113,7 +113,7 @@ Partial Public Class Mobile_ls_nomen
         Me.ActiveForm = Field_edit
     End Sub
 
-    Private Sub Command_spec_Click1111(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_spec.Click
+    Private Sub Command_spec_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_spec.Click
         Comp.SQL = "select spec_id,spec_des from spec"
 
         Dim dr As System.Data.SqlClient.SqlDataReader = Comp.Populate_SqlDataReader
@@ -128,7 +128,7 @@ Partial Public Class Mobile_ls_nomen
         dr.Close()
 
         Session("MyArrayList") = arr
-        Objectlist_Field_edit.DataSource = CType(arr, IEnumerable)
+        Objectlist_Field_edit.DataSource = arr
         Objectlist_Field_edit.LabelField = "TaskName"
         Objectlist_Field_edit.DataBind()
 
@@ -136,7 +136,7 @@ Partial Public Class Mobile_ls_nomen
         Me.ActiveForm = Field_edit
     End Sub
 
-    Private Sub Command_tresh_Click1111(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_tresh.Click
+    Private Sub Command_tresh_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_tresh.Click
         Comp.SQL = "select tresh_id,tresh_des,tresh,val_date from tresh"
 
         Dim dr As System.Data.SqlClient.SqlDataReader = Comp.Populate_SqlDataReader
@@ -153,7 +153,7 @@ Partial Public Class Mobile_ls_nomen
         dr.Close()
 
         Session("MyArrayList") = arr
-        Objectlist_Field_edit.DataSource = CType(arr, IEnumerable)
+        Objectlist_Field_edit.DataSource = arr
         Objectlist_Field_edit.LabelField = "TaskName"
         Objectlist_Field_edit.DataBind()
 
@@ -161,7 +161,7 @@ Partial Public Class Mobile_ls_nomen
         Me.ActiveForm = Field_edit
     End Sub
 
-    Private Sub Command_dlaz_Click1111(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_dlaz.Click
+    Private Sub Command_dlaz_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_dlaz.Click
         Comp.SQL = "select dlaz_id,dlaz_des,kdn,kdn_des from dlaz"
 
         Dim dr As System.Data.SqlClient.SqlDataReader = Comp.Populate_SqlDataReader
@@ -179,7 +179,7 @@ Partial Public Class Mobile_ls_nomen
         dr.Close()
 
         Session("MyArrayList") = arr
-        Objectlist_Field_edit.DataSource = CType(arr, IEnumerable)
+        Objectlist_Field_edit.DataSource = arr
         Objectlist_Field_edit.LabelField = "TaskName"
         Objectlist_Field_edit.DataBind()
 
@@ -187,7 +187,7 @@ Partial Public Class Mobile_ls_nomen
         Me.ActiveForm = Field_edit
     End Sub
 
-    Private Sub Command_plus_Click111(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_plus.Click
+    Private Sub Command_plus_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_plus.Click
         Comp.SQL = "select * from plus"
 
         Dim dr As System.Data.SqlClient.SqlDataReader = Comp.Populate_SqlDataReader
@@ -217,7 +217,7 @@ Partial Public Class Mobile_ls_nomen
         dr.Close()
 
         Session("MyArrayList") = arr
-        Objectlist_Field_edit.DataSource = CType(arr, IEnumerable)
+        Objectlist_Field_edit.DataSource = arr
         Objectlist_Field_edit.LabelField = "TaskName"
         Objectlist_Field_edit.DataBind()
 
@@ -225,7 +225,7 @@ Partial Public Class Mobile_ls_nomen
         Me.ActiveForm = Field_edit
     End Sub
 
-    Private Sub Command_minus_Click111(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Command_minus_Click(ByVal sender As Object, ByVal e As System.EventArgs)
         Comp.SQL = "select * from minus"
 
         Dim dr As System.Data.SqlClient.SqlDataReader = Comp.Populate_SqlDataReader
@@ -248,7 +248,7 @@ Partial Public Class Mobile_ls_nomen
         dr.Close()
 
         Session("MyArrayList") = arr
-        Objectlist_Field_edit.DataSource = CType(arr, IEnumerable)
+        Objectlist_Field_edit.DataSource = arr
         Objectlist_Field_edit.LabelField = "TaskName"
         Objectlist_Field_edit.DataBind()
 
@@ -273,7 +273,7 @@ Partial Public Class Mobile_ls_nomen
             Dim i As Integer = Objectlist_Field_edit.SelectedIndex
             arr.RemoveAt(i)
             Session("MyArrayList") = arr
-            Objectlist_Field_edit.DataSource = CType(arr, IEnumerable)
+            Objectlist_Field_edit.DataSource = arr
             Objectlist_Field_edit.LabelField = "TaskName"
             Objectlist_Field_edit.DataBind()
             Objectlist_Field_edit.ViewMode = System.Web.UI.MobileControls.ObjectListViewMode.List
@@ -287,14 +287,14 @@ Partial Public Class Mobile_ls_nomen
     Private Sub Command_save_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Command_save.Click
         arr = CType(Session("MyArrayList"), ArrayList)
         Dim i As Integer = Objectlist_Field_edit.SelectedIndex
-        Dim p1 As sql.dosie_class = CType(arr.Item(i), sql.dosie_class)
-        If p1.Editable <> Editable.Text Then
-            p1.Editable = Editable.Text
-            p1.TaskName = p1.TaskName.Substring(0, p1.TaskName.IndexOf(":") + 1) & Editable.Text
-            arr.Item(i) = p1
-            Dim Field_id As String = p1.Id
-            Dim Field_value As String = p1.Editable
-            Dim field_type As Integer = p1.Type
+        Dim field As sql.dosie_class = CType(arr.Item(i), sql.dosie_class)
+        If field.Editable <> Editable.Text Then
+            field.Editable = Editable.Text
+            field.TaskName = field.TaskName.Substring(0, field.TaskName.IndexOf(":") + 1) & Editable.Text
+            arr.Item(i) = field
+            Dim Field_id As String = field.Id
+            Dim Field_value As String = field.Editable
+            Dim field_type As Integer = field.Type
             Dim text_sql As String
             If field_type = 1 Then
                 text_sql = Field_id & "=N'" & Replace(Field_value, "'", "''") & "'"
@@ -302,39 +302,39 @@ Partial Public Class Mobile_ls_nomen
                 text_sql = Field_id & "=" & Str(Val(Field_value))
             End If
 
-            Dim key1_ As String = CType(Session("key1"), String)
-            Dim key2_ As Integer = CType(Session("key2"), Integer)
+            Dim key1 As String = CType(Session("key1"), String)
+            Dim key2 As Integer = CType(Session("key2"), Integer)
             Dim condition As String
 
             If Session("flag_type") = 0 Then
-                condition = "otdel='" & Replace(key1_, "'", "''") & "'"
+                condition = "otdel='" & Replace(key1, "'", "''") & "'"
                 SQL = "Update otdel set " & text_sql & " where " & condition
                 Comp.RunSql(SQL)
 
             ElseIf Session("flag_type") = 1 Then
-                condition = "zveno='" & Replace(key1_, "'", "''") & "'"
+                condition = "zveno='" & Replace(key1, "'", "''") & "'"
                 SQL = "Update zveno set " & text_sql & " where " & condition
                 Comp.RunSql(SQL)
             ElseIf Session("flag_type") = 2 Then
-                condition = "spec_id='" & Replace(key1_, "'", "''") & "'"
+                condition = "spec_id='" & Replace(key1, "'", "''") & "'"
                 SQL = "Update spec set " & text_sql & " where " & condition
                 Comp.RunSql(SQL)
             ElseIf Session("flag_type") = 3 Then
-                condition = "tresh_id=" & CType(key1_, Short)
+                condition = "tresh_id=" & CType(key1, Short)
                 SQL = "Update tresh set " & text_sql & " where " & condition
                 Comp.RunSql(SQL)
             ElseIf Session("flag_type") = 4 Then
-                condition = "dlaz_id='" & Replace(key1_, "'", "''") & "'"
+                condition = "dlaz_id='" & Replace(key1, "'", "''") & "'"
                 SQL = "Update dlaz set " & text_sql & " where " & condition
                 Comp.RunSql(SQL)
             ElseIf Session("flag_type") = 10 Then
-                condition = "id=" & CType(key1_, Integer)
+                condition = "id=" & CType(key1, Integer)
                 SQL = "Update plus set " & text_sql & " where " & condition
                 Comp.RunSql(SQL)
             End If
 
             Session("MyArrayList") = arr
-            Objectlist_Field_edit.DataSource = CType(arr, IEnumerable)
+            Objectlist_Field_edit.DataSource = arr
             Objectlist_Field_edit.LabelField = "TaskName"
             Objectlist_Field_edit.DataBind()
         End If
