@@ -20,50 +20,49 @@ Partial Class contir_chron_40_sdelka
         Dim kredit As Object
 
         Dim ostatok As Object
-        Dim debit_minor As Object
-        Dim kredit_minor As Object
-        Dim ostatok_minor As Object
+        Dim debit_mat As Object
+        Dim kredit_mat As Object
+        Dim ostatok_mat As Object
 
         debit = CType(row.FindControl("label_debit"), Label).Text
         kredit = CType(row.FindControl("label_kredit"), Label).Text
         ostatok = CType(row.FindControl("label_ostatak"), Label).Text
 
-        debit_minor = CType(row.FindControl("label_debitm"), Label).Text
-        kredit_minor = CType(row.FindControl("label_kreditm"), Label).Text
-        ostatok_minor = CType(row.FindControl("label_ostatakm"), Label).Text
+        debit_mat = CType(row.FindControl("label_debitm"), Label).Text
+        kredit_mat = CType(row.FindControl("label_kreditm"), Label).Text
+        ostatok_mat = CType(row.FindControl("label_ostatakm"), Label).Text
 
         If ostatok > 0 Then
             kredit = ostatok
-            kredit_minor = ostatok_minor
+            kredit_mat = ostatok_mat
             debit = 0
-            debit_minor = 0
+            debit_mat = 0
         Else
             debit = -ostatok
-            debit_minor = -ostatok_minor
+            debit_mat = -ostatok_mat
             kredit = 0
-            kredit_minor = 0
+            kredit_mat = 0
         End If
 
-        Dim gu_id As New Guid
+        Dim uniq_cor As New Guid
         Dim str As Object
-        gu_id = GridView1.DataKeys.Item(GridView1.SelectedIndex).Value
+        uniq_cor = GridView1.DataKeys.Item(GridView1.SelectedIndex).Value
 
-        Dim ext_obj As New Guid
+        Dim uniq_part As New Guid
 
-        Dim uniq_obj As Object
-        Dim uniq_chron As Object
+        Dim uniq_part_text As Object
+        Dim uniq_chro_text As Object
 
         str = Request.QueryString.ToString
-        uniq_obj = Mid(str, 13, 36)
-        uniq_chron = Mid(str, 62, 36)
+        uniq_part_text = Mid(str, 13, 36)
+        uniq_chro_text = Mid(str, 62, 36)
 
-        ext_obj = System.ComponentModel.TypeDescriptor.GetConverter(ext_obj).ConvertFrom(uniq_obj)
+        uniq_part = System.ComponentModel.TypeDescriptor.GetConverter(uniq_part).ConvertFrom(uniq_part_text)
 
-        Dim chr_id As New Guid
-        chr_id = System.ComponentModel.TypeDescriptor.GetConverter(chr_id).ConvertFrom(uniq_chron)
+        Dim uniq_chro As New Guid
+        uniq_chro = System.ComponentModel.TypeDescriptor.GetConverter(uniq_chro).ConvertFrom(uniq_chro_text)
 
-        Dim moyDB As New ChronsDB
-        str = moyDB.UpdateChron(debit, kredit, debit_minor, kredit_minor, ostatok < 0, ext_obj, gu_id, chr_id)
+        ChronsDB.UpdateChron(debit, kredit, debit_mat, kredit_mat, ostatok < 0, uniq_part, uniq_cor, uniq_chro)
 
         Server.Transfer("contir_form_new.aspx?uniq_cont=" + System.Convert.ToString(Session("uniq_cont")))
     End Sub

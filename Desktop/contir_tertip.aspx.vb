@@ -6,11 +6,6 @@ Partial Public Class contir_tertip
         Dim uniq_cont_old As Object
         Dim uniq_cont_new As Object
         Dim qstr As String
-        Dim note As Object
-        Dim val_id As Object
-        Dim order_id As Object
-        Dim papka_id As Object
-        Dim tax_number As Object
         Dim main_row As GridViewRow
 
         If Not IsNumeric(TextBox_current.Text) OrElse CInt(TextBox_current.Text) >= GridViewDoc_filter.Rows.Count Then Exit Sub
@@ -18,20 +13,11 @@ Partial Public Class contir_tertip
         uniq_cont_old = (CType(main_row.FindControl("label_uniq_cont"), Label)).Text
         uniq_cont_new = Session("uniq_cont")
 
-        tax_number = (CType(main_row.FindControl("label_tax_number"), Label)).Text
-        papka_id = (CType(main_row.FindControl("label_papka_id"), Label)).Text
-        order_id = (CType(main_row.FindControl("label_order_id"), Label)).Text
-        note = (CType(main_row.FindControl("label_note"), Label)).Text
-        val_id = (CType(main_row.FindControl("label_val_id"), Label)).Text
-
 
         qstr = "exec chron_copy_to_empty '" & Replace(CStr(uniq_cont_old), "'", "''") & "','" & Replace(System.Convert.ToString(uniq_cont_new), "'", "''") & "'"
         Dim SqlConnector As sql.SQLClass = New sql.SQLClass
         SqlConnector.ConnStr = altaNo.auto_sub.ConnectionString
         SqlConnector.RunSql(qstr)
-        If SqlConnector.SQL <> Nothing Then
-            Dim x1 As Object = SqlConnector.SQL
-        End If
 
 
         Server.Transfer("contir_form_new.aspx?uniq_cont=" + System.Convert.ToString(Session("uniq_cont")))

@@ -171,7 +171,7 @@ Partial Public Class dds_new
         Dim m_my_sql_select As String
         m_my_sql_select = "EXEC contir_dds_stored_decl @s_date, @e_date, @p3"
 
-        Dim my_sting As StringBuilder
+        Dim my_string As StringBuilder
         Dim m_my_sql_comand As SqlClient.SqlCommand
         Dim m_my_connection As SqlClient.SqlConnection
         Dim reader As SqlClient.SqlDataReader
@@ -190,167 +190,167 @@ Partial Public Class dds_new
         ' Only the first row of the declaration result is used. Columns 0 to 24 are read by
         ' position, so the procedure must return them in this order.
         reader.Read()
-        my_sting = New System.Text.StringBuilder("")
+        my_string = New System.Text.StringBuilder("")
 
         ' This pads the field itself, not a copy, so mef_vat_number and mef_name keep their
         ' trailing spaces after this method. sell_dds and buy_dds run earlier and build their file
         ' names from the unpadded value; running them after this would put spaces into those
         ' names.
         mef_vat_number = mef_vat_number.PadRight(15)
-        my_sting.Append(mef_vat_number)
+        my_string.Append(mef_vat_number)
 
         mef_name = mef_name.PadRight(50)
-        my_sting.Append(mef_name)
+        my_string.Append(mef_name)
 
         sav_val = m_year.Text.PadLeft(4, "0")
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
         sav_val = m_month.Text.PadLeft(2, "0")
-        my_sting.Append(sav_val)
-        my_sting.Append(mef_shef_egn)
+        my_string.Append(sav_val)
+        my_string.Append(mef_shef_egn)
 
-        my_sting.Append("/")
+        my_string.Append("/")
 
         mef_contact = mef_contact.PadRight(39)
-        my_sting.Append(mef_contact)
+        my_string.Append(mef_contact)
 
         ' The format prints whole numbers, and 0 prints as "0". PadLeft(15) right-aligns the count
         ' in a 15-character field.
         sav_val = number_g.ToString("##############0")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = number_i.ToString("##############0")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         ' GetDouble needs a non-null float column. A NULL or a value of another SQL type throws
         ' instead of printing 0.
         sav_val = reader.GetDouble(0).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(1).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(2).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(3).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(4).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(5).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(6).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(7).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(8).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(9).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(10).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(11).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(12).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(13).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(14).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(15).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(16).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(17).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(18).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(19).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(20).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         ' A width of 4 fits values below 10, such as "9.50". PadLeft never shortens a string, so
         ' 20 prints as "20.00" and takes 5 characters.
         sav_val = reader.GetDouble(21).ToString("#0.00")
         sav_val = sav_val.PadLeft(4)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(22).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(23).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = reader.GetDouble(24).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         ' Val reads the leading number and stops at the first character it cannot use. "12abc"
         ' gives 12, and an empty box gives 0.
         sav_val = Val(cell70.Text).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = Val(cell71.Text).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = Val(cell80.Text).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = Val(cell81.Text).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
 
         sav_val = Val(cell82.Text).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_sting.Append(sav_val)
+        my_string.Append(sav_val)
         ' Each record is encoded as code page 1251 and passed through strdos before it is written
         ' as raw bytes.
-        encodedChars = targetEncoding.GetBytes(my_sting.ToString)
+        encodedChars = targetEncoding.GetBytes(my_string.ToString)
         encodedChars = altaNo.utility.strdos(encodedChars)
         my_binary_writer.Write(encodedChars)
         ' CR and LF are written separately, so every record ends in CRLF, including the last one.
@@ -372,7 +372,7 @@ Partial Public Class dds_new
 
     Private Function buy_dds()
         Dim m_my_sql_select As String
-        m_my_sql_select = "EXEC contir_dds_stored @s_date, @e_date, " + CType(2, String)
+        m_my_sql_select = "EXEC contir_dds_stored @s_date, @e_date, 2"
 
         Dim m_my_connection As SqlClient.SqlConnection
         Dim m_my_sql_comand As SqlClient.SqlCommand
@@ -386,30 +386,30 @@ Partial Public Class dds_new
 
         Dim my_file_name As String
         my_file_name = Server.MapPath("") & "\Files\POKUPKI_" & mef_vat_number & ".TXT"
-        Dim my_nomer_na_red
-        Dim my_ned_number As Integer
-        Dim variable_type1 As Double
-        Dim variable_type2 As Double
-        Dim variable_type3 As Double
-        Dim variable_type4 As Double
-        Dim variable_type5 As Double
-        Dim variable_type6 As Double
-        Dim variable_type7 As Double
-        Dim variable_type8 As Double
-        Dim my_3_ne_zero
-        Dim my_date12
+        Dim vid_red
+        Dim poreden_nomer As Integer
+        Dim suma As Double
+        Dim col01 As Double
+        Dim col02 As Double
+        Dim col03 As Double
+        Dim col04 As Double
+        Dim col05 As Double
+        Dim col06 As Double
+        Dim col07 As Double
+        Dim my_note
+        Dim my_doc_date
         Dim my_factura_number
-        Dim my_nalog_osn
-        Dim vid_pokupka17
-        Dim deanumber
-        Dim my_dea_val
+        Dim kontr_name
+        Dim doc_kind
+        Dim kontr_vat_number
+        Dim kontr_vat_val
         Dim sav_val As String
-        Dim my_sting As StringBuilder
+        Dim my_string As StringBuilder
 
         ' The branch is written as "0" padded to 4, that is "0" followed by three spaces.
         mef_klon = "0"
 
-        my_ned_number = 0
+        poreden_nomer = 0
 
 
         Dim my_file_stream As New FileStream(my_file_name, FileMode.Create)
@@ -421,121 +421,121 @@ Partial Public Class dds_new
                 '-----------------------------------------------------217530--------------------
 
                 my_factura_number = reader.GetString(0)
-                my_date12 = reader.GetSqlDateTime(1).ToString()
-                my_3_ne_zero = reader.GetString(2)
+                my_doc_date = reader.GetSqlDateTime(1).ToString()
+                my_note = reader.GetString(2)
                 ' The id is padded to 10 here and widened to 15 when appended.
-                deanumber = reader.GetString(3).PadRight(10)
+                kontr_vat_number = reader.GetString(3).PadRight(10)
 
                 ' GetDecimal needs decimal or money columns. A NULL in any of these columns throws
                 ' for the whole file.
-                variable_type1 = reader.GetDecimal(4)
-                variable_type2 = reader.GetDecimal(5)
-                variable_type3 = reader.GetDecimal(6)
-                variable_type4 = reader.GetDecimal(7)
-                variable_type5 = reader.GetDecimal(8)
-                variable_type6 = reader.GetDecimal(9)
-                variable_type7 = reader.GetDecimal(10)
-                variable_type8 = reader.GetDecimal(11)
+                suma = reader.GetDecimal(4)
+                col01 = reader.GetDecimal(5)
+                col02 = reader.GetDecimal(6)
+                col03 = reader.GetDecimal(7)
+                col04 = reader.GetDecimal(8)
+                col05 = reader.GetDecimal(9)
+                col06 = reader.GetDecimal(10)
+                col07 = reader.GetDecimal(11)
 
                 ' GetSqlByte needs a tinyint column at position 20.
-                vid_pokupka17 = reader.GetSqlByte(20).value()
-                my_nalog_osn = reader.GetString(26)
-                my_ned_number = my_ned_number + 1
+                doc_kind = reader.GetSqlByte(20).value()
+                kontr_name = reader.GetString(26)
+                poreden_nomer = poreden_nomer + 1
 
                 ' Mapping of the row type: 4 becomes 1, 99 becomes 9, and any other value passes
                 ' through unchanged. The result is then left-padded to two digits, so 4 gives
                 ' "01", 99 gives "09" and 3 gives "03".
-                If vid_pokupka17 = 4 Then
-                    my_nomer_na_red = vid_pokupka17 - 3
-                ElseIf vid_pokupka17 = 99 Then
-                    my_nomer_na_red = 9
+                If doc_kind = 4 Then
+                    vid_red = doc_kind - 3
+                ElseIf doc_kind = 99 Then
+                    vid_red = 9
                 Else
-                    my_nomer_na_red = vid_pokupka17
+                    vid_red = doc_kind
                 End If
 
-                If deanumber = "" Then
-                    my_dea_val = " "
+                If kontr_vat_number = "" Then
+                    kontr_vat_val = " "
                 Else
-                    my_dea_val = deanumber
+                    kontr_vat_val = kontr_vat_number
                 End If
 
                 ' --------------------------------------------запълване имената
-                my_sting = New System.Text.StringBuilder("")
+                my_string = New System.Text.StringBuilder("")
 
                 'Номер на регистрация 13-27           
-                my_sting.Append(mef_vat_number.PadRight(15))
+                my_string.Append(mef_vat_number.PadRight(15))
                 'Година 28-31
                 sav_val = m_year.Text.PadLeft(4, "0")
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
                 ' Месец  32-33
                 sav_val = m_month.Text.PadLeft(2, "0")
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
                 'Клон   34-37
-                my_sting.AppendFormat(mef_klon.PadRight(4))
+                my_string.AppendFormat(mef_klon.PadRight(4))
 
                 'Поредеи номер 38-45
-                my_sting.AppendFormat(my_ned_number.ToString.PadLeft(15))
+                my_string.AppendFormat(poreden_nomer.ToString.PadLeft(15))
 
                 'Вид на ред  46-47
-                my_nomer_na_red = my_nomer_na_red.ToString.PadLeft(2, "0")
-                my_sting.Append(my_nomer_na_red)
+                vid_red = vid_red.ToString.PadLeft(2, "0")
+                my_string.Append(vid_red)
 
                 '49-68     Номер на документа
                 my_factura_number = my_factura_number.PadRight(20)
-                my_sting.Append(my_factura_number)
+                my_string.Append(my_factura_number)
 
                 ' 69-76 Дата документ
-                my_date12 = my_date12.Replace(".", "/")
+                my_doc_date = my_doc_date.Replace(".", "/")
 
                 ' Dots become slashes and only the first 10 characters are kept, which drops the
                 ' time part. For example, "05.03.2024 00:00:00" becomes "05/03/2024". This needs a
                 ' culture that prints a two-digit day and month first.
-                my_sting.Append(my_date12.Substring(0, 10))
+                my_string.Append(my_doc_date.Substring(0, 10))
 
                 'данъчен номер 77-91
-                my_sting.Append(my_dea_val.ToString.PadRight(15))
+                my_string.Append(kontr_vat_val.ToString.PadRight(15))
 
                 'Място на издаване 93-142
-                my_nalog_osn = my_nalog_osn.PadRight(50)
-                my_sting.Append(my_nalog_osn)
+                kontr_name = kontr_name.PadRight(50)
+                my_string.Append(kontr_name)
 
                 'ЕИК 143-172
-                my_3_ne_zero = my_3_ne_zero.PadRight(30)
-                my_sting.Append(my_3_ne_zero)
+                my_note = my_note.PadRight(30)
+                my_string.Append(my_note)
 
                 ' Цена енд изчисляване:
-                sav_val = variable_type2.ToString("###########0.00")
+                sav_val = col01.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type3.ToString("###########0.00")
+                sav_val = col02.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type4.ToString("###########0.00")
+                sav_val = col03.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type5.ToString("###########0.00")
+                sav_val = col04.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type6.ToString("###########0.00")
+                sav_val = col05.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type7.ToString("###########0.00")
+                sav_val = col06.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type8.ToString("###########0.00")
+                sav_val = col07.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
 
-                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
+                encodedChars = targetEncoding.GetBytes(my_string.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -547,7 +547,7 @@ Partial Public Class dds_new
             End While
             ' number_i is set only when rows exist. With no purchases the file is left empty and
             ' number_i keeps its default 0, which the declaration then reports.
-            number_i = my_ned_number
+            number_i = poreden_nomer
         End If
         my_binary_writer.Close()
         my_file_stream.Close()
@@ -558,7 +558,7 @@ Partial Public Class dds_new
 
     Private Function sell_dds()
         Dim m_my_sql_select As String
-        m_my_sql_select = "EXEC contir_dds_stored @s_date, @e_date, " + CType(1, String)
+        m_my_sql_select = "EXEC contir_dds_stored @s_date, @e_date, 1"
 
         Dim m_my_connection As SqlClient.SqlConnection
         Dim m_my_sql_comand As SqlClient.SqlCommand
@@ -572,41 +572,41 @@ Partial Public Class dds_new
 
         Dim my_file_name As String
         my_file_name = Server.MapPath("") & "\Files\PRODAGBI_" & mef_vat_number & ".TXT"
-        Dim my_nomer_na_red
-        Dim my_ned_number As Integer
-        Dim variable_type1 As Double
-        Dim variable_type2 As Double
-        Dim variable_type3 As Double
-        Dim variable_type4 As Double
-        Dim variable_type5 As Double
-        Dim variable_type6 As Double
-        Dim variable_type7 As Double
-        Dim variable_type8 As Double
-        Dim variable_type9 As Double
-        Dim variable_type10 As Double
-        Dim my_3_ne_zero
-        Dim my_date12
-        Dim my_fith_sum As Double
+        Dim vid_red
+        Dim poreden_nomer As Integer
+        Dim col01 As Double
+        Dim col02 As Double
+        Dim col03 As Double
+        Dim col04 As Double
+        Dim col05 As Double
+        Dim col06 As Double
+        Dim col07 As Double
+        Dim col08 As Double
+        Dim col09 As Double
+        Dim col10 As Double
+        Dim my_note
+        Dim my_doc_date
+        Dim col11 As Double
         Dim my_factura_number
-        Dim my_nalog_osn
+        Dim kontr_name
 
-        Dim myegnname
-        Dim my_dea_val
-        Dim vid_pokupka17
-        Dim sum_kolon_100 As Double
-        Dim sum_kolon_200 As Double
-        Dim my_sum_1_7 As Double
-        Dim my_sum_8_13 As Double
+        Dim kontr_vat_number
+        Dim kontr_vat_val
+        Dim doc_kind
+        Dim col12 As Double
+        Dim col13 As Double
+        Dim col14 As Double
+        Dim col15 As Double
         Dim my_sum_row_1_7 As Double
         Dim my_sum_row_8_13 As Double
         Dim my_empty_sum As Double
         Dim sav_val As String
-        Dim my_sting As StringBuilder
+        Dim my_string As StringBuilder
 
 
         mef_klon = "0"
 
-        my_ned_number = 0
+        poreden_nomer = 0
 
 
         Dim my_file_stream As New FileStream(my_file_name, FileMode.Create)
@@ -618,173 +618,173 @@ Partial Public Class dds_new
                 '-----------------------------------------------------217530--------------------
 
                 my_factura_number = reader.GetString(0)
-                my_date12 = reader.GetSqlDateTime(1).ToString()
-                my_3_ne_zero = reader.GetString(2)
-                myegnname = reader.GetString(3)
+                my_doc_date = reader.GetSqlDateTime(1).ToString()
+                my_note = reader.GetString(2)
+                kontr_vat_number = reader.GetString(3)
 
-                variable_type1 = reader.GetDecimal(5)  ' база не за кредит 23
-                variable_type2 = reader.GetDecimal(6) ' дан не за кредит 23
-                variable_type3 = reader.GetDecimal(7) ' вкл важно 23
-                variable_type4 = reader.GetDecimal(8) ' база глаза 20
-                variable_type5 = reader.GetDecimal(9) ' дан 20
-                variable_type6 = reader.GetDecimal(10) ' акцизз глава 20
-                variable_type7 = reader.GetDecimal(11) ' лимит 20
-                variable_type8 = reader.GetDecimal(12) ' акч глава 20
-                variable_type9 = reader.GetDecimal(13) ' ано глава 20
-                variable_type10 = reader.GetDecimal(14) ' остроф сделки
-                my_fith_sum = reader.GetDecimal(15)
-                sum_kolon_100 = reader.GetDecimal(16)
-                sum_kolon_200 = reader.GetDecimal(17)
-                my_sum_1_7 = reader.GetDecimal(18)
-                my_sum_8_13 = reader.GetDecimal(19)
+                col01 = reader.GetDecimal(5)  ' база не за кредит 23
+                col02 = reader.GetDecimal(6) ' дан не за кредит 23
+                col03 = reader.GetDecimal(7) ' вкл важно 23
+                col04 = reader.GetDecimal(8) ' база глаза 20
+                col05 = reader.GetDecimal(9) ' дан 20
+                col06 = reader.GetDecimal(10) ' акцизз глава 20
+                col07 = reader.GetDecimal(11) ' лимит 20
+                col08 = reader.GetDecimal(12) ' акч глава 20
+                col09 = reader.GetDecimal(13) ' ано глава 20
+                col10 = reader.GetDecimal(14) ' остроф сделки
+                col11 = reader.GetDecimal(15)
+                col12 = reader.GetDecimal(16)
+                col13 = reader.GetDecimal(17)
+                col14 = reader.GetDecimal(18)
+                col15 = reader.GetDecimal(19)
 
-                vid_pokupka17 = reader.GetSqlByte(20).value()
+                doc_kind = reader.GetSqlByte(20).value()
 
-                my_nalog_osn = reader.GetString(26)
-                ' Row total of the base columns. For example, with type1 = 100, type4 = 50 and all
+                kontr_name = reader.GetString(26)
+                ' Row total of the base columns. For example, with col01 = 100, col04 = 50 and all
                 ' others 0, this gives 150 and prints as "150.00" left-padded to 15.
-                my_sum_row_1_7 = variable_type1 + variable_type3 + variable_type4 + variable_type7 + variable_type9 + variable_type10 + my_fith_sum
+                my_sum_row_1_7 = col01 + col03 + col04 + col07 + col09 + col10 + col11
                 ' Row total of the tax columns 2, 5, 6 and 8.
-                my_sum_row_8_13 = variable_type2 + variable_type5 + variable_type6 + variable_type8
+                my_sum_row_8_13 = col02 + col05 + col06 + col08
 
-                my_ned_number = my_ned_number + 1
+                poreden_nomer = poreden_nomer + 1
 
                 ' Same mapping of the row type as in buy_dds: 4 becomes 1 and 99 becomes 9, then
                 ' it is padded to two digits.
-                If vid_pokupka17 = 4 Then
-                    my_nomer_na_red = vid_pokupka17 - 3
-                ElseIf vid_pokupka17 = 99 Then
-                    my_nomer_na_red = 9
+                If doc_kind = 4 Then
+                    vid_red = doc_kind - 3
+                ElseIf doc_kind = 99 Then
+                    vid_red = 9
                 Else
-                    my_nomer_na_red = vid_pokupka17
+                    vid_red = doc_kind
                 End If
 
-                If myegnname = "" Then
-                    my_dea_val = " "
+                If kontr_vat_number = "" Then
+                    kontr_vat_val = " "
                 Else
-                    my_dea_val = myegnname
+                    kontr_vat_val = kontr_vat_number
                 End If
 
                 ' --------------------------------------------запълване имената
-                my_sting = New System.Text.StringBuilder("")
+                my_string = New System.Text.StringBuilder("")
 
                 'Номер на регистрация 13-27           
-                my_sting.Append(mef_vat_number.PadRight(15))
+                my_string.Append(mef_vat_number.PadRight(15))
                 'Година 28-31
                 sav_val = m_year.Text.PadLeft(4, "0")
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
                 ' Месец  32-33
                 sav_val = m_month.Text.PadLeft(2, "0")
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
                 'Клон   34-37
-                my_sting.AppendFormat(mef_klon.PadRight(4))
+                my_string.AppendFormat(mef_klon.PadRight(4))
 
                 'Поредеи номер 38-45
-                my_sting.AppendFormat(my_ned_number.ToString.PadLeft(15))
+                my_string.AppendFormat(poreden_nomer.ToString.PadLeft(15))
 
                 'Вид на ред  46-47
-                my_nomer_na_red = my_nomer_na_red.ToString.PadLeft(2, "0")
-                my_sting.Append(my_nomer_na_red)
+                vid_red = vid_red.ToString.PadLeft(2, "0")
+                my_string.Append(vid_red)
 
                 '49-68     Номер на документа
                 my_factura_number = my_factura_number.PadRight(20)
-                my_sting.Append(my_factura_number)
+                my_string.Append(my_factura_number)
 
                 ' 69-76 Дата документ
-                my_date12 = my_date12.Replace(".", "/")
+                my_doc_date = my_doc_date.Replace(".", "/")
 
                 ' Same rule as the purchase file: only the 10-character date part is kept, with
                 ' slashes.
-                my_sting.Append(my_date12.Substring(0, 10))
+                my_string.Append(my_doc_date.Substring(0, 10))
 
                 'ik 78 - 94
-                my_sting.Append(my_dea_val.ToString.PadRight(15))
+                my_string.Append(kontr_vat_val.ToString.PadRight(15))
 
                 'Място на издаване 95-141
-                my_nalog_osn = my_nalog_osn.PadRight(50)
-                my_sting.Append(my_nalog_osn)
+                kontr_name = kontr_name.PadRight(50)
+                my_string.Append(kontr_name)
 
                 'ЕИК 142-171
-                my_3_ne_zero = my_3_ne_zero.PadRight(30)
-                my_sting.Append(my_3_ne_zero)
+                my_note = my_note.PadRight(30)
+                my_string.Append(my_note)
 
                 ' Сума на редове
                 sav_val = my_sum_row_1_7.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
                 sav_val = my_sum_row_8_13.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
 
                 'Цена енд изчисляване:
-                sav_val = variable_type1.ToString("###########0.00")
+                sav_val = col01.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type2.ToString("###########0.00")
+                sav_val = col02.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type3.ToString("###########0.00")
+                sav_val = col03.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type4.ToString("###########0.00")
+                sav_val = col04.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type5.ToString("###########0.00")
+                sav_val = col05.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type6.ToString("###########0.00")
+                sav_val = col06.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type7.ToString("###########0.00")
+                sav_val = col07.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
                 ' my_empty_sum is never assigned, so this column is always 0.00 padded to 15. The
                 ' following columns keep their place only because this one is present.
                 sav_val = my_empty_sum.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type8.ToString("###########0.00")
+                sav_val = col08.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type9.ToString("###########0.00")
+                sav_val = col09.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = variable_type10.ToString("###########0.00")
+                sav_val = col10.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = my_fith_sum.ToString("###########0.00")
+                sav_val = col11.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = sum_kolon_100.ToString("###########0.00")
+                sav_val = col12.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = sum_kolon_200.ToString("###########0.00")
+                sav_val = col13.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
-                sav_val = my_sum_1_7.ToString("###########0.00")
+                sav_val = col14.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_sting.Append(sav_val)
+                my_string.Append(sav_val)
 
 
-                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
+                encodedChars = targetEncoding.GetBytes(my_string.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -794,7 +794,7 @@ Partial Public Class dds_new
 
             End While
             ' As with number_i, an empty result leaves number_g at 0 and the sales file empty.
-            number_g = my_ned_number
+            number_g = poreden_nomer
         End If
         my_binary_writer.Close()
         my_file_stream.Close()
@@ -812,13 +812,13 @@ Partial Public Class dds_new
         Dim m_my_sql_select As String
 
         m_my_sql_select = _
-            "EXEC contir_dds_stored_vies_sum @s_date, @e_date, " + CType(1, String)
+            "EXEC contir_dds_stored_vies_sum @s_date, @e_date, 1"
 
-        Dim my_sting As StringBuilder
+        Dim my_string As StringBuilder
         Dim m_my_sql_comand As SqlClient.SqlCommand
         Dim m_my_connection As SqlClient.SqlConnection
         Dim reader As SqlClient.SqlDataReader
-        Dim my_tax_number, my_date12, my_name, my_contact As Object
+        Dim my_tax_number, my_doc_date, my_name, my_contact As Object
         Dim my_count As Integer
 
 
@@ -832,7 +832,7 @@ Partial Public Class dds_new
         ' Read is called before HasRows is checked. HasRows still reports whether the result had
         ' any rows, and a first column of NULL leaves the file empty.
         reader.Read()
-        my_sting = New System.Text.StringBuilder("")
+        my_string = New System.Text.StringBuilder("")
         If reader.HasRows Then
             If Not IsDBNull(reader(0)) Then
                 Dim total_0, total_1, total_2, total_3
@@ -865,13 +865,13 @@ Partial Public Class dds_new
 
 
 
-                my_sting.Append("VHR;")
+                my_string.Append("VHR;")
                 ' The month and year are zero-padded, so a month of "3" gives "03" followed by "/"
                 ' and the four-digit year.
-                my_sting.Append(m_month.Text.PadLeft(2, "0") + "/" + m_year.Text.PadLeft(4, "0") + ";")
-                my_sting.Append(total_2.ToString)
+                my_string.Append(m_month.Text.PadLeft(2, "0") + "/" + m_year.Text.PadLeft(4, "0") + ";")
+                my_string.Append(total_2.ToString)
 
-                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
+                encodedChars = targetEncoding.GetBytes(my_string.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -879,12 +879,12 @@ Partial Public Class dds_new
                 encodedChars = targetEncoding.GetBytes(vbLf)
                 my_binary_writer.Write(encodedChars)
                 '*******************************************************
-                my_sting = New System.Text.StringBuilder("")
-                my_sting.Append("VDR;")
-                my_sting.Append(my_mult_address_cont + ";" + my_mult_phone_cont + ";" + my_mult_city + ";" + my_mult_contact + ";")
-                my_sting.Append(my_mult_name + ";" + my_hold)
+                my_string = New System.Text.StringBuilder("")
+                my_string.Append("VDR;")
+                my_string.Append(my_mult_address_cont + ";" + my_mult_phone_cont + ";" + my_mult_city + ";" + my_mult_contact + ";")
+                my_string.Append(my_mult_name + ";" + my_hold)
 
-                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
+                encodedChars = targetEncoding.GetBytes(my_string.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -892,13 +892,13 @@ Partial Public Class dds_new
                 encodedChars = targetEncoding.GetBytes(vbLf)
                 my_binary_writer.Write(encodedChars)
                 '*******************************************************
-                my_sting = New System.Text.StringBuilder("")
-                my_sting.Append("VTR;")
-                my_sting.Append(my_mult_tax_number + ";" + my_decl_tax_number + ";")
-                my_sting.Append(my_mult_city + " " + my_mult_contact + " " + my_mult_name)
-                my_sting.Append(";" + my_hold)
+                my_string = New System.Text.StringBuilder("")
+                my_string.Append("VTR;")
+                my_string.Append(my_mult_tax_number + ";" + my_decl_tax_number + ";")
+                my_string.Append(my_mult_city + " " + my_mult_contact + " " + my_mult_name)
+                my_string.Append(";" + my_hold)
 
-                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
+                encodedChars = targetEncoding.GetBytes(my_string.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -906,10 +906,10 @@ Partial Public Class dds_new
                 encodedChars = targetEncoding.GetBytes(vbLf)
                 my_binary_writer.Write(encodedChars)
                 '*******************************************************
-                my_sting = New System.Text.StringBuilder("")
-                my_sting.Append("TTR;" + total_0.ToString + ";" + total_1.ToString)
+                my_string = New System.Text.StringBuilder("")
+                my_string.Append("TTR;" + total_0.ToString + ";" + total_1.ToString)
 
-                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
+                encodedChars = targetEncoding.GetBytes(my_string.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -922,7 +922,7 @@ Partial Public Class dds_new
                 ' connection. The same command object is reused with new text, and it keeps its
                 ' @s_date and @e_date parameters.
                 m_my_sql_select = _
-                   "EXEC contir_dds_stored_vies @s_date, @e_date, " + CType(1, String)
+                   "EXEC contir_dds_stored_vies @s_date, @e_date, 1"
                 m_my_sql_comand.CommandText = m_my_sql_select
                 ' The connection must be opened again here; ExecuteReader on a closed connection
                 ' throws.
@@ -933,15 +933,15 @@ Partial Public Class dds_new
                 my_count = 1
                 While reader.Read()
                     my_tax_number = reader.GetString(0)
-                    my_date12 = reader.GetSqlDateTime(1)
+                    my_doc_date = reader.GetSqlDateTime(1)
                     my_name = reader.GetString(2)
                     my_contact = reader.GetString(3)
 
-                    my_sting = New System.Text.StringBuilder("")
-                    my_sting.Append("VIR;" + my_count.ToString + ";" + my_tax_number + ";" + my_date12.ToString + ";" + my_name.ToString + ";" + _
+                    my_string = New System.Text.StringBuilder("")
+                    my_string.Append("VIR;" + my_count.ToString + ";" + my_tax_number + ";" + my_doc_date.ToString + ";" + my_name.ToString + ";" + _
                                     my_contact.ToString + ";" + "")
 
-                    encodedChars = targetEncoding.GetBytes(my_sting.ToString)
+                    encodedChars = targetEncoding.GetBytes(my_string.ToString)
                     encodedChars = altaNo.utility.strdos(encodedChars)
                     my_binary_writer.Write(encodedChars)
                     encodedChars = targetEncoding.GetBytes(vbCr)
@@ -997,26 +997,26 @@ Partial Public Class dds_new
         e_d = DateAdd("d", -1, e_d)
         e_date = CType(e_d, String)
 
-        Dim my_source_sql
+        Dim report_url
         If RadioButtonList1.SelectedIndex = 0 Then
-            my_source_sql = "http://" + altaNo.auto_sub.db_Reportserver + "/Pages/ReportViewer.aspx?/velroLorReports/dds_buy&server=" + _
+            report_url = "http://" + altaNo.auto_sub.db_Reportserver + "/Pages/ReportViewer.aspx?/velroLorReports/dds_buy&server=" + _
                  altaNo.auto_sub.db_server + "&database=" + altaNo.auto_sub.db_database + _
                 "&p1=" + s_date + "&p2=" + e_date
         ElseIf RadioButtonList1.SelectedIndex = 1 Then
-            my_source_sql = "http://" + altaNo.auto_sub.db_Reportserver + "/Pages/ReportViewer.aspx?/velroLorReports/dds_sell&server=" + _
+            report_url = "http://" + altaNo.auto_sub.db_Reportserver + "/Pages/ReportViewer.aspx?/velroLorReports/dds_sell&server=" + _
                altaNo.auto_sub.db_server + "&database=" + altaNo.auto_sub.db_database + _
                "&p1=" + s_date + "&p2=" + e_date
         ElseIf RadioButtonList1.SelectedIndex = 2 Then
-            my_source_sql = "http://" + altaNo.auto_sub.db_Reportserver + "/Pages/ReportViewer.aspx?/velroLorReports/dds_dec&server=" + _
+            report_url = "http://" + altaNo.auto_sub.db_Reportserver + "/Pages/ReportViewer.aspx?/velroLorReports/dds_dec&server=" + _
                altaNo.auto_sub.db_server + "&database=" + altaNo.auto_sub.db_database + _
                "&p1=" + s_date + "&p2=" + e_date
-            my_source_sql = my_source_sql + _
+            report_url = report_url + _
                 "&p33=" + cell73.Text + "&p70=" + cell70.Text + _
                 "&p71=" + cell71.Text + "&p80=" + cell80.Text + _
                 "&p81=" + cell81.Text + "&p82=" + cell82.Text
         End If
 
-        Response.Redirect(my_source_sql)
+        Response.Redirect(report_url)
 
     End Sub
 End Class

@@ -1,7 +1,7 @@
 Partial Public Class spr_chron_day
     Inherits System.Web.UI.Page
 
-    Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not Page.IsPostBack Then
 
             start_date.Text = Session("c_date1")
@@ -15,9 +15,6 @@ Partial Public Class spr_chron_day
 
         End If
 
-        Dim db_u As Object
-
-        db_u = altaNo.auto_sub.ConnectionString
         If Not (IsPostBack) Then
 
             CheckBox_mat.Checked = False
@@ -33,10 +30,6 @@ Partial Public Class spr_chron_day
         Session("p2") = end_date.Text
         Session("p3") = DropDownList1.SelectedValue
         Session("p4") = CheckBox_mat.Checked
-
-        Dim db_u As Object
-
-        db_u = ""
 
         Response.Redirect("Reports_build/chron_day_table.aspx")
 
@@ -55,7 +48,6 @@ Partial Public Class spr_chron_day
         url = url & "&p3=" & DropDownList1.SelectedValue
 
 
-        Response.Redirect(url)
         Response.Redirect(url)
     End Sub
 
