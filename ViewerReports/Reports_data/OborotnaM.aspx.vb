@@ -4,14 +4,14 @@ Public Class Reports_data_OborotnaM
     Inherits System.Web.UI.Page
 
     Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim par As Object
+        Dim report_name As String
         ' The whole query string, without its question mark, is used as the report name.
-        par = Request.QueryString.ToString
-        Dim uriCrit As New Uri("http://" & altaNo.auto_sub.db_Reportserver)
+        report_name = Request.QueryString.ToString
+        Dim server_url As New Uri("http://" & altaNo.auto_sub.db_Reportserver)
         If Not Page.IsPostBack Then
-            ReportViewer1.ServerReport.ReportServerUrl = uriCrit
-            If IsInReportFolder(CStr(par)) Then
-                ReportViewer1.ServerReport.ReportPath = "/velroLorReports/" + CStr(par)
+            ReportViewer1.ServerReport.ReportServerUrl = server_url
+            If IsInReportFolder(report_name) Then
+                ReportViewer1.ServerReport.ReportPath = "/velroLorReports/" + report_name
             End If
         End If
     End Sub
