@@ -9,12 +9,12 @@ Partial Class Nomenkalturi_accounts_partidi
 
         ' First load only; view state keeps the label text for later inserts.
         If Not IsPostBack Then
-            Dim s
-            s = Request.QueryString.ToString
+            Dim query As String
+            query = Request.QueryString.ToString
             ' Relies on parameter order and 3-character values: account=401&sub_account=002 gives
             ' 401 at position 9 and 002 at 25.
-            account.Text = Mid(s, 9, 3)
-            sub_account.Text = Mid(s, 25, 3)
+            account.Text = Mid(query, 9, 3)
+            sub_account.Text = Mid(query, 25, 3)
 
         End If
 
