@@ -3,7 +3,6 @@ Imports System.Web.UI.WebControls
 Imports Microsoft.VisualBasic.CallType
 Imports System.Math
 Imports altaNo
-Imports Convert = System.Convert
 
 
 Partial Class Reports_build_chron_day_table
@@ -47,10 +46,10 @@ Partial Class Reports_build_chron_day_table
 
             ' A NULL column yields an empty string, which CDbl rejects; parsing follows the thread
             ' culture's decimal separator.
-            debit_sum = Convert.ToDouble(debit_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "debit").ToString)
-            kredit_sum = Convert.ToDouble(kredit_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "kredit").ToString)
-            debit_mat_sum = Convert.ToDouble(debit_mat_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "debit_mat").ToString)
-            kredit_mat_sum = Convert.ToDouble(kredit_mat_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "kredit_mat").ToString)
+            debit_sum = debit_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "debit").ToString)
+            kredit_sum = kredit_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "kredit").ToString)
+            debit_mat_sum = debit_mat_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "debit_mat").ToString)
+            kredit_mat_sum = kredit_mat_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "kredit_mat").ToString)
 
             ' The row template must hold all four labels, else FindControl returns Nothing and
             ' setting Visible throws.

@@ -5,7 +5,6 @@ Imports System.Globalization
 Imports System.Threading
 Imports System.Math
 Imports altaNo
-Imports Convert = System.Convert
 
 Partial Class Reports_build_dds_sell
     Inherits System.Web.UI.Page
@@ -30,13 +29,13 @@ Partial Class Reports_build_dds_sell
 
             ' The culture must be set first, because CDate below parses this text with it.
             data1.Text = compose_date("01", Session("m_month"), Session("m_year"))
-            Dim data2X As Object = CDate(data1.Text)
+            Dim first_day As Object = CDate(data1.Text)
             ' The next month's first day minus one day is this month's last, e.g. 01.04 to 01.05
             ' to 30.04; a leap-year February ends on the 29th.
-            Dim data3X As Object = DateAdd("m", 1, data2X)
-            data3X = DateAdd("d", -1, data3X)
+            Dim last_day As Object = DateAdd("m", 1, first_day)
+            last_day = DateAdd("d", -1, last_day)
 
-            data2.Text = data3X
+            data2.Text = last_day
         End If
 
     End Sub
@@ -87,26 +86,26 @@ Partial Class Reports_build_dds_sell
 
             ' Reparses the rounded cell text, so grand totals sum rounded rows: two rows of 0.333
             ' show 0.33 each and total 0.66, not 0.67. Must follow the cell assignments above.
-            total_suma = Convert.ToDouble(total_suma) + CDbl(e.Row.Cells(2).Text)
-            total_dds = Convert.ToDouble(total_dds) + CDbl(e.Row.Cells(3).Text)
+            total_suma = total_suma + CDbl(e.Row.Cells(2).Text)
+            total_dds = total_dds + CDbl(e.Row.Cells(3).Text)
 
             ' Unlike Val, CDbl rejects the empty string a NULL value gives, so col01 to col15 must
             ' be non-null; these sums use unrounded values.
-            col01_sum = Convert.ToDouble(col01_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col01").ToString)
-            col02_sum = Convert.ToDouble(col02_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col02").ToString)
-            col03_sum = Convert.ToDouble(col03_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col03").ToString)
-            col04_sum = Convert.ToDouble(col04_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col04").ToString)
-            col05_sum = Convert.ToDouble(col05_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col05").ToString)
-            col06_sum = Convert.ToDouble(col06_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col06").ToString)
-            col07_sum = Convert.ToDouble(col07_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col07").ToString)
-            col08_sum = Convert.ToDouble(col08_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col08").ToString)
-            col09_sum = Convert.ToDouble(col09_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col09").ToString)
-            col10_sum = Convert.ToDouble(col10_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col10").ToString)
-            col11_sum = Convert.ToDouble(col11_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col11").ToString)
-            col12_sum = Convert.ToDouble(col12_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col12").ToString)
-            col13_sum = Convert.ToDouble(col13_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col13").ToString)
-            col14_sum = Convert.ToDouble(col14_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col14").ToString)
-            col15_sum = Convert.ToDouble(col15_sum) + CDbl(DataBinder.Eval(e.Row.DataItem, "col15").ToString)
+            col01_sum = col01_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col01").ToString)
+            col02_sum = col02_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col02").ToString)
+            col03_sum = col03_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col03").ToString)
+            col04_sum = col04_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col04").ToString)
+            col05_sum = col05_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col05").ToString)
+            col06_sum = col06_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col06").ToString)
+            col07_sum = col07_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col07").ToString)
+            col08_sum = col08_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col08").ToString)
+            col09_sum = col09_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col09").ToString)
+            col10_sum = col10_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col10").ToString)
+            col11_sum = col11_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col11").ToString)
+            col12_sum = col12_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col12").ToString)
+            col13_sum = col13_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col13").ToString)
+            col14_sum = col14_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col14").ToString)
+            col15_sum = col15_sum + CDbl(DataBinder.Eval(e.Row.DataItem, "col15").ToString)
 
         ElseIf e.Row.RowType = DataControlRowType.Footer Then
 
