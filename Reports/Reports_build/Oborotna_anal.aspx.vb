@@ -37,7 +37,6 @@ Public Class Reports_build_Oborotna_anal
     Dim debit_mat_e_sum As Decimal = 0
     Dim kredit_mat_e_sum As Decimal = 0
 
-    Dim quantityTotal As Integer = 0
 
     Protected ReadOnly Property Profile() As Global.System.Web.Profile.DefaultProfile
         Get
@@ -125,10 +124,6 @@ Public Class Reports_build_Oborotna_anal
             CType(e.Row.FindControl("Label_ok"), Label).Text = kredit2_sum.ToString("f")
             CType(e.Row.FindControl("Label_ok_m"), Label).Text = kredit2_mat_sum.ToString("f")
             CType(e.Row.FindControl("Label_ok_m"), Label).Visible = CheckBox_mat.Checked
-
-            CType(e.Row.FindControl("Label_kd"), Label).Text = kredit2_sum.ToString("f")
-            CType(e.Row.FindControl("Label_kd_m"), Label).Text = kredit2_mat_sum.ToString("f")
-            CType(e.Row.FindControl("Label_kd_m"), Label).Visible = CheckBox_mat.Checked
 
             CType(e.Row.FindControl("Label_kd"), Label).Text = debit_e_sum.ToString("f")
             CType(e.Row.FindControl("Label_kd_m"), Label).Text = debit_mat_e_sum.ToString("f")

@@ -35,7 +35,6 @@ Public Class Reports_build_Oborotna_anal40
     Private debit_mat_e_sum As Decimal = 0
     Private kredit_mat_e_sum As Decimal = 0
 
-    Private quantityTotal As Int32 = 0
 
     Protected Shadows ReadOnly Property Profile() As Global.System.Web.Profile.DefaultProfile
         Get
@@ -102,24 +101,24 @@ Public Class Reports_build_Oborotna_anal40
 
             ' FindControl returns Nothing when a label is missing from the row template, and
             ' setting Visible on it then throws. All six material labels must exist.
-            Dim CheckBox_debit_s_mat As Object = CType(e.Row.FindControl("Label_debit_s_mat"), Label)
-            CheckBox_debit_s_mat.Visible = CheckBox_mat.Checked
-            Dim CheckBox_kredit_s_mat As Object = CType(e.Row.FindControl("Label_kredit_s_mat"), Label)
-            CheckBox_kredit_s_mat.Visible = CheckBox_mat.Checked
-            Dim CheckBox_debit2_mat As Object = CType(e.Row.FindControl("Label_debit2_mat"), Label)
-            CheckBox_debit2_mat.Visible = CheckBox_mat.Checked
-            Dim CheckBox_kredit2_mat As Object = CType(e.Row.FindControl("Label_kredit2_mat"), Label)
-            CheckBox_kredit2_mat.Visible = CheckBox_mat.Checked
-            Dim CheckBox_debit_e_mat As Object = CType(e.Row.FindControl("Label_debit_e_mat"), Label)
-            CheckBox_debit_e_mat.Visible = CheckBox_mat.Checked
-            Dim CheckBox_kredit_e_mat As Object = CType(e.Row.FindControl("Label_kredit_e_mat"), Label)
-            CheckBox_kredit_e_mat.Visible = CheckBox_mat.Checked
+            Dim label_debit_s_mat As Label = CType(e.Row.FindControl("Label_debit_s_mat"), Label)
+            label_debit_s_mat.Visible = CheckBox_mat.Checked
+            Dim label_kredit_s_mat As Label = CType(e.Row.FindControl("Label_kredit_s_mat"), Label)
+            label_kredit_s_mat.Visible = CheckBox_mat.Checked
+            Dim label_debit2_mat As Label = CType(e.Row.FindControl("Label_debit2_mat"), Label)
+            label_debit2_mat.Visible = CheckBox_mat.Checked
+            Dim label_kredit2_mat As Label = CType(e.Row.FindControl("Label_kredit2_mat"), Label)
+            label_kredit2_mat.Visible = CheckBox_mat.Checked
+            Dim label_debit_e_mat As Label = CType(e.Row.FindControl("Label_debit_e_mat"), Label)
+            label_debit_e_mat.Visible = CheckBox_mat.Checked
+            Dim label_kredit_e_mat As Label = CType(e.Row.FindControl("Label_kredit_e_mat"), Label)
+            label_kredit_e_mat.Visible = CheckBox_mat.Checked
 
         ElseIf e.Row.RowType = DataControlRowType.Footer Then
 
             ' The footer template must contain every label looked up here. A missing one throws on
             ' the next line.
-            Dim temp_label As Object = CType(e.Row.FindControl("Label_sum"), Label)
+            Dim temp_label As Label = CType(e.Row.FindControl("Label_sum"), Label)
             temp_label.Text = "Общо:"
 
             temp_label = CType(e.Row.FindControl("Label_sum_mat"), Label)
@@ -148,12 +147,6 @@ Public Class Reports_build_Oborotna_anal40
             temp_label = CType(e.Row.FindControl("Label_ok"), Label)
             temp_label.Text = kredit2_sum.ToString("f")
             temp_label = CType(e.Row.FindControl("Label_ok_m"), Label)
-            temp_label.Text = kredit2_mat_sum.ToString("f")
-            temp_label.Visible = CheckBox_mat.Checked
-
-            temp_label = CType(e.Row.FindControl("Label_kd"), Label)
-            temp_label.Text = kredit2_sum.ToString("f")
-            temp_label = CType(e.Row.FindControl("Label_kd_m"), Label)
             temp_label.Text = kredit2_mat_sum.ToString("f")
             temp_label.Visible = CheckBox_mat.Checked
 

@@ -27,7 +27,7 @@ Partial Class Reports_build_contir_chronshort
                 e.Row.Cells(0).Text = (e.Row.RowIndex + 1)
                 suma_sum += System.Web.UI.DataBinder.Eval(e.Row.DataItem, "suma").ToString
             Case DataControlRowType.Footer
-                e.Row.Cells(1).Text = ("Общо:")
+                e.Row.Cells(1).Text = "Общо:"
                 e.Row.Cells(5).Text = suma_sum.ToString("f")
                 e.Row.Cells(5).HorizontalAlign = HorizontalAlign.Right
         End Select

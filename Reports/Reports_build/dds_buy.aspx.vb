@@ -32,10 +32,10 @@ Partial Class Reports_build_dds_buy
             data1.Text = altaNo.utility.compose_date("01", Session("m_month"), Session("m_year"))
             ' One month after day 1, minus one day, gives the month's last day. For February that
             ' is 28 or 29.
-            Dim d1 As Object = DateAdd("m", 1, CDate(data1.Text))
-            d1 = DateAdd("d", -1, d1)
+            Dim last_day As Object = DateAdd("m", 1, CDate(data1.Text))
+            last_day = DateAdd("d", -1, last_day)
             ' The Date converts to text through the short date pattern set above.
-            data2.Text = d1
+            data2.Text = last_day
         End If
 
 

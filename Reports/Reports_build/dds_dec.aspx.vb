@@ -6,14 +6,14 @@ Partial Class Reports_build_dec_dds
     Inherits System.Web.UI.Page
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim con
-        con = "exec contir_dds_stored_decl @p1,@p2,@p3"
+        Dim select_sql As String
+        select_sql = "exec contir_dds_stored_decl @p1,@p2,@p3"
         If SqlDataSource1.SelectParameters("p3") Is Nothing Then
             SqlDataSource1.SelectParameters.Add("p3", Session("l_73").ToString)
         Else
             SqlDataSource1.SelectParameters("p3").DefaultValue = Session("l_73").ToString
         End If
-        SqlDataSource1.SelectCommand = con
+        SqlDataSource1.SelectCommand = select_sql
         Me.SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString
 
         If Not IsPostBack Then
@@ -36,11 +36,11 @@ Partial Class Reports_build_dec_dds
 
             data1.Text = altaNo.utility.compose_date("01", Session("m_month"), Session("m_year"))
 
-            Dim data22
-            Dim d As Object = CType(data1.Text, Date)
-            data22 = DateAdd("m", 1, d)
-            data22 = DateAdd("d", -1, data22)
-            data2.Text = data22
+            Dim last_day
+            Dim first_day As Object = CType(data1.Text, Date)
+            last_day = DateAdd("m", 1, first_day)
+            last_day = DateAdd("d", -1, last_day)
+            data2.Text = last_day
 
         End If
 

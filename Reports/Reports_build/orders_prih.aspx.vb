@@ -9,9 +9,9 @@ Partial Class Reports_build_orders_prih
         Me.SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString
         Me.SqlDataSource2.ConnectionString = altaNo.auto_sub.ConnectionString
         If Not IsPostBack Then
-            Dim s
-            s = Request.QueryString.ToString()
-            Me.order_id.Text = Mid(s, 10)
+            Dim query As String
+            query = Request.QueryString.ToString()
+            Me.order_id.Text = Mid(query, 10)
 
         End If
 

@@ -15,11 +15,9 @@ Partial Class Reports_data_OborotnaD
     Private kredit2_sum As Decimal = 0
     Private debit_e_sum As Decimal = 0
     Private kredit_e_sum As Decimal = 0
-    Private quantityTotal As Integer = 0
 
 
-    Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load, Me.Load
-        SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString
+    Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         SqlDataSource1.ConnectionString = altaNo.auto_sub.ConnectionString
 
         ' Session values p1 and p2 fill the period labels. A missing key leaves the label empty.
