@@ -13,7 +13,7 @@ Partial Class contir_filter_new
     Inherits System.Web.UI.Page
 
 
-    Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load, Me.Load
+    Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
         ' Culture is set per request before any date or number becomes text. Decimals use ".",
         ' there is no thousands separator, and the "/" in the date pattern prints as ".".

@@ -43,12 +43,6 @@ Partial Class contir_form_new
 
     Protected Sub Form_contir_DataBound(ByVal sender As Object, ByVal e As System.EventArgs) Handles Form_contir.DataBound
 
-        Dim DeclarationDropDown As DropDownList = Form_contir.FindControl("DropDownListDoc_id")
-
-        If Form_contir.CurrentMode = FormViewMode.Edit Then
-
-        End If
-
     End Sub
 
     Protected Sub Form_contir_ItemCommand(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.FormViewCommandEventArgs) Handles Form_contir.ItemCommand
@@ -110,7 +104,7 @@ Partial Class contir_form_new
             Dim Dds_akciz As Decimal = e.NewValues("dds_akciz")
             Dim Dds_basep As Decimal = e.NewValues("dds_basep")
             Dim Dds_base As Decimal = e.NewValues("dds_base")
-            Dim Derror As Boolean = cont_checkbox.oschet(auto_sub.f_flag_400, auto_sub.f_flag_order, auto_sub.f_flag_611,
+            Dim rejected As Boolean = cont_checkbox.oschet(auto_sub.f_flag_400, auto_sub.f_flag_order, auto_sub.f_flag_611,
                                            auto_sub.f_flag_lang, e.NewValues("doc_id"),
                                            auto_sub.myguid, e.NewValues("doc_nom"),
                                            e.NewValues("doc_date"), e.NewValues("order_id"), e.NewValues("tax_number"),
@@ -118,7 +112,7 @@ Partial Class contir_form_new
                                            Dds_basep, Dds_base,
                                            e.NewValues("flag_dk"), e.NewValues("a_account"), e.NewValues("dma_part"),
                                            e.NewValues("val_id"), M_status, e.NewValues("flag_auto"))
-            e.Cancel = Derror
+            e.Cancel = rejected
             e.NewValues("suma") = Suma_all
             e.NewValues("dds_suma") = Dds_suma
             e.NewValues("dds_akciz") = Dds_akciz
@@ -132,13 +126,13 @@ Partial Class contir_form_new
 
     Protected Sub Form_contir_ItemUpdated(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.FormViewUpdatedEventArgs) Handles Form_contir.ItemUpdated
 
-        Dim InstrPosition As Integer
-        Dim InstrPosition1 As Integer
+        Dim colon_pos As Integer
+        Dim bang_pos As Integer
 
-        InstrPosition = InStr(1, auto_sub.message_text, ":", CompareMethod.Binary)
-        InstrPosition1 = InStr(1, auto_sub.message_text, "!", CompareMethod.Binary)
-        If ((InstrPosition = 0 Or InstrPosition1 = 0) = False) And (InstrPosition1 > InstrPosition) Then
-            MessageLabel.Text = Mid(auto_sub.message_text, InstrPosition, InstrPosition1 - InstrPosition + 1)
+        colon_pos = InStr(1, auto_sub.message_text, ":", CompareMethod.Binary)
+        bang_pos = InStr(1, auto_sub.message_text, "!", CompareMethod.Binary)
+        If ((colon_pos = 0 Or bang_pos = 0) = False) And (bang_pos > colon_pos) Then
+            MessageLabel.Text = Mid(auto_sub.message_text, colon_pos, bang_pos - colon_pos + 1)
         Else
             MessageLabel.Text += auto_sub.message_text
         End If
@@ -163,8 +157,6 @@ Partial Class contir_form_new
         auto_sub.p1_id_old = CType(GridViewContir.Rows(e.NewEditIndex).FindControl("label_AH1"), Label).Text
         auto_sub.p2_id_old = CType(GridViewContir.Rows(e.NewEditIndex).FindControl("label_AH2"), Label).Text
         auto_sub.p3_id_old = CType(GridViewContir.Rows(e.NewEditIndex).FindControl("label_AH3"), Label).Text
-
-        Dim p1_id_old_cho = auto_sub.p1_id_old
 
         Session("account") = auto_sub.account_old.Substring(0, 3)
         Session("sub_account") = auto_sub.account_old.Substring(3, 3)
@@ -240,7 +232,7 @@ Partial Class contir_form_new
         desd = CType(Form_contir.FindControl("desdLabel"), Label).Text
         suma = CType(Form_contir.FindControl("sumaLabel"), Label).Text
         Dim M_status
-        Dim s_ok = cont_subroutine.auto_cont(f1, desd, suma, myguid, M_status)
+        cont_subroutine.auto_cont(f1, desd, suma, myguid, M_status)
         MessageLabel.Text = M_status
         GridViewContir.DataBind()
     End Sub
@@ -318,7 +310,7 @@ Partial Class contir_form_new
     Protected Sub GridViewContir_RowUpdating(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewUpdateEventArgs) Handles GridViewContir.RowUpdating
 
 
-        Dim k_kredit = e.NewValues("kredit")
+        Dim key
         Dim common_fixing As Object = Form_contir.FindControl("fixingLabel")
         If common_fixing Is Nothing Then
             common_fixing = CType(Form_contir.FindControl("textbox3"), TextBox).Text
@@ -332,31 +324,30 @@ Partial Class contir_form_new
         If e.NewValues("debit") = "$" Then
             e.NewValues("debit") = Math.Round((common_fixing * e.NewValues("debit_mat")), 2)
         End If
-        Dim dValue As DictionaryEntry
-        Dim aDict(e.NewValues.Count - 1) As DictionaryEntry
-        k_kredit = e.NewValues.Count
-        e.NewValues.CopyTo(aDict, (0))
+        Dim entry As DictionaryEntry
+        Dim entries(e.NewValues.Count - 1) As DictionaryEntry
+        e.NewValues.CopyTo(entries, 0)
         Dim account, p1_id, p2_id, p3_id, debit, kredit, debit_mat, kredit_mat, uniq_part
-        For Each dValue In aDict
-            k_kredit = dValue.Key
-            If (k_kredit = "account") Then
-                account = dValue.Value
-            ElseIf (k_kredit = "p1_id") Then
-                p1_id = dValue.Value
-            ElseIf (k_kredit = "p2_id") Then
-                p2_id = dValue.Value
-            ElseIf (k_kredit = "p3_id") Then
-                p3_id = dValue.Value
-            ElseIf (k_kredit = "debit") Then
-                debit = dValue.Value
-            ElseIf (k_kredit = "kredit") Then
-                kredit = dValue.Value
-            ElseIf (k_kredit = "debit_mat") Then
-                debit_mat = dValue.Value
-            ElseIf (k_kredit = "kredit_mat") Then
-                kredit_mat = dValue.Value
-            ElseIf (k_kredit = "uniq_part") Then
-                uniq_part = dValue.Value
+        For Each entry In entries
+            key = entry.Key
+            If (key = "account") Then
+                account = entry.Value
+            ElseIf (key = "p1_id") Then
+                p1_id = entry.Value
+            ElseIf (key = "p2_id") Then
+                p2_id = entry.Value
+            ElseIf (key = "p3_id") Then
+                p3_id = entry.Value
+            ElseIf (key = "debit") Then
+                debit = entry.Value
+            ElseIf (key = "kredit") Then
+                kredit = entry.Value
+            ElseIf (key = "debit_mat") Then
+                debit_mat = entry.Value
+            ElseIf (key = "kredit_mat") Then
+                kredit_mat = entry.Value
+            ElseIf (key = "uniq_part") Then
+                uniq_part = entry.Value
             End If
         Next
 
@@ -375,24 +366,24 @@ Partial Class contir_form_new
 
     Protected Sub GridViewContir_RowCommand(ByVal sender As Object, ByVal e As System.Web.UI.WebControls.GridViewCommandEventArgs) Handles GridViewContir.RowCommand
 
-        Dim ok, account, sub_account, row_index, uniq_chron, uniq_part, x_tax_number, source
+        Dim account_label, account, sub_account, row_index, uniq_chron, uniq_part, tax_number, source
         Select Case e.CommandName
             Case "sdelka"
                 row_index = CInt(e.CommandArgument.ToString())
                 Dim row As GridViewRow = GridViewContir.Rows(row_index)
                 uniq_chron = GridViewContir.DataKeys(row_index).Value.ToString
-                ok = row.FindControl("label_account")
-                If ok Is Nothing Then
+                account_label = row.FindControl("label_account")
+                If account_label Is Nothing Then
                     MessageLabel.Text = "Излезте от режим на редактиране и тогава натиснете този бутон!"
                 Else
                     account = Mid(CType(row.FindControl("label_account"), Label).Text, 1, 3)
                     sub_account = Mid(CType(row.FindControl("label_account"), Label).Text, 4, 3)
                     uniq_part = CType(row.FindControl("label_uniq_part"), Label).Text
 
-                    x_tax_number = auto_sub.find_uniq_tax_number(Session("uniq_cont").ToString)
+                    tax_number = auto_sub.find_uniq_tax_number(Session("uniq_cont").ToString)
                     source = "contir_chron_40_sdelka.aspx?m_uniq_part=" + uniq_part
                     source += "&m_uniq_chro=" + uniq_chron
-                    source += "&tax_number=" + x_tax_number + "&account=" + account + "&sub_account=" + sub_account
+                    source += "&tax_number=" + tax_number + "&account=" + account + "&sub_account=" + sub_account
                     Server.Transfer(source)
                     MessageLabel.Text = ""
                 End If
