@@ -105,12 +105,10 @@ Public Class ChronsComponent
 
         ' The result is stored in auto_sub.mypart, and the calls below read it back from there.
         altaNo.auto_sub.mypart = altaNo.auto_sub.find_uniq_part_like(Chron.account, Chron.p1_id, Chron.p2_id, Chron.p3_id)
-        Dim tmp As Object = altaNo.auto_sub.mypart.ToString
         ' No match for the full breakdown gives Guid.Empty, so the lookup is retried on the
         ' account alone.
-        If tmp = "00000000-0000-0000-0000-000000000000" Then
+        If Guid.Empty.Equals(altaNo.auto_sub.mypart) Then
             altaNo.auto_sub.mypart = altaNo.auto_sub.find_uniq_part_like(Chron.account, Nothing, Nothing, Nothing)
-        Else
         End If
         Dim uniq_cor = altaNo.auto_sub.find_uniq_cor(Chron.name)
 

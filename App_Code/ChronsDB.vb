@@ -150,11 +150,7 @@ Public Class ChronsDB
 
         Dim connectionString As String = altaNo.auto_sub.ConnectionString
         Dim conn As IDbConnection = New SqlConnection(connectionString)
-        Dim guid_string As String
-        Dim tc As System.ComponentModel.TypeConverter
-        tc = System.ComponentModel.TypeDescriptor.GetConverter(uniq_chro)
-        guid_string = tc.ConvertTo(uniq_chro, GetType(String))
-        Dim comm As New SqlCommand("DELETE from chron where uniq_chro='" + guid_string + "'", conn)
+        Dim comm As New SqlCommand("DELETE from chron where uniq_chro='" + uniq_chro.ToString() + "'", conn)
         conn.Open()
         Try
             DeleteChron = comm.ExecuteNonQuery()

@@ -435,10 +435,10 @@ End Class
 Public Class DocumentsComponent
     ''*******************************************************************************************************************************************************
     Public Function GetDocumentsFilter(ByVal tax_number As String, ByVal doc_id As Integer, ByVal papka_id As Integer, ByVal cont_day As String, ByVal sortExpression As String) As List(Of Document)
-        Dim sortExpressionst As String = a_filter(tax_number, doc_id, papka_id, cont_day)
+        Dim filter As String = a_filter(tax_number, doc_id, papka_id, cont_day)
         Dim information As New List(Of Document)()
-        Dim custs As DataSet = DocumentsDB.GetDocumentsFilter(sortExpressionst)
-        For Each docRow As DataRow In custs.Tables(0).Rows
+        Dim ds As DataSet = DocumentsDB.GetDocumentsFilter(filter)
+        For Each docRow As DataRow In ds.Tables(0).Rows
             information.Add(New Document( _
                                  docRow("uniq_cont"), _
                                  Iif(docRow.IsNull("contir_date"), Today, docRow("contir_date")), _
@@ -487,8 +487,8 @@ Public Class DocumentsComponent
     ''**********************************************************************************************************
     Public Function GetDocumentsSingle(ByVal uniq_cont As String, ByVal sortExpression As String) As List(Of Document)
         Dim information As New List(Of Document)()
-        Dim custs As DataSet = DocumentsDB.GetDocuments(uniq_cont)
-        For Each docRow As DataRow In custs.Tables(0).Rows
+        Dim ds As DataSet = DocumentsDB.GetDocuments(uniq_cont)
+        For Each docRow As DataRow In ds.Tables(0).Rows
             information.Add(New Document( _
                                  docRow("uniq_cont"), _
                                  Iif(docRow.IsNull("contir_date"), Today, docRow("contir_date")), _
@@ -562,9 +562,6 @@ Public Class DocumentsComponent
     End Function
     ''*******************************************************************************************************************************************************
     Public Function DeleteDocument(ByVal DocumentInformation As Document) As Integer
-        Dim n2 = DocumentInformation.uniq_cont 'Guid
-        Dim s1 As String = TypeDescriptor.GetConverter(n2).ConvertTo(n2, GetType(String))
-        Dim n1 = DocumentInformation.i_cert 'Integer
         Return DocumentsDB.DeleteDocument(DocumentInformation.uniq_cont)
     End Function
 

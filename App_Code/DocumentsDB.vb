@@ -18,7 +18,6 @@ Public Class DocumentsDB
         ' Объект DbCommend 
         Dim cmd As IDbCommand = _
            New SqlCommand()
-        Dim date1 = auto_sub.c_date1
 
         Dim strSQL As String
         If filter = "" Then
@@ -110,11 +109,11 @@ Public Class DocumentsDB
    ByVal papka_id As Integer, ByVal tax_number As String, ByVal note As String, ByVal f_hron As Boolean, _
    ByVal suma As Double, ByVal order_id As String, ByVal val_id As String, _
     ByVal fixing As Double, ByVal suma_val As Double, _
-   ByVal desd As [String], ByVal name As [String], ByVal deso As [String], _
-     ByVal desp As [String], _
-   ByVal dds_base As [Double], ByVal dds_basep As [Double], ByVal dds_suma As [Double], ByVal dds_akciz As [Double], _
+   ByVal desd As String, ByVal name As String, ByVal deso As String, _
+     ByVal desp As String, _
+   ByVal dds_base As Double, ByVal dds_basep As Double, ByVal dds_suma As Double, ByVal dds_akciz As Double, _
     ByVal flag_of As Boolean, ByVal flag_ck As Boolean, ByVal create_date As DateTime, ByVal anul_date As DateTime, _
-     ByVal s_note As [String], ByVal hostname As [String], ByVal susername As [String], ByVal flag_dk As [Boolean], ByVal a_account As Guid, ByVal dma_part As Guid, _
+     ByVal s_note As String, ByVal hostname As String, ByVal susername As String, ByVal flag_dk As Boolean, ByVal a_account As Guid, ByVal dma_part As Guid, _
        ByVal flag_tertip As Boolean, ByVal dds_date As DateTime, ByVal i_chain As Integer, ByVal flag_auto As Integer) As Integer
 
 
@@ -125,7 +124,7 @@ Public Class DocumentsDB
 
 
         ' Создание параметризованной инструкции SQL для добавления строк
-        Dim strCmd As [String]
+        Dim strCmd As String
 
         If f_hron_old = f_hron Then
             strCmd = "UPDATE contir SET doc_id = @doc_id,doc_nom=@doc_nom,doc_date=@doc_date,suma=@suma,suma_val=@suma_val,fixing=@fixing," & _
@@ -144,7 +143,7 @@ Public Class DocumentsDB
             strCmd = strCmd + ",uniq_part=@a_account"
         End If
         If dma_part <> Guid.Empty Then
-            strCmd = strcmd + ",dma_part=@dma_part"
+            strCmd = strCmd + ",dma_part=@dma_part"
         End If
 
         strCmd = strCmd + " WHERE uniq_cont = @uniq_cont"
@@ -210,7 +209,7 @@ Public Class DocumentsDB
 
         ' Создание параметризованной инструкции SQL для добавления строк
 
-        Dim strCmd As [String] = "INSERT INTO contir (doc_id,doc_nom,doc_date,suma,contir_date,note,tax_number,papka_id,order_id,val_id,fixing,suma_val,dds_date,uniq_cont) " & _
+        Dim strCmd As String = "INSERT INTO contir (doc_id,doc_nom,doc_date,suma,contir_date,note,tax_number,papka_id,order_id,val_id,fixing,suma_val,dds_date,uniq_cont) " & _
             "VALUES (@doc_id,@doc_nom,@doc_date,@suma,@contir_date,@note,@tax_number,@papka_id,@order_id,@val_id,@fixing,@suma_val,@dds_date,@uniq_cont)"
         cmd.CommandText = strCmd
 
