@@ -55,13 +55,13 @@ Public Class conn_doc_new
         If mef_doc_type = 1 Then doc_par = 2
         If mef_doc_type = 2 Then doc_par = 1
         sql = "select doc_id , des , dds_smetka , doc_par ,doc_type FROM doctype where doc_par=@doc_par"
-        Dim conn As New SqlClient.SqlConnection(CStr(altaNo.auto_sub.ConnectionString))
-        Dim adapter As New SqlClient.SqlDataAdapter(sql, conn)
-        adapter.SelectCommand.Parameters.AddWithValue("@doc_par", doc_par)
-        Dim ds As New DataSet
-        adapter.Fill(ds)
-        conn.Close()
-        conn_doc_list.DataSource = ds
+        Dim mycd As New SqlClient.SqlConnection(CStr(altaNo.auto_sub.ConnectionString))
+        Dim mydr As New SqlClient.SqlDataAdapter(sql, mycd)
+        mydr.SelectCommand.Parameters.AddWithValue("@doc_par", doc_par)
+        Dim mytableds As New DataSet
+        mydr.Fill(mytableds)
+        mycd.Close()
+        conn_doc_list.DataSource = mytableds
         conn_doc_list.DataBind()
 
     End Function

@@ -20,28 +20,28 @@ Partial Class contir_chron_40_sdelka
         Dim kredit As Object
 
         Dim ostatok As Object
-        Dim debit_mat As Object
-        Dim kredit_mat As Object
-        Dim ostatok_mat As Object
+        Dim debit_minor As Object
+        Dim kredit_minor As Object
+        Dim ostatok_minor As Object
 
         debit = CType(row.FindControl("label_debit"), Label).Text
         kredit = CType(row.FindControl("label_kredit"), Label).Text
         ostatok = CType(row.FindControl("label_ostatak"), Label).Text
 
-        debit_mat = CType(row.FindControl("label_debitm"), Label).Text
-        kredit_mat = CType(row.FindControl("label_kreditm"), Label).Text
-        ostatok_mat = CType(row.FindControl("label_ostatakm"), Label).Text
+        debit_minor = CType(row.FindControl("label_debitm"), Label).Text
+        kredit_minor = CType(row.FindControl("label_kreditm"), Label).Text
+        ostatok_minor = CType(row.FindControl("label_ostatakm"), Label).Text
 
         If ostatok > 0 Then
             kredit = ostatok
-            kredit_mat = ostatok_mat
+            kredit_minor = ostatok_minor
             debit = 0
-            debit_mat = 0
+            debit_minor = 0
         Else
             debit = -ostatok
-            debit_mat = -ostatok_mat
+            debit_minor = -ostatok_minor
             kredit = 0
-            kredit_mat = 0
+            kredit_minor = 0
         End If
 
         Dim uniq_cor As New Guid
@@ -62,7 +62,7 @@ Partial Class contir_chron_40_sdelka
         Dim uniq_chro As New Guid
         uniq_chro = System.ComponentModel.TypeDescriptor.GetConverter(uniq_chro).ConvertFrom(uniq_chro_text)
 
-        ChronsDB.UpdateChron(debit, kredit, debit_mat, kredit_mat, ostatok < 0, uniq_part, uniq_cor, uniq_chro)
+        ChronsDB.UpdateChron(debit, kredit, debit_minor, kredit_minor, ostatok < 0, uniq_part, uniq_cor, uniq_chro)
 
         Server.Transfer("contir_form_new.aspx?uniq_cont=" + System.Convert.ToString(Session("uniq_cont")))
     End Sub

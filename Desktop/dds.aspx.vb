@@ -171,7 +171,7 @@ Partial Public Class dds_new
         Dim m_my_sql_select As String
         m_my_sql_select = "EXEC contir_dds_stored_decl @s_date, @e_date, @p3"
 
-        Dim my_string As StringBuilder
+        Dim my_sting As StringBuilder
         Dim m_my_sql_comand As SqlClient.SqlCommand
         Dim m_my_connection As SqlClient.SqlConnection
         Dim reader As SqlClient.SqlDataReader
@@ -190,167 +190,167 @@ Partial Public Class dds_new
         ' Only the first row of the declaration result is used. Columns 0 to 24 are read by
         ' position, so the procedure must return them in this order.
         reader.Read()
-        my_string = New System.Text.StringBuilder("")
+        my_sting = New System.Text.StringBuilder("")
 
         ' This pads the field itself, not a copy, so mef_vat_number and mef_name keep their
         ' trailing spaces after this method. sell_dds and buy_dds run earlier and build their file
         ' names from the unpadded value; running them after this would put spaces into those
         ' names.
         mef_vat_number = mef_vat_number.PadRight(15)
-        my_string.Append(mef_vat_number)
+        my_sting.Append(mef_vat_number)
 
         mef_name = mef_name.PadRight(50)
-        my_string.Append(mef_name)
+        my_sting.Append(mef_name)
 
         sav_val = m_year.Text.PadLeft(4, "0")
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
         sav_val = m_month.Text.PadLeft(2, "0")
-        my_string.Append(sav_val)
-        my_string.Append(mef_shef_egn)
+        my_sting.Append(sav_val)
+        my_sting.Append(mef_shef_egn)
 
-        my_string.Append("/")
+        my_sting.Append("/")
 
         mef_contact = mef_contact.PadRight(39)
-        my_string.Append(mef_contact)
+        my_sting.Append(mef_contact)
 
         ' The format prints whole numbers, and 0 prints as "0". PadLeft(15) right-aligns the count
         ' in a 15-character field.
         sav_val = number_g.ToString("##############0")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = number_i.ToString("##############0")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         ' GetDouble needs a non-null float column. A NULL or a value of another SQL type throws
         ' instead of printing 0.
         sav_val = reader.GetDouble(0).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(1).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(2).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(3).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(4).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(5).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(6).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(7).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(8).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(9).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(10).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(11).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(12).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(13).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(14).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(15).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(16).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(17).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(18).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(19).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(20).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         ' A width of 4 fits values below 10, such as "9.50". PadLeft never shortens a string, so
         ' 20 prints as "20.00" and takes 5 characters.
         sav_val = reader.GetDouble(21).ToString("#0.00")
         sav_val = sav_val.PadLeft(4)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(22).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(23).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = reader.GetDouble(24).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         ' Val reads the leading number and stops at the first character it cannot use. "12abc"
         ' gives 12, and an empty box gives 0.
         sav_val = Val(cell70.Text).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = Val(cell71.Text).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = Val(cell80.Text).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = Val(cell81.Text).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
 
         sav_val = Val(cell82.Text).ToString("###########0.00")
         sav_val = sav_val.PadLeft(15)
-        my_string.Append(sav_val)
+        my_sting.Append(sav_val)
         ' Each record is encoded as code page 1251 and passed through strdos before it is written
         ' as raw bytes.
-        encodedChars = targetEncoding.GetBytes(my_string.ToString)
+        encodedChars = targetEncoding.GetBytes(my_sting.ToString)
         encodedChars = altaNo.utility.strdos(encodedChars)
         my_binary_writer.Write(encodedChars)
         ' CR and LF are written separately, so every record ends in CRLF, including the last one.
@@ -404,7 +404,7 @@ Partial Public Class dds_new
         Dim kontr_vat_number
         Dim kontr_vat_val
         Dim sav_val As String
-        Dim my_string As StringBuilder
+        Dim my_sting As StringBuilder
 
         ' The branch is written as "0" padded to 4, that is "0" followed by three spaces.
         mef_klon = "0"
@@ -460,31 +460,31 @@ Partial Public Class dds_new
                 End If
 
                 ' --------------------------------------------запълване имената
-                my_string = New System.Text.StringBuilder("")
+                my_sting = New System.Text.StringBuilder("")
 
                 'Номер на регистрация 13-27           
-                my_string.Append(mef_vat_number.PadRight(15))
+                my_sting.Append(mef_vat_number.PadRight(15))
                 'Година 28-31
                 sav_val = m_year.Text.PadLeft(4, "0")
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 ' Месец  32-33
                 sav_val = m_month.Text.PadLeft(2, "0")
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 'Клон   34-37
-                my_string.AppendFormat(mef_klon.PadRight(4))
+                my_sting.AppendFormat(mef_klon.PadRight(4))
 
                 'Поредеи номер 38-45
-                my_string.AppendFormat(poreden_nomer.ToString.PadLeft(15))
+                my_sting.AppendFormat(poreden_nomer.ToString.PadLeft(15))
 
                 'Вид на ред  46-47
                 vid_red = vid_red.ToString.PadLeft(2, "0")
-                my_string.Append(vid_red)
+                my_sting.Append(vid_red)
 
                 '49-68     Номер на документа
                 my_factura_number = my_factura_number.PadRight(20)
-                my_string.Append(my_factura_number)
+                my_sting.Append(my_factura_number)
 
                 ' 69-76 Дата документ
                 my_doc_date = my_doc_date.Replace(".", "/")
@@ -492,50 +492,50 @@ Partial Public Class dds_new
                 ' Dots become slashes and only the first 10 characters are kept, which drops the
                 ' time part. For example, "05.03.2024 00:00:00" becomes "05/03/2024". This needs a
                 ' culture that prints a two-digit day and month first.
-                my_string.Append(my_doc_date.Substring(0, 10))
+                my_sting.Append(my_doc_date.Substring(0, 10))
 
                 'данъчен номер 77-91
-                my_string.Append(kontr_vat_val.ToString.PadRight(15))
+                my_sting.Append(kontr_vat_val.ToString.PadRight(15))
 
                 'Място на издаване 93-142
                 kontr_name = kontr_name.PadRight(50)
-                my_string.Append(kontr_name)
+                my_sting.Append(kontr_name)
 
                 'ЕИК 143-172
                 my_note = my_note.PadRight(30)
-                my_string.Append(my_note)
+                my_sting.Append(my_note)
 
                 ' Цена енд изчисляване:
                 sav_val = col01.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col02.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col03.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col04.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col05.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col06.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col07.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
 
-                encodedChars = targetEncoding.GetBytes(my_string.ToString)
+                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -601,7 +601,7 @@ Partial Public Class dds_new
         Dim my_sum_row_8_13 As Double
         Dim my_empty_sum As Double
         Dim sav_val As String
-        Dim my_string As StringBuilder
+        Dim my_sting As StringBuilder
 
 
         mef_klon = "0"
@@ -666,125 +666,125 @@ Partial Public Class dds_new
                 End If
 
                 ' --------------------------------------------запълване имената
-                my_string = New System.Text.StringBuilder("")
+                my_sting = New System.Text.StringBuilder("")
 
                 'Номер на регистрация 13-27           
-                my_string.Append(mef_vat_number.PadRight(15))
+                my_sting.Append(mef_vat_number.PadRight(15))
                 'Година 28-31
                 sav_val = m_year.Text.PadLeft(4, "0")
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 ' Месец  32-33
                 sav_val = m_month.Text.PadLeft(2, "0")
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 'Клон   34-37
-                my_string.AppendFormat(mef_klon.PadRight(4))
+                my_sting.AppendFormat(mef_klon.PadRight(4))
 
                 'Поредеи номер 38-45
-                my_string.AppendFormat(poreden_nomer.ToString.PadLeft(15))
+                my_sting.AppendFormat(poreden_nomer.ToString.PadLeft(15))
 
                 'Вид на ред  46-47
                 vid_red = vid_red.ToString.PadLeft(2, "0")
-                my_string.Append(vid_red)
+                my_sting.Append(vid_red)
 
                 '49-68     Номер на документа
                 my_factura_number = my_factura_number.PadRight(20)
-                my_string.Append(my_factura_number)
+                my_sting.Append(my_factura_number)
 
                 ' 69-76 Дата документ
                 my_doc_date = my_doc_date.Replace(".", "/")
 
                 ' Same rule as the purchase file: only the 10-character date part is kept, with
                 ' slashes.
-                my_string.Append(my_doc_date.Substring(0, 10))
+                my_sting.Append(my_doc_date.Substring(0, 10))
 
                 'ik 78 - 94
-                my_string.Append(kontr_vat_val.ToString.PadRight(15))
+                my_sting.Append(kontr_vat_val.ToString.PadRight(15))
 
                 'Място на издаване 95-141
                 kontr_name = kontr_name.PadRight(50)
-                my_string.Append(kontr_name)
+                my_sting.Append(kontr_name)
 
                 'ЕИК 142-171
                 my_note = my_note.PadRight(30)
-                my_string.Append(my_note)
+                my_sting.Append(my_note)
 
                 ' Сума на редове
                 sav_val = my_sum_row_1_7.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = my_sum_row_8_13.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
 
                 'Цена енд изчисляване:
                 sav_val = col01.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col02.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col03.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col04.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col05.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col06.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col07.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 ' my_empty_sum is never assigned, so this column is always 0.00 padded to 15. The
                 ' following columns keep their place only because this one is present.
                 sav_val = my_empty_sum.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col08.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col09.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col10.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col11.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col12.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col13.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
                 sav_val = col14.ToString("###########0.00")
                 sav_val = sav_val.PadLeft(15)
-                my_string.Append(sav_val)
+                my_sting.Append(sav_val)
 
 
-                encodedChars = targetEncoding.GetBytes(my_string.ToString)
+                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -814,7 +814,7 @@ Partial Public Class dds_new
         m_my_sql_select = _
             "EXEC contir_dds_stored_vies_sum @s_date, @e_date, 1"
 
-        Dim my_string As StringBuilder
+        Dim my_sting As StringBuilder
         Dim m_my_sql_comand As SqlClient.SqlCommand
         Dim m_my_connection As SqlClient.SqlConnection
         Dim reader As SqlClient.SqlDataReader
@@ -832,7 +832,7 @@ Partial Public Class dds_new
         ' Read is called before HasRows is checked. HasRows still reports whether the result had
         ' any rows, and a first column of NULL leaves the file empty.
         reader.Read()
-        my_string = New System.Text.StringBuilder("")
+        my_sting = New System.Text.StringBuilder("")
         If reader.HasRows Then
             If Not IsDBNull(reader(0)) Then
                 Dim total_0, total_1, total_2, total_3
@@ -865,13 +865,13 @@ Partial Public Class dds_new
 
 
 
-                my_string.Append("VHR;")
+                my_sting.Append("VHR;")
                 ' The month and year are zero-padded, so a month of "3" gives "03" followed by "/"
                 ' and the four-digit year.
-                my_string.Append(m_month.Text.PadLeft(2, "0") + "/" + m_year.Text.PadLeft(4, "0") + ";")
-                my_string.Append(total_2.ToString)
+                my_sting.Append(m_month.Text.PadLeft(2, "0") + "/" + m_year.Text.PadLeft(4, "0") + ";")
+                my_sting.Append(total_2.ToString)
 
-                encodedChars = targetEncoding.GetBytes(my_string.ToString)
+                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -879,12 +879,12 @@ Partial Public Class dds_new
                 encodedChars = targetEncoding.GetBytes(vbLf)
                 my_binary_writer.Write(encodedChars)
                 '*******************************************************
-                my_string = New System.Text.StringBuilder("")
-                my_string.Append("VDR;")
-                my_string.Append(my_mult_address_cont + ";" + my_mult_phone_cont + ";" + my_mult_city + ";" + my_mult_contact + ";")
-                my_string.Append(my_mult_name + ";" + my_hold)
+                my_sting = New System.Text.StringBuilder("")
+                my_sting.Append("VDR;")
+                my_sting.Append(my_mult_address_cont + ";" + my_mult_phone_cont + ";" + my_mult_city + ";" + my_mult_contact + ";")
+                my_sting.Append(my_mult_name + ";" + my_hold)
 
-                encodedChars = targetEncoding.GetBytes(my_string.ToString)
+                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -892,13 +892,13 @@ Partial Public Class dds_new
                 encodedChars = targetEncoding.GetBytes(vbLf)
                 my_binary_writer.Write(encodedChars)
                 '*******************************************************
-                my_string = New System.Text.StringBuilder("")
-                my_string.Append("VTR;")
-                my_string.Append(my_mult_tax_number + ";" + my_decl_tax_number + ";")
-                my_string.Append(my_mult_city + " " + my_mult_contact + " " + my_mult_name)
-                my_string.Append(";" + my_hold)
+                my_sting = New System.Text.StringBuilder("")
+                my_sting.Append("VTR;")
+                my_sting.Append(my_mult_tax_number + ";" + my_decl_tax_number + ";")
+                my_sting.Append(my_mult_city + " " + my_mult_contact + " " + my_mult_name)
+                my_sting.Append(";" + my_hold)
 
-                encodedChars = targetEncoding.GetBytes(my_string.ToString)
+                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -906,10 +906,10 @@ Partial Public Class dds_new
                 encodedChars = targetEncoding.GetBytes(vbLf)
                 my_binary_writer.Write(encodedChars)
                 '*******************************************************
-                my_string = New System.Text.StringBuilder("")
-                my_string.Append("TTR;" + total_0.ToString + ";" + total_1.ToString)
+                my_sting = New System.Text.StringBuilder("")
+                my_sting.Append("TTR;" + total_0.ToString + ";" + total_1.ToString)
 
-                encodedChars = targetEncoding.GetBytes(my_string.ToString)
+                encodedChars = targetEncoding.GetBytes(my_sting.ToString)
                 encodedChars = altaNo.utility.strdos(encodedChars)
                 my_binary_writer.Write(encodedChars)
                 encodedChars = targetEncoding.GetBytes(vbCr)
@@ -937,11 +937,11 @@ Partial Public Class dds_new
                     my_name = reader.GetString(2)
                     my_contact = reader.GetString(3)
 
-                    my_string = New System.Text.StringBuilder("")
-                    my_string.Append("VIR;" + my_count.ToString + ";" + my_tax_number + ";" + my_doc_date.ToString + ";" + my_name.ToString + ";" + _
+                    my_sting = New System.Text.StringBuilder("")
+                    my_sting.Append("VIR;" + my_count.ToString + ";" + my_tax_number + ";" + my_doc_date.ToString + ";" + my_name.ToString + ";" + _
                                     my_contact.ToString + ";" + "")
 
-                    encodedChars = targetEncoding.GetBytes(my_string.ToString)
+                    encodedChars = targetEncoding.GetBytes(my_sting.ToString)
                     encodedChars = altaNo.utility.strdos(encodedChars)
                     my_binary_writer.Write(encodedChars)
                     encodedChars = targetEncoding.GetBytes(vbCr)

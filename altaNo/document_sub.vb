@@ -20,17 +20,17 @@ Public Module [document_sub]
         ' Only @p5 is bound to a value; @p1 to @p4 are fixed literals in the command text.
         Dim sql_text As String = "exec Funcal_anal_part_uniq_internet @p1=1,@p2=0,@p3='01.01.2020',@p4='01.01.2020'," _
                + "@p5=@uniq_part"
-        Dim my_connection As SqlConnection = New SqlConnection(ConnectionString)
-        Dim my_command As SqlCommand = New SqlCommand(sql_text, my_connection)
-        my_command.Parameters.AddWithValue("@uniq_part", t_uniq_part)
+        Dim my_connectionA As SqlConnection = New SqlConnection(ConnectionString)
+        Dim my_commandA As SqlCommand = New SqlCommand(sql_text, my_connectionA)
+        my_commandA.Parameters.AddWithValue("@uniq_part", t_uniq_part)
         Dim debit_s_mat, kredit_s_mat As Single
         Dim ed_anal As String
-        my_connection.Open()
+        my_connectionA.Open()
         Try
         Dim my_reader As SqlDataReader
         Dim value_out As SqlParameter
         Dim price_out As SqlParameter
-        my_reader = my_command.ExecuteReader()
+        my_reader = my_commandA.ExecuteReader()
 
         If my_reader.HasRows Then
             ' Every row overwrites the same variables, so only the last row's figures are used.
@@ -85,10 +85,10 @@ Public Module [document_sub]
                 my_reader.Close()
 
                 sql_text = "exec check_chron0_30_internet @p1=@uniq_part,@p2=@uniq_cont"
-                my_command = New SqlCommand(sql_text, my_connection)
-                my_command.Parameters.AddWithValue("@uniq_part", t_uniq_part)
-                my_command.Parameters.AddWithValue("@uniq_cont", t_uniq_cont)
-                my_reader = my_command.ExecuteReader()
+                my_commandA = New SqlCommand(sql_text, my_connectionA)
+                my_commandA.Parameters.AddWithValue("@uniq_part", t_uniq_part)
+                my_commandA.Parameters.AddWithValue("@uniq_cont", t_uniq_cont)
+                my_reader = my_commandA.ExecuteReader()
                 ' Any row at all counts as unposted entries for this batch, and only a warning is
                 ' appended.
                 If my_reader.HasRows Then
@@ -97,16 +97,16 @@ Public Module [document_sub]
                 my_reader.Close()
             ElseIf m_pr_prih = 6 Or m_pr_prih = 7 Then ' fifo and lifo methods
                 sql_text = "exec mat_fifo_lifo @p1,@p2,@p3,@p4 output,@p5 output,@p6 output"
-                my_command = New SqlCommand(sql_text, my_connection)
-                my_command.Parameters.AddWithValue("@p1", t_uniq_part)
-                my_command.Parameters.Add("@p2", SqlDbType.Real).Value = kredit_m
-                my_command.Parameters.Add("@p3", SqlDbType.Money).Value = m_pr_prih
-                my_command.Parameters.Add("@p4", SqlDbType.Real).Direction = ParameterDirection.Output
-                value_out = my_command.Parameters.Add("@p5", SqlDbType.Money)
+                my_commandA = New SqlCommand(sql_text, my_connectionA)
+                my_commandA.Parameters.AddWithValue("@p1", t_uniq_part)
+                my_commandA.Parameters.Add("@p2", SqlDbType.Real).Value = kredit_m
+                my_commandA.Parameters.Add("@p3", SqlDbType.Money).Value = m_pr_prih
+                my_commandA.Parameters.Add("@p4", SqlDbType.Real).Direction = ParameterDirection.Output
+                value_out = my_commandA.Parameters.Add("@p5", SqlDbType.Money)
                 value_out.Direction = ParameterDirection.Output
-                price_out = my_command.Parameters.Add("@p6", SqlDbType.Real)
+                price_out = my_commandA.Parameters.Add("@p6", SqlDbType.Real)
                 price_out.Direction = ParameterDirection.Output
-                my_command.ExecuteNonQuery()
+                my_commandA.ExecuteNonQuery()
                 check_uniq = value_out.Value
             Else
                 ' For an unsupported method only the message is set; the return value keeps its
@@ -119,7 +119,7 @@ Public Module [document_sub]
         End If
         my_reader.Close()
         Finally
-            my_connection.Close()
+            my_connectionA.Close()
         End Try
     End Function
 
