@@ -26,10 +26,10 @@ Partial Class Mobile_File_connection
     Protected Sub Form1_Activate(ByVal sender As Object, ByVal e As System.EventArgs) Handles Form1.Activate
         Dim pos(10) As String
         If Page.IsPostBack = False Then
-            Dim strWF As String = Request.ServerVariables("QUERY_STRING")
+            Dim query_string As String = Request.ServerVariables("QUERY_STRING")
 
-            If strWF <> "" Then
-                pos = strWF.Split("&"c)
+            If query_string <> "" Then
+                pos = query_string.Split("&"c)
                 ReDim Preserve pos(10)
                 t_server.Text = pos(0) & "," & pos(1)
                 t_sa.Text = pos(2)
